@@ -1,0 +1,732 @@
+Partial Class fGraphD
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fGraphD))
+        Me.IL = New System.Windows.Forms.ImageList(Me.components)
+        Me.lsGroup = New C1.Win.C1List.C1Combo()
+        Me.cGroup = New System.Windows.Forms.CheckBox()
+        Me.sGraph = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.ShapeContainer1 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.sTV = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.sGraph2 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.Graph = New C1.Win.C1Chart.C1Chart()
+        Me.Graph2 = New C1.Win.C1Chart.C1Chart()
+        Me.pFilter = New System.Windows.Forms.Panel()
+        Me.lsGraph = New C1.Win.C1List.C1Combo()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.lsLine = New C1.Win.C1List.C1Combo()
+        Me.cStratification = New System.Windows.Forms.CheckBox()
+        Me.lsStratification = New C1.Win.C1List.C1Combo()
+        Me.tvP = New System.Windows.Forms.TreeView()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.cViewP = New System.Windows.Forms.CheckBox()
+        Me.cViewL = New System.Windows.Forms.CheckBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.lsTimeU = New C1.Win.C1List.C1Combo()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.tValue2 = New C1.Win.C1Input.C1NumericEdit()
+        Me.tValue1 = New C1.Win.C1Input.C1NumericEdit()
+        Me.cRangeV = New System.Windows.Forms.CheckBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lsDate2 = New C1.Win.C1Input.C1DateEdit()
+        Me.lsDate1 = New C1.Win.C1Input.C1DateEdit()
+        Me.cRangeD = New System.Windows.Forms.CheckBox()
+        Me.ShapeContainer2 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.RectangleShape1 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.bClose = New C1.Win.C1Input.C1Button()
+        Me.bSaveGraph = New C1.Win.C1Input.C1Button()
+        Me.bExport = New C1.Win.C1Input.C1Button()
+        Me.bView = New C1.Win.C1Input.C1Button()
+        Me.TV = New System.Windows.Forms.TreeView()
+        Me.bSaveGraph2 = New C1.Win.C1Input.C1Button()
+        Me.bExport2 = New C1.Win.C1Input.C1Button()
+        Me.bSaveColor = New C1.Win.C1Input.C1Button()
+        Me.bChangeColor = New C1.Win.C1Input.C1Button()
+        CType(Me.lsGroup, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Graph2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pFilter.SuspendLayout()
+        CType(Me.lsGraph, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsLine, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsStratification, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.tValue2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.tValue1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'IL
+        '
+        Me.IL.ImageStream = CType(resources.GetObject("IL.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.IL.TransparentColor = System.Drawing.Color.Transparent
+        Me.IL.Images.SetKeyName(0, "Item Project.BMP")
+        Me.IL.Images.SetKeyName(1, "Item Station.BMP")
+        Me.IL.Images.SetKeyName(2, "Item Category.BMP")
+        Me.IL.Images.SetKeyName(3, "Item Parameter.BMP")
+        '
+        'lsGroup
+        '
+        Me.lsGroup.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsGroup.Caption = ""
+        Me.lsGroup.CaptionHeight = 17
+        Me.lsGroup.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsGroup.ColumnCaptionHeight = 17
+        Me.lsGroup.ColumnFooterHeight = 17
+        Me.lsGroup.ColumnHeaders = False
+        Me.lsGroup.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsGroup.ContentHeight = 16
+        Me.lsGroup.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsGroup.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsGroup.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsGroup.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsGroup.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsGroup.EditorHeight = 16
+        Me.lsGroup.ExtendRightColumn = True
+        Me.lsGroup.Images.Add(CType(resources.GetObject("lsGroup.Images"), System.Drawing.Image))
+        Me.lsGroup.ItemHeight = 17
+        Me.lsGroup.Location = New System.Drawing.Point(85, 10)
+        Me.lsGroup.MatchEntryTimeout = CType(2000, Long)
+        Me.lsGroup.MaxDropDownItems = CType(15, Short)
+        Me.lsGroup.MaxLength = 32767
+        Me.lsGroup.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsGroup.Name = "lsGroup"
+        Me.lsGroup.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsGroup.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsGroup.Size = New System.Drawing.Size(155, 22)
+        Me.lsGroup.TabIndex = 1
+        Me.lsGroup.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsGroup.PropBag = resources.GetString("lsGroup.PropBag")
+        '
+        'cGroup
+        '
+        Me.cGroup.AutoSize = True
+        Me.cGroup.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cGroup.Location = New System.Drawing.Point(15, 13)
+        Me.cGroup.Name = "cGroup"
+        Me.cGroup.Size = New System.Drawing.Size(66, 17)
+        Me.cGroup.TabIndex = 0
+        Me.cGroup.Text = "Group :"
+        Me.cGroup.UseVisualStyleBackColor = True
+        '
+        'sGraph
+        '
+        Me.sGraph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sGraph.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sGraph.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sGraph.Enabled = False
+        Me.sGraph.Location = New System.Drawing.Point(252, 10)
+        Me.sGraph.Name = "sGraph"
+        Me.sGraph.Size = New System.Drawing.Size(370, 505)
+        '
+        'ShapeContainer1
+        '
+        Me.ShapeContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer1.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer1.Name = "ShapeContainer1"
+        Me.ShapeContainer1.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.sTV, Me.sGraph2, Me.sGraph})
+        Me.ShapeContainer1.Size = New System.Drawing.Size(1020, 555)
+        Me.ShapeContainer1.TabIndex = 4
+        Me.ShapeContainer1.TabStop = False
+        '
+        'sTV
+        '
+        Me.sTV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sTV.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sTV.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sTV.Enabled = False
+        Me.sTV.Location = New System.Drawing.Point(15, 37)
+        Me.sTV.Name = "sTV"
+        Me.sTV.Size = New System.Drawing.Size(224, 125)
+        '
+        'sGraph2
+        '
+        Me.sGraph2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sGraph2.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sGraph2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sGraph2.Enabled = False
+        Me.sGraph2.Location = New System.Drawing.Point(635, 10)
+        Me.sGraph2.Name = "sGraph2"
+        Me.sGraph2.Size = New System.Drawing.Size(370, 505)
+        '
+        'Graph
+        '
+        Me.Graph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.Graph.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Graph.Location = New System.Drawing.Point(252, 10)
+        Me.Graph.Name = "Graph"
+        Me.Graph.PropBag = resources.GetString("Graph.PropBag")
+        Me.Graph.Size = New System.Drawing.Size(371, 506)
+        Me.Graph.TabIndex = 51
+        Me.Graph.Visible = False
+        '
+        'Graph2
+        '
+        Me.Graph2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.Graph2.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.Graph2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Graph2.Location = New System.Drawing.Point(635, 10)
+        Me.Graph2.Name = "Graph2"
+        Me.Graph2.PropBag = resources.GetString("Graph2.PropBag")
+        Me.Graph2.Size = New System.Drawing.Size(371, 506)
+        Me.Graph2.TabIndex = 52
+        Me.Graph2.Visible = False
+        '
+        'pFilter
+        '
+        Me.pFilter.Controls.Add(Me.lsGraph)
+        Me.pFilter.Controls.Add(Me.Label3)
+        Me.pFilter.Controls.Add(Me.lsLine)
+        Me.pFilter.Controls.Add(Me.cStratification)
+        Me.pFilter.Controls.Add(Me.lsStratification)
+        Me.pFilter.Controls.Add(Me.tvP)
+        Me.pFilter.Controls.Add(Me.Label6)
+        Me.pFilter.Controls.Add(Me.cViewP)
+        Me.pFilter.Controls.Add(Me.cViewL)
+        Me.pFilter.Controls.Add(Me.Label5)
+        Me.pFilter.Controls.Add(Me.lsTimeU)
+        Me.pFilter.Controls.Add(Me.Label2)
+        Me.pFilter.Controls.Add(Me.Label4)
+        Me.pFilter.Controls.Add(Me.tValue2)
+        Me.pFilter.Controls.Add(Me.tValue1)
+        Me.pFilter.Controls.Add(Me.cRangeV)
+        Me.pFilter.Controls.Add(Me.Label1)
+        Me.pFilter.Controls.Add(Me.lsDate2)
+        Me.pFilter.Controls.Add(Me.lsDate1)
+        Me.pFilter.Controls.Add(Me.cRangeD)
+        Me.pFilter.Controls.Add(Me.ShapeContainer2)
+        Me.pFilter.Location = New System.Drawing.Point(15, 171)
+        Me.pFilter.Name = "pFilter"
+        Me.pFilter.Size = New System.Drawing.Size(225, 344)
+        Me.pFilter.TabIndex = 53
+        '
+        'lsGraph
+        '
+        Me.lsGraph.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsGraph.Caption = ""
+        Me.lsGraph.CaptionHeight = 17
+        Me.lsGraph.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsGraph.ColumnCaptionHeight = 17
+        Me.lsGraph.ColumnFooterHeight = 17
+        Me.lsGraph.ColumnHeaders = False
+        Me.lsGraph.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsGraph.ContentHeight = 16
+        Me.lsGraph.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsGraph.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsGraph.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsGraph.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsGraph.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsGraph.EditorHeight = 16
+        Me.lsGraph.ExtendRightColumn = True
+        Me.lsGraph.Images.Add(CType(resources.GetObject("lsGraph.Images"), System.Drawing.Image))
+        Me.lsGraph.ItemHeight = 17
+        Me.lsGraph.Location = New System.Drawing.Point(60, 304)
+        Me.lsGraph.MatchEntryTimeout = CType(2000, Long)
+        Me.lsGraph.MaxDropDownItems = CType(15, Short)
+        Me.lsGraph.MaxLength = 32767
+        Me.lsGraph.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsGraph.Name = "lsGraph"
+        Me.lsGraph.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsGraph.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsGraph.Size = New System.Drawing.Size(165, 22)
+        Me.lsGraph.TabIndex = 14
+        Me.lsGraph.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsGraph.PropBag = resources.GetString("lsGraph.PropBag")
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(-3, 308)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(47, 13)
+        Me.Label3.TabIndex = 58
+        Me.Label3.Text = "Graph :"
+        '
+        'lsLine
+        '
+        Me.lsLine.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsLine.Caption = ""
+        Me.lsLine.CaptionHeight = 17
+        Me.lsLine.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsLine.ColumnCaptionHeight = 17
+        Me.lsLine.ColumnFooterHeight = 17
+        Me.lsLine.ColumnHeaders = False
+        Me.lsLine.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsLine.ContentHeight = 16
+        Me.lsLine.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsLine.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsLine.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsLine.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsLine.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsLine.EditorHeight = 16
+        Me.lsLine.ExtendRightColumn = True
+        Me.lsLine.Images.Add(CType(resources.GetObject("lsLine.Images"), System.Drawing.Image))
+        Me.lsLine.ItemHeight = 17
+        Me.lsLine.Location = New System.Drawing.Point(125, 277)
+        Me.lsLine.MatchEntryTimeout = CType(2000, Long)
+        Me.lsLine.MaxDropDownItems = CType(15, Short)
+        Me.lsLine.MaxLength = 32767
+        Me.lsLine.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsLine.Name = "lsLine"
+        Me.lsLine.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsLine.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsLine.Size = New System.Drawing.Size(100, 22)
+        Me.lsLine.TabIndex = 13
+        Me.lsLine.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsLine.PropBag = resources.GetString("lsLine.PropBag")
+        '
+        'cStratification
+        '
+        Me.cStratification.AutoSize = True
+        Me.cStratification.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cStratification.Location = New System.Drawing.Point(0, 253)
+        Me.cStratification.Name = "cStratification"
+        Me.cStratification.Size = New System.Drawing.Size(106, 17)
+        Me.cStratification.TabIndex = 11
+        Me.cStratification.Text = "Stratification :"
+        Me.cStratification.UseVisualStyleBackColor = True
+        '
+        'lsStratification
+        '
+        Me.lsStratification.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsStratification.Caption = ""
+        Me.lsStratification.CaptionHeight = 17
+        Me.lsStratification.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsStratification.ColumnCaptionHeight = 17
+        Me.lsStratification.ColumnFooterHeight = 17
+        Me.lsStratification.ColumnHeaders = False
+        Me.lsStratification.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsStratification.ContentHeight = 16
+        Me.lsStratification.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsStratification.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsStratification.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsStratification.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsStratification.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsStratification.EditorHeight = 16
+        Me.lsStratification.ExtendRightColumn = True
+        Me.lsStratification.Images.Add(CType(resources.GetObject("lsStratification.Images"), System.Drawing.Image))
+        Me.lsStratification.ItemHeight = 17
+        Me.lsStratification.Location = New System.Drawing.Point(125, 250)
+        Me.lsStratification.MatchEntryTimeout = CType(2000, Long)
+        Me.lsStratification.MaxDropDownItems = CType(15, Short)
+        Me.lsStratification.MaxLength = 32767
+        Me.lsStratification.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsStratification.Name = "lsStratification"
+        Me.lsStratification.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsStratification.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsStratification.Size = New System.Drawing.Size(100, 22)
+        Me.lsStratification.TabIndex = 12
+        Me.lsStratification.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsStratification.PropBag = resources.GetString("lsStratification.PropBag")
+        '
+        'tvP
+        '
+        Me.tvP.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.tvP.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.tvP.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.tvP.HideSelection = False
+        Me.tvP.HotTracking = True
+        Me.tvP.ImageIndex = 2
+        Me.tvP.ImageList = Me.IL
+        Me.tvP.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.tvP.Location = New System.Drawing.Point(1, 15)
+        Me.tvP.Name = "tvP"
+        Me.tvP.SelectedImageIndex = 2
+        Me.tvP.Size = New System.Drawing.Size(223, 112)
+        Me.tvP.TabIndex = 3
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(-3, -3)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(74, 13)
+        Me.Label6.TabIndex = 59
+        Me.Label6.Text = "Parameter :"
+        '
+        'cViewP
+        '
+        Me.cViewP.AutoSize = True
+        Me.cViewP.Checked = True
+        Me.cViewP.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cViewP.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cViewP.Location = New System.Drawing.Point(0, 330)
+        Me.cViewP.Name = "cViewP"
+        Me.cViewP.Size = New System.Drawing.Size(114, 17)
+        Me.cViewP.TabIndex = 15
+        Me.cViewP.Text = "View Data Point"
+        Me.cViewP.UseVisualStyleBackColor = True
+        '
+        'cViewL
+        '
+        Me.cViewL.AutoSize = True
+        Me.cViewL.Checked = True
+        Me.cViewL.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cViewL.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cViewL.Location = New System.Drawing.Point(125, 330)
+        Me.cViewL.Name = "cViewL"
+        Me.cViewL.Size = New System.Drawing.Size(78, 17)
+        Me.cViewL.TabIndex = 16
+        Me.cViewL.Text = "View Line"
+        Me.cViewL.UseVisualStyleBackColor = True
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.BackColor = System.Drawing.Color.Transparent
+        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(-3, 281)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(68, 13)
+        Me.Label5.TabIndex = 58
+        Me.Label5.Text = "Line Style :"
+        '
+        'lsTimeU
+        '
+        Me.lsTimeU.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsTimeU.Caption = ""
+        Me.lsTimeU.CaptionHeight = 17
+        Me.lsTimeU.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsTimeU.ColumnCaptionHeight = 17
+        Me.lsTimeU.ColumnFooterHeight = 17
+        Me.lsTimeU.ColumnHeaders = False
+        Me.lsTimeU.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsTimeU.ContentHeight = 16
+        Me.lsTimeU.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsTimeU.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsTimeU.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsTimeU.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsTimeU.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsTimeU.EditorHeight = 16
+        Me.lsTimeU.ExtendRightColumn = True
+        Me.lsTimeU.Images.Add(CType(resources.GetObject("lsTimeU.Images"), System.Drawing.Image))
+        Me.lsTimeU.ItemHeight = 17
+        Me.lsTimeU.Location = New System.Drawing.Point(125, 223)
+        Me.lsTimeU.MatchEntryTimeout = CType(2000, Long)
+        Me.lsTimeU.MaxDropDownItems = CType(15, Short)
+        Me.lsTimeU.MaxLength = 32767
+        Me.lsTimeU.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsTimeU.Name = "lsTimeU"
+        Me.lsTimeU.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsTimeU.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsTimeU.Size = New System.Drawing.Size(100, 22)
+        Me.lsTimeU.TabIndex = 10
+        Me.lsTimeU.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsTimeU.PropBag = resources.GetString("lsTimeU.PropBag")
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(-3, 227)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(78, 13)
+        Me.Label2.TabIndex = 56
+        Me.Label2.Text = "Average By :"
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(105, 200)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(17, 13)
+        Me.Label4.TabIndex = 54
+        Me.Label4.Text = "to"
+        '
+        'tValue2
+        '
+        Me.tValue2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.tValue2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.tValue2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.tValue2.Calculator.BackColor = System.Drawing.Color.FromArgb(CType(CType(227, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.tValue2.Calculator.VisualStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.tValue2.Calculator.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.tValue2.DisabledForeColor = System.Drawing.Color.FromArgb(CType(CType(110, Byte), Integer), CType(CType(140, Byte), Integer), CType(CType(182, Byte), Integer))
+        Me.tValue2.EmptyAsNull = True
+        Me.tValue2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.tValue2.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.tValue2.Location = New System.Drawing.Point(125, 196)
+        Me.tValue2.Name = "tValue2"
+        Me.tValue2.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
+        Me.tValue2.Size = New System.Drawing.Size(100, 22)
+        Me.tValue2.TabIndex = 9
+        Me.tValue2.Tag = Nothing
+        Me.tValue2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'tValue1
+        '
+        Me.tValue1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.tValue1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.tValue1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.tValue1.Calculator.BackColor = System.Drawing.Color.FromArgb(CType(CType(227, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.tValue1.Calculator.VisualStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.tValue1.Calculator.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.tValue1.DisabledForeColor = System.Drawing.Color.FromArgb(CType(CType(110, Byte), Integer), CType(CType(140, Byte), Integer), CType(CType(182, Byte), Integer))
+        Me.tValue1.EmptyAsNull = True
+        Me.tValue1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.tValue1.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.tValue1.Location = New System.Drawing.Point(0, 196)
+        Me.tValue1.Name = "tValue1"
+        Me.tValue1.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
+        Me.tValue1.Size = New System.Drawing.Size(100, 22)
+        Me.tValue1.TabIndex = 8
+        Me.tValue1.Tag = Nothing
+        Me.tValue1.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'cRangeV
+        '
+        Me.cRangeV.AutoSize = True
+        Me.cRangeV.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cRangeV.Location = New System.Drawing.Point(0, 177)
+        Me.cRangeV.Name = "cRangeV"
+        Me.cRangeV.Size = New System.Drawing.Size(102, 17)
+        Me.cRangeV.TabIndex = 7
+        Me.cRangeV.Text = "Value Range :"
+        Me.cRangeV.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(105, 156)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(17, 13)
+        Me.Label1.TabIndex = 13
+        Me.Label1.Text = "to"
+        '
+        'lsDate2
+        '
+        Me.lsDate2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate2.Calendar.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.lsDate2.Calendar.VisualStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.lsDate2.Calendar.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.lsDate2.DisplayFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate2.DisplayFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate2.EditFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate2.EditFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate2.Location = New System.Drawing.Point(125, 152)
+        Me.lsDate2.Name = "lsDate2"
+        Me.lsDate2.Padding = New System.Windows.Forms.Padding(2, 2, 0, 1)
+        Me.lsDate2.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate2.TabIndex = 6
+        Me.lsDate2.Tag = Nothing
+        Me.lsDate2.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Center
+        Me.lsDate2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'lsDate1
+        '
+        Me.lsDate1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate1.Calendar.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.lsDate1.Calendar.VisualStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.lsDate1.Calendar.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        Me.lsDate1.DisplayFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate1.DisplayFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate1.EditFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate1.EditFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate1.Location = New System.Drawing.Point(0, 152)
+        Me.lsDate1.Name = "lsDate1"
+        Me.lsDate1.Padding = New System.Windows.Forms.Padding(2, 2, 0, 1)
+        Me.lsDate1.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate1.TabIndex = 5
+        Me.lsDate1.Tag = Nothing
+        Me.lsDate1.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Center
+        Me.lsDate1.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'cRangeD
+        '
+        Me.cRangeD.AutoSize = True
+        Me.cRangeD.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cRangeD.Location = New System.Drawing.Point(0, 133)
+        Me.cRangeD.Name = "cRangeD"
+        Me.cRangeD.Size = New System.Drawing.Size(98, 17)
+        Me.cRangeD.TabIndex = 4
+        Me.cRangeD.Text = "Date Range :"
+        Me.cRangeD.UseVisualStyleBackColor = True
+        '
+        'ShapeContainer2
+        '
+        Me.ShapeContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer2.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer2.Name = "ShapeContainer2"
+        Me.ShapeContainer2.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.RectangleShape1})
+        Me.ShapeContainer2.Size = New System.Drawing.Size(225, 344)
+        Me.ShapeContainer2.TabIndex = 60
+        Me.ShapeContainer2.TabStop = False
+        '
+        'RectangleShape1
+        '
+        Me.RectangleShape1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.RectangleShape1.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.RectangleShape1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.RectangleShape1.Enabled = False
+        Me.RectangleShape1.Location = New System.Drawing.Point(0, 13)
+        Me.RectangleShape1.Name = "RectangleShape1"
+        Me.RectangleShape1.Size = New System.Drawing.Size(224, 115)
+        '
+        'bClose
+        '
+        Me.bClose.Location = New System.Drawing.Point(907, 525)
+        Me.bClose.Name = "bClose"
+        Me.bClose.Size = New System.Drawing.Size(100, 25)
+        Me.bClose.TabIndex = 24
+        Me.bClose.Text = "Close"
+        Me.bClose.UseVisualStyleBackColor = True
+        Me.bClose.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bSaveGraph
+        '
+        Me.bSaveGraph.Enabled = False
+        Me.bSaveGraph.Location = New System.Drawing.Point(358, 525)
+        Me.bSaveGraph.Name = "bSaveGraph"
+        Me.bSaveGraph.Size = New System.Drawing.Size(100, 25)
+        Me.bSaveGraph.TabIndex = 19
+        Me.bSaveGraph.Text = "Save As Image"
+        Me.bSaveGraph.UseVisualStyleBackColor = True
+        Me.bSaveGraph.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bExport
+        '
+        Me.bExport.Enabled = False
+        Me.bExport.Location = New System.Drawing.Point(252, 525)
+        Me.bExport.Name = "bExport"
+        Me.bExport.Size = New System.Drawing.Size(100, 25)
+        Me.bExport.TabIndex = 18
+        Me.bExport.Text = "Export"
+        Me.bExport.UseVisualStyleBackColor = True
+        Me.bExport.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bView
+        '
+        Me.bView.Location = New System.Drawing.Point(15, 525)
+        Me.bView.Name = "bView"
+        Me.bView.Size = New System.Drawing.Size(225, 25)
+        Me.bView.TabIndex = 17
+        Me.bView.Text = "View Graph"
+        Me.bView.UseVisualStyleBackColor = True
+        Me.bView.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'TV
+        '
+        Me.TV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.TV.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV.CheckBoxes = True
+        Me.TV.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.TV.HideSelection = False
+        Me.TV.HotTracking = True
+        Me.TV.ImageIndex = 0
+        Me.TV.ImageList = Me.IL
+        Me.TV.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.TV.Location = New System.Drawing.Point(16, 39)
+        Me.TV.Name = "TV"
+        Me.TV.SelectedImageIndex = 0
+        Me.TV.Size = New System.Drawing.Size(223, 122)
+        Me.TV.TabIndex = 2
+        '
+        'bSaveGraph2
+        '
+        Me.bSaveGraph2.Enabled = False
+        Me.bSaveGraph2.Location = New System.Drawing.Point(741, 525)
+        Me.bSaveGraph2.Name = "bSaveGraph2"
+        Me.bSaveGraph2.Size = New System.Drawing.Size(100, 25)
+        Me.bSaveGraph2.TabIndex = 23
+        Me.bSaveGraph2.Text = "Save As Image"
+        Me.bSaveGraph2.UseVisualStyleBackColor = True
+        Me.bSaveGraph2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bExport2
+        '
+        Me.bExport2.Enabled = False
+        Me.bExport2.Location = New System.Drawing.Point(635, 525)
+        Me.bExport2.Name = "bExport2"
+        Me.bExport2.Size = New System.Drawing.Size(100, 25)
+        Me.bExport2.TabIndex = 22
+        Me.bExport2.Text = "Export"
+        Me.bExport2.UseVisualStyleBackColor = True
+        Me.bExport2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bSaveColor
+        '
+        Me.bSaveColor.Enabled = False
+        Me.bSaveColor.Location = New System.Drawing.Point(570, 525)
+        Me.bSaveColor.Name = "bSaveColor"
+        Me.bSaveColor.Size = New System.Drawing.Size(100, 25)
+        Me.bSaveColor.TabIndex = 21
+        Me.bSaveColor.Text = "Save Color"
+        Me.bSaveColor.UseVisualStyleBackColor = True
+        Me.bSaveColor.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'bChangeColor
+        '
+        Me.bChangeColor.Enabled = False
+        Me.bChangeColor.Location = New System.Drawing.Point(464, 525)
+        Me.bChangeColor.Name = "bChangeColor"
+        Me.bChangeColor.Size = New System.Drawing.Size(100, 25)
+        Me.bChangeColor.TabIndex = 20
+        Me.bChangeColor.Text = "Change Color"
+        Me.bChangeColor.UseVisualStyleBackColor = True
+        Me.bChangeColor.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2010Blue
+        '
+        'fGraphD
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(222, Byte), Integer), CType(CType(235, Byte), Integer), CType(CType(250, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(1020, 555)
+        Me.Controls.Add(Me.bChangeColor)
+        Me.Controls.Add(Me.bSaveColor)
+        Me.Controls.Add(Me.bSaveGraph2)
+        Me.Controls.Add(Me.bExport2)
+        Me.Controls.Add(Me.TV)
+        Me.Controls.Add(Me.bClose)
+        Me.Controls.Add(Me.bSaveGraph)
+        Me.Controls.Add(Me.bExport)
+        Me.Controls.Add(Me.bView)
+        Me.Controls.Add(Me.pFilter)
+        Me.Controls.Add(Me.Graph2)
+        Me.Controls.Add(Me.Graph)
+        Me.Controls.Add(Me.lsGroup)
+        Me.Controls.Add(Me.cGroup)
+        Me.Controls.Add(Me.ShapeContainer1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.KeyPreview = True
+        Me.Name = "fGraphD"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Graph (Distance Plot)"
+        CType(Me.lsGroup, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Graph2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pFilter.ResumeLayout(False)
+        Me.pFilter.PerformLayout()
+        CType(Me.lsGraph, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsLine, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsStratification, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.tValue2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.tValue1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

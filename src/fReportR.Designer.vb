@@ -1,0 +1,622 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fReportR
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fReportR))
+        Me.sReport = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.sTV = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.ShapeContainer1 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.pReport = New System.Windows.Forms.Panel()
+        Me.wReport = New System.Windows.Forms.WebBrowser()
+        Me.lsGroup = New C1.Win.C1List.C1Combo()
+        Me.cGroup = New System.Windows.Forms.CheckBox()
+        Me.pFilter = New System.Windows.Forms.Panel()
+        Me.pFilter2 = New System.Windows.Forms.Panel()
+        Me.cStratification = New System.Windows.Forms.CheckBox()
+        Me.lsStratification = New C1.Win.C1List.C1Combo()
+        Me.cViewP = New System.Windows.Forms.CheckBox()
+        Me.lsLine = New C1.Win.C1List.C1Combo()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.cViewL = New System.Windows.Forms.CheckBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.tvP = New System.Windows.Forms.TreeView()
+        Me.IL = New System.Windows.Forms.ImageList(Me.components)
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lsTimeU = New C1.Win.C1List.C1Combo()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lsDate2 = New C1.Win.C1Input.C1DateEdit()
+        Me.lsDate1 = New C1.Win.C1Input.C1DateEdit()
+        Me.cRangeD = New System.Windows.Forms.CheckBox()
+        Me.ShapeContainer2 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.RectangleShape1 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.TV = New System.Windows.Forms.TreeView()
+        Me.bSave = New C1.Win.C1Input.C1Button()
+        Me.bClose = New C1.Win.C1Input.C1Button()
+        Me.bView = New C1.Win.C1Input.C1Button()
+        Me.dSave = New System.Windows.Forms.SaveFileDialog()
+        Me.PDF = New C1.C1Pdf.C1PdfDocument()
+        Me.Graph = New C1.Win.C1Chart.C1Chart()
+        Me.pReport.SuspendLayout()
+        CType(Me.lsGroup, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pFilter.SuspendLayout()
+        Me.pFilter2.SuspendLayout()
+        CType(Me.lsStratification, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsLine, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'sReport
+        '
+        Me.sReport.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sReport.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sReport.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sReport.Enabled = False
+        Me.sReport.Location = New System.Drawing.Point(252, 10)
+        Me.sReport.Name = "sReport"
+        Me.sReport.Size = New System.Drawing.Size(754, 505)
+        '
+        'sTV
+        '
+        Me.sTV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sTV.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sTV.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sTV.Enabled = False
+        Me.sTV.Location = New System.Drawing.Point(15, 37)
+        Me.sTV.Name = "sTV"
+        Me.sTV.Size = New System.Drawing.Size(224, 166)
+        '
+        'ShapeContainer1
+        '
+        Me.ShapeContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer1.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer1.Name = "ShapeContainer1"
+        Me.ShapeContainer1.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.sTV, Me.sReport})
+        Me.ShapeContainer1.Size = New System.Drawing.Size(1020, 555)
+        Me.ShapeContainer1.TabIndex = 0
+        Me.ShapeContainer1.TabStop = False
+        '
+        'pReport
+        '
+        Me.pReport.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.pReport.Controls.Add(Me.wReport)
+        Me.pReport.Location = New System.Drawing.Point(253, 11)
+        Me.pReport.Name = "pReport"
+        Me.pReport.Size = New System.Drawing.Size(753, 504)
+        Me.pReport.TabIndex = 95
+        '
+        'wReport
+        '
+        Me.wReport.Location = New System.Drawing.Point(0, -1)
+        Me.wReport.MinimumSize = New System.Drawing.Size(20, 20)
+        Me.wReport.Name = "wReport"
+        Me.wReport.ScrollBarsEnabled = False
+        Me.wReport.Size = New System.Drawing.Size(753, 505)
+        Me.wReport.TabIndex = 15
+        Me.wReport.Visible = False
+        '
+        'lsGroup
+        '
+        Me.lsGroup.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsGroup.Caption = ""
+        Me.lsGroup.CaptionHeight = 17
+        Me.lsGroup.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsGroup.ColumnCaptionHeight = 17
+        Me.lsGroup.ColumnFooterHeight = 17
+        Me.lsGroup.ColumnHeaders = False
+        Me.lsGroup.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsGroup.ContentHeight = 16
+        Me.lsGroup.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsGroup.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsGroup.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsGroup.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsGroup.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsGroup.EditorHeight = 16
+        Me.lsGroup.ExtendRightColumn = True
+        Me.lsGroup.Images.Add(CType(resources.GetObject("lsGroup.Images"), System.Drawing.Image))
+        Me.lsGroup.ItemHeight = 17
+        Me.lsGroup.Location = New System.Drawing.Point(85, 10)
+        Me.lsGroup.MatchEntryTimeout = CType(2000, Long)
+        Me.lsGroup.MaxDropDownItems = CType(15, Short)
+        Me.lsGroup.MaxLength = 32767
+        Me.lsGroup.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsGroup.Name = "lsGroup"
+        Me.lsGroup.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsGroup.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsGroup.Size = New System.Drawing.Size(155, 22)
+        Me.lsGroup.TabIndex = 1
+        Me.lsGroup.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsGroup.PropBag = resources.GetString("lsGroup.PropBag")
+        '
+        'cGroup
+        '
+        Me.cGroup.AutoSize = True
+        Me.cGroup.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cGroup.Location = New System.Drawing.Point(15, 13)
+        Me.cGroup.Name = "cGroup"
+        Me.cGroup.Size = New System.Drawing.Size(66, 17)
+        Me.cGroup.TabIndex = 0
+        Me.cGroup.Text = "Group :"
+        Me.cGroup.UseVisualStyleBackColor = True
+        '
+        'pFilter
+        '
+        Me.pFilter.Controls.Add(Me.pFilter2)
+        Me.pFilter.Controls.Add(Me.Label3)
+        Me.pFilter.Controls.Add(Me.tvP)
+        Me.pFilter.Controls.Add(Me.Label2)
+        Me.pFilter.Controls.Add(Me.lsTimeU)
+        Me.pFilter.Controls.Add(Me.Label1)
+        Me.pFilter.Controls.Add(Me.lsDate2)
+        Me.pFilter.Controls.Add(Me.lsDate1)
+        Me.pFilter.Controls.Add(Me.cRangeD)
+        Me.pFilter.Controls.Add(Me.ShapeContainer2)
+        Me.pFilter.Location = New System.Drawing.Point(15, 213)
+        Me.pFilter.Name = "pFilter"
+        Me.pFilter.Size = New System.Drawing.Size(225, 303)
+        Me.pFilter.TabIndex = 98
+        '
+        'pFilter2
+        '
+        Me.pFilter2.Controls.Add(Me.cStratification)
+        Me.pFilter2.Controls.Add(Me.lsStratification)
+        Me.pFilter2.Controls.Add(Me.cViewP)
+        Me.pFilter2.Controls.Add(Me.lsLine)
+        Me.pFilter2.Controls.Add(Me.Label6)
+        Me.pFilter2.Controls.Add(Me.cViewL)
+        Me.pFilter2.Location = New System.Drawing.Point(0, 236)
+        Me.pFilter2.Name = "pFilter2"
+        Me.pFilter2.Size = New System.Drawing.Size(225, 67)
+        Me.pFilter2.TabIndex = 100
+        '
+        'cStratification
+        '
+        Me.cStratification.AutoSize = True
+        Me.cStratification.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cStratification.Location = New System.Drawing.Point(0, 3)
+        Me.cStratification.Name = "cStratification"
+        Me.cStratification.Size = New System.Drawing.Size(106, 17)
+        Me.cStratification.TabIndex = 108
+        Me.cStratification.Text = "Stratification :"
+        Me.cStratification.UseVisualStyleBackColor = True
+        '
+        'lsStratification
+        '
+        Me.lsStratification.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsStratification.Caption = ""
+        Me.lsStratification.CaptionHeight = 17
+        Me.lsStratification.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsStratification.ColumnCaptionHeight = 17
+        Me.lsStratification.ColumnFooterHeight = 17
+        Me.lsStratification.ColumnHeaders = False
+        Me.lsStratification.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsStratification.ContentHeight = 16
+        Me.lsStratification.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsStratification.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsStratification.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsStratification.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsStratification.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsStratification.EditorHeight = 16
+        Me.lsStratification.ExtendRightColumn = True
+        Me.lsStratification.Images.Add(CType(resources.GetObject("lsStratification.Images"), System.Drawing.Image))
+        Me.lsStratification.ItemHeight = 17
+        Me.lsStratification.Location = New System.Drawing.Point(125, 0)
+        Me.lsStratification.MatchEntryTimeout = CType(2000, Long)
+        Me.lsStratification.MaxDropDownItems = CType(5, Short)
+        Me.lsStratification.MaxLength = 32767
+        Me.lsStratification.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsStratification.Name = "lsStratification"
+        Me.lsStratification.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsStratification.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsStratification.Size = New System.Drawing.Size(100, 22)
+        Me.lsStratification.TabIndex = 109
+        Me.lsStratification.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsStratification.PropBag = resources.GetString("lsStratification.PropBag")
+        '
+        'cViewP
+        '
+        Me.cViewP.AutoSize = True
+        Me.cViewP.Checked = True
+        Me.cViewP.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cViewP.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cViewP.Location = New System.Drawing.Point(0, 53)
+        Me.cViewP.Name = "cViewP"
+        Me.cViewP.Size = New System.Drawing.Size(114, 17)
+        Me.cViewP.TabIndex = 111
+        Me.cViewP.Text = "View Data Point"
+        Me.cViewP.UseVisualStyleBackColor = True
+        '
+        'lsLine
+        '
+        Me.lsLine.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsLine.Caption = ""
+        Me.lsLine.CaptionHeight = 17
+        Me.lsLine.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsLine.ColumnCaptionHeight = 17
+        Me.lsLine.ColumnFooterHeight = 17
+        Me.lsLine.ColumnHeaders = False
+        Me.lsLine.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsLine.ContentHeight = 16
+        Me.lsLine.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsLine.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsLine.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsLine.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsLine.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsLine.EditorHeight = 16
+        Me.lsLine.ExtendRightColumn = True
+        Me.lsLine.Images.Add(CType(resources.GetObject("lsLine.Images"), System.Drawing.Image))
+        Me.lsLine.ItemHeight = 17
+        Me.lsLine.Location = New System.Drawing.Point(125, 27)
+        Me.lsLine.MatchEntryTimeout = CType(2000, Long)
+        Me.lsLine.MaxDropDownItems = CType(5, Short)
+        Me.lsLine.MaxLength = 32767
+        Me.lsLine.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsLine.Name = "lsLine"
+        Me.lsLine.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsLine.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsLine.Size = New System.Drawing.Size(100, 22)
+        Me.lsLine.TabIndex = 110
+        Me.lsLine.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsLine.PropBag = resources.GetString("lsLine.PropBag")
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Label6.Location = New System.Drawing.Point(-3, 31)
+        Me.Label6.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(68, 13)
+        Me.Label6.TabIndex = 113
+        Me.Label6.Text = "Line Style :"
+        '
+        'cViewL
+        '
+        Me.cViewL.AutoSize = True
+        Me.cViewL.Checked = True
+        Me.cViewL.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cViewL.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cViewL.Location = New System.Drawing.Point(125, 53)
+        Me.cViewL.Name = "cViewL"
+        Me.cViewL.Size = New System.Drawing.Size(78, 17)
+        Me.cViewL.TabIndex = 112
+        Me.cViewL.Text = "View Line"
+        Me.cViewL.UseVisualStyleBackColor = True
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(-3, 213)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(78, 13)
+        Me.Label3.TabIndex = 109
+        Me.Label3.Text = "Average By :"
+        '
+        'tvP
+        '
+        Me.tvP.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.tvP.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.tvP.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.tvP.HideSelection = False
+        Me.tvP.HotTracking = True
+        Me.tvP.ImageIndex = 2
+        Me.tvP.ImageList = Me.IL
+        Me.tvP.ItemHeight = 16
+        Me.tvP.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.tvP.Location = New System.Drawing.Point(1, 15)
+        Me.tvP.Name = "tvP"
+        Me.tvP.SelectedImageIndex = 0
+        Me.tvP.Size = New System.Drawing.Size(222, 142)
+        Me.tvP.TabIndex = 3
+        '
+        'IL
+        '
+        Me.IL.ImageStream = CType(resources.GetObject("IL.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.IL.TransparentColor = System.Drawing.Color.Transparent
+        Me.IL.Images.SetKeyName(0, "Item Project.BMP")
+        Me.IL.Images.SetKeyName(1, "Item Station.BMP")
+        Me.IL.Images.SetKeyName(2, "Item Category.BMP")
+        Me.IL.Images.SetKeyName(3, "Item Parameter.BMP")
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Label2.Location = New System.Drawing.Point(-3, -3)
+        Me.Label2.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(74, 13)
+        Me.Label2.TabIndex = 101
+        Me.Label2.Text = "Parameter :"
+        '
+        'lsTimeU
+        '
+        Me.lsTimeU.AddItemSeparator = Global.Microsoft.VisualBasic.ChrW(59)
+        Me.lsTimeU.Caption = ""
+        Me.lsTimeU.CaptionHeight = 17
+        Me.lsTimeU.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
+        Me.lsTimeU.ColumnCaptionHeight = 17
+        Me.lsTimeU.ColumnFooterHeight = 17
+        Me.lsTimeU.ColumnHeaders = False
+        Me.lsTimeU.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsTimeU.ContentHeight = 16
+        Me.lsTimeU.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsTimeU.DeadAreaBackColor = System.Drawing.Color.Empty
+        Me.lsTimeU.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsTimeU.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsTimeU.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsTimeU.EditorHeight = 16
+        Me.lsTimeU.ExtendRightColumn = True
+        Me.lsTimeU.Images.Add(CType(resources.GetObject("lsTimeU.Images"), System.Drawing.Image))
+        Me.lsTimeU.ItemHeight = 17
+        Me.lsTimeU.Location = New System.Drawing.Point(125, 209)
+        Me.lsTimeU.MatchEntryTimeout = CType(2000, Long)
+        Me.lsTimeU.MaxDropDownItems = CType(5, Short)
+        Me.lsTimeU.MaxLength = 32767
+        Me.lsTimeU.MouseCursor = System.Windows.Forms.Cursors.Default
+        Me.lsTimeU.Name = "lsTimeU"
+        Me.lsTimeU.RowDivider.Style = C1.Win.C1List.LineStyleEnum.None
+        Me.lsTimeU.RowSubDividerColor = System.Drawing.Color.DarkGray
+        Me.lsTimeU.Size = New System.Drawing.Size(100, 22)
+        Me.lsTimeU.TabIndex = 8
+        Me.lsTimeU.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        Me.lsTimeU.PropBag = resources.GetString("lsTimeU.PropBag")
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(105, 186)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(17, 13)
+        Me.Label1.TabIndex = 13
+        Me.Label1.Text = "to"
+        '
+        'lsDate2
+        '
+        Me.lsDate2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate2.Calendar.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.lsDate2.Calendar.VisualStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        Me.lsDate2.Calendar.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        Me.lsDate2.DisplayFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate2.DisplayFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate2.EditFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate2.EditFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate2.Location = New System.Drawing.Point(125, 182)
+        Me.lsDate2.Name = "lsDate2"
+        Me.lsDate2.Padding = New System.Windows.Forms.Padding(2, 2, 0, 1)
+        Me.lsDate2.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate2.TabIndex = 6
+        Me.lsDate2.Tag = Nothing
+        Me.lsDate2.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Middle
+        Me.lsDate2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'lsDate1
+        '
+        Me.lsDate1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate1.Calendar.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.lsDate1.Calendar.VisualStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        Me.lsDate1.Calendar.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        Me.lsDate1.DisplayFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate1.DisplayFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate1.EditFormat.FormatType = CType(18, C1.Win.C1Input.FormatTypeEnum)
+        Me.lsDate1.EditFormat.Inherit = CType(220, C1.Win.C1Input.FormatInfoInheritFlags)
+        Me.lsDate1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate1.Location = New System.Drawing.Point(0, 182)
+        Me.lsDate1.Name = "lsDate1"
+        Me.lsDate1.Padding = New System.Windows.Forms.Padding(2, 2, 0, 1)
+        Me.lsDate1.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate1.TabIndex = 5
+        Me.lsDate1.Tag = Nothing
+        Me.lsDate1.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Middle
+        Me.lsDate1.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'cRangeD
+        '
+        Me.cRangeD.AutoSize = True
+        Me.cRangeD.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cRangeD.Location = New System.Drawing.Point(0, 163)
+        Me.cRangeD.Name = "cRangeD"
+        Me.cRangeD.Size = New System.Drawing.Size(98, 17)
+        Me.cRangeD.TabIndex = 4
+        Me.cRangeD.Text = "Date Range :"
+        Me.cRangeD.UseVisualStyleBackColor = True
+        '
+        'ShapeContainer2
+        '
+        Me.ShapeContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer2.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer2.Name = "ShapeContainer2"
+        Me.ShapeContainer2.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.RectangleShape1})
+        Me.ShapeContainer2.Size = New System.Drawing.Size(225, 303)
+        Me.ShapeContainer2.TabIndex = 108
+        Me.ShapeContainer2.TabStop = False
+        '
+        'RectangleShape1
+        '
+        Me.RectangleShape1.BackColor = System.Drawing.Color.FromArgb(CType(CType(242, Byte), Integer), CType(CType(247, Byte), Integer), CType(CType(252, Byte), Integer))
+        Me.RectangleShape1.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.RectangleShape1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.RectangleShape1.Enabled = False
+        Me.RectangleShape1.Location = New System.Drawing.Point(0, 13)
+        Me.RectangleShape1.Name = "RectangleShape1"
+        Me.RectangleShape1.Size = New System.Drawing.Size(224, 145)
+        '
+        'TV
+        '
+        Me.TV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.TV.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV.CheckBoxes = True
+        Me.TV.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.TV.HideSelection = False
+        Me.TV.HotTracking = True
+        Me.TV.ImageIndex = 0
+        Me.TV.ImageList = Me.IL
+        Me.TV.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.TV.Location = New System.Drawing.Point(16, 39)
+        Me.TV.Name = "TV"
+        Me.TV.SelectedImageIndex = 0
+        Me.TV.Size = New System.Drawing.Size(223, 163)
+        Me.TV.TabIndex = 2
+        '
+        'bSave
+        '
+        Me.bSave.Enabled = False
+        Me.bSave.Location = New System.Drawing.Point(252, 525)
+        Me.bSave.Name = "bSave"
+        Me.bSave.Size = New System.Drawing.Size(100, 25)
+        Me.bSave.TabIndex = 16
+        Me.bSave.Text = "Save"
+        Me.bSave.UseVisualStyleBackColor = True
+        Me.bSave.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'bClose
+        '
+        Me.bClose.Location = New System.Drawing.Point(907, 525)
+        Me.bClose.Name = "bClose"
+        Me.bClose.Size = New System.Drawing.Size(100, 25)
+        Me.bClose.TabIndex = 17
+        Me.bClose.Text = "Close"
+        Me.bClose.UseVisualStyleBackColor = True
+        Me.bClose.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'bView
+        '
+        Me.bView.Location = New System.Drawing.Point(15, 525)
+        Me.bView.Name = "bView"
+        Me.bView.Size = New System.Drawing.Size(225, 25)
+        Me.bView.TabIndex = 14
+        Me.bView.Text = "View Report"
+        Me.bView.UseVisualStyleBackColor = True
+        Me.bView.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'dSave
+        '
+        Me.dSave.Filter = "Adobe Acrobat Files (*.pdf)|*.PDF"
+        Me.dSave.OverwritePrompt = False
+        Me.dSave.Title = "Save Report"
+        '
+        'PDF
+        '
+        Me.PDF.DocumentInfo.Producer = ""
+        Me.PDF.PaperKind = System.Drawing.Printing.PaperKind.A4
+        '
+        'Graph
+        '
+        Me.Graph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.Graph.Font = New System.Drawing.Font("Tahoma", 8.25!)
+        Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Graph.Location = New System.Drawing.Point(252, 10)
+        Me.Graph.Name = "Graph"
+        Me.Graph.PropBag = resources.GetString("Graph.PropBag")
+        Me.Graph.Size = New System.Drawing.Size(755, 506)
+        Me.Graph.TabIndex = 99
+        Me.Graph.Visible = False
+        '
+        'fReportR
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(222, Byte), Integer), CType(CType(235, Byte), Integer), CType(CType(250, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(1020, 555)
+        Me.Controls.Add(Me.Graph)
+        Me.Controls.Add(Me.bSave)
+        Me.Controls.Add(Me.bClose)
+        Me.Controls.Add(Me.bView)
+        Me.Controls.Add(Me.pFilter)
+        Me.Controls.Add(Me.lsGroup)
+        Me.Controls.Add(Me.cGroup)
+        Me.Controls.Add(Me.pReport)
+        Me.Controls.Add(Me.TV)
+        Me.Controls.Add(Me.ShapeContainer1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "fReportR"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.pReport.ResumeLayout(False)
+        CType(Me.lsGroup, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pFilter.ResumeLayout(False)
+        Me.pFilter.PerformLayout()
+        Me.pFilter2.ResumeLayout(False)
+        Me.pFilter2.PerformLayout()
+        CType(Me.lsStratification, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsLine, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents sReport As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents sTV As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents pReport As System.Windows.Forms.Panel
+    Friend WithEvents wReport As System.Windows.Forms.WebBrowser
+    Friend WithEvents lsGroup As C1.Win.C1List.C1Combo
+    Friend WithEvents cGroup As System.Windows.Forms.CheckBox
+    Friend WithEvents pFilter As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lsDate2 As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents lsDate1 As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents cRangeD As System.Windows.Forms.CheckBox
+    Friend WithEvents TV As System.Windows.Forms.TreeView
+    Friend WithEvents bSave As C1.Win.C1Input.C1Button
+    Friend WithEvents bClose As C1.Win.C1Input.C1Button
+    Friend WithEvents bView As C1.Win.C1Input.C1Button
+    Friend WithEvents dSave As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents PDF As C1.C1Pdf.C1PdfDocument
+    Friend WithEvents lsTimeU As C1.Win.C1List.C1Combo
+    Friend WithEvents ShapeContainer2 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents RectangleShape1 As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents tvP As System.Windows.Forms.TreeView
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents IL As System.Windows.Forms.ImageList
+    Friend WithEvents pFilter2 As System.Windows.Forms.Panel
+    Friend WithEvents cStratification As System.Windows.Forms.CheckBox
+    Friend WithEvents lsStratification As C1.Win.C1List.C1Combo
+    Friend WithEvents cViewP As System.Windows.Forms.CheckBox
+    Friend WithEvents lsLine As C1.Win.C1List.C1Combo
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cViewL As System.Windows.Forms.CheckBox
+    Friend WithEvents Graph As C1.Win.C1Chart.C1Chart
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+End Class
