@@ -1,36 +1,46 @@
 ' Stand-in for the data grid library's grid (C1.Win.C1TrueDBGrid.C1TrueDBGrid), running on the
-' Windows Forms DataGridView: binding to a DataTable, the current row / column, cell values by row,
-' multi-row selection, drop-down and value-list columns, and the edit events the program's forms
-' handle (BeforeColEdit, BeforeColUpdate, AfterColUpdate, BeforeUpdate, AfterUpdate, BeforeInsert,
-' Before/AfterDelete, BeforeRowColChange, RowColChange, HeadClick, ColResize, FetchCellStyle,
-' FetchRowStyle), with Cancel honoured. Written from the callers in src/.
+' Windows Forms DataGridView in virtual mode: the grid reads and writes the bound DataTable / DataView
+' itself, so the edit events the program's forms handle come at the same moments under Mono and .NET:
+' BeforeInsert and BeforeColEdit when a cell edit starts, BeforeColUpdate when it ends (Cancel keeps
+' the old value; Text set in the handler is what is stored), AfterColUpdate after the value is stored,
+' BeforeUpdate / AfterUpdate when the row is left or the grid loses focus (Cancel keeps the user on
+' the row), BeforeRowColChange (cancellable) / RowColChange around each move of the current cell,
+' HeadClick, ColResize, Before/AfterDelete, and FetchCellStyle / FetchRowStyle when cells are painted.
+' Also the current row / column, cells by row, multi-row selection, drop-down and value-list columns.
+' Written from the callers in src/.
 Namespace C1.Win.C1TrueDBGrid
 
     Public Class C1TrueDBGrid
         Inherits GridBase
 
         Friend WithEvents Dgv As GridView
+        Private WithEvents _view As DataView
         Private ReadOnly _captionLabel As New Label
         Private _suppress As Integer          ' internal changes: raise no events
         Private _selSuppress As Integer       ' internal moves: keep the selection lists
         Private _lastRow As Integer = -1
         Private _lastCol As Integer = -1
         Private _rowColPending As Boolean
-        Private _pendingCol As Integer = -1   ' the cell whose edit is being validated
+        Private _syncPending As Boolean
+        Private _pendingCol As Integer = -1   ' the cell whose edit is being stored
+        Private _pendingRow As Integer = -1
         Private _pendingText As String
         Private _pendingOld As Object
         Private _pendingCancel As Boolean
         Private _rowDirty As Boolean
-        Private _rowCommitted As Boolean
-        Private _insertRaised As Boolean
+        Private _newRow As DataRowView        ' a row added through the bottom line, not yet in the table
         Private _rowNoView As Integer
         Private _colNoView As Integer
         Private ReadOnly _hooked As New List(Of Control)
+        Private _allowAddNew As Boolean
+        Private _allowDelete As Boolean
         Private _allowUpdate As Boolean = True
         Private _allowSort As Boolean = True
         Private _multi As MultiSelectEnum = MultiSelectEnum.Extended
         Private _recordSelectors As Boolean = True
         Private _caption As String = ""
+        Private _sortField As String = ""
+        Private _sortDesc As Boolean
 
         Public ReadOnly Property SelectedRows As SelectedRowCollection
         Public ReadOnly Property SelectedCols As SelectedColumnCollection
@@ -56,6 +66,7 @@ Namespace C1.Win.C1TrueDBGrid
             Dgv = New GridView(Me)
             With Dgv
                 .Dock = DockStyle.Fill
+                .VirtualMode = True
                 .AutoGenerateColumns = False
                 .AllowUserToAddRows = False
                 .AllowUserToDeleteRows = False
@@ -79,19 +90,21 @@ Namespace C1.Win.C1TrueDBGrid
         ' ---- settings ----
         Public Property AllowAddNew As Boolean
             Get
-                Return Dgv.AllowUserToAddRows
+                Return _allowAddNew
             End Get
             Set(value As Boolean)
-                Dgv.AllowUserToAddRows = value
+                _allowAddNew = value
+                SyncRows()
             End Set
         End Property
 
+        ' With AllowDelete on, the Delete key deletes the rows selected with the record selectors.
         Public Property AllowDelete As Boolean
             Get
-                Return Dgv.AllowUserToDeleteRows
+                Return _allowDelete
             End Get
             Set(value As Boolean)
-                Dgv.AllowUserToDeleteRows = value
+                _allowDelete = value
             End Set
         End Property
 
@@ -105,13 +118,13 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
+        ' With AllowSort on, a heading click sorts the rows by that column (then back the other way).
         Public Property AllowSort As Boolean
             Get
                 Return _allowSort
             End Get
             Set(value As Boolean)
                 _allowSort = value
-                ApplyAllDisplay()
             End Set
         End Property
 
@@ -179,13 +192,13 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         ' ---- current cell ----
+        ' The current row's index; on the empty line at the bottom (for a new row) it is the row count.
         Public Overrides Property Row As Integer
             Get
                 Dim r = Dgv.CurrentCellAddress.Y
-                If r >= 0 Then Return r
-                If Dgv.Rows.Count > 0 Then Return 0
-                If RowCountInView = 0 Then Return If(AllowAddNew AndAlso View IsNot Nothing, 0, -1)
-                Return Math.Min(_rowNoView, RowCountInView - 1)
+                If r >= 0 AndAlso r < Dgv.RowCount Then Return r
+                If RowCountInView = 0 Then Return If(_allowAddNew AndAlso View IsNot Nothing, 0, -1)
+                Return Math.Max(0, Math.Min(_rowNoView, RowCountInView - 1))
             End Get
             Set(value As Integer)
                 MoveTo(value, Col)
@@ -218,15 +231,20 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
         End Property
 
-        ' Moves the current cell. Inside an event of this grid the move waits until the event is over.
+        Friend Programmatic As Integer
+
+        ' Moves the current cell (storing the row being left). Inside an event of this grid the move
+        ' waits until the event is over.
         Private Sub MoveTo(r As Integer, c As Integer)
             _rowNoView = r : _colNoView = c
-            If Dgv.Rows.Count = 0 OrElse r < 0 OrElse r >= Dgv.Rows.Count Then Return
+            SyncRowsNow()
+            If r < 0 OrElse r >= Dgv.RowCount Then Return
             If c < 0 OrElse c >= Dgv.Columns.Count OrElse Not Dgv.Columns(c).Visible Then
-                c = -1
-                For i = 0 To Dgv.Columns.Count - 1
-                    If Dgv.Columns(i).Visible Then c = i : Exit For
-                Next
+                If Dgv.CurrentCellAddress.X >= 0 AndAlso Dgv.Columns(Dgv.CurrentCellAddress.X).Visible Then
+                    c = Dgv.CurrentCellAddress.X
+                Else
+                    c = FirstVisibleColumn()
+                End If
                 If c < 0 Then Return
             End If
             If Dgv.CurrentCellAddress.Y = r AndAlso Dgv.CurrentCellAddress.X = c Then Return
@@ -234,15 +252,22 @@ Namespace C1.Win.C1TrueDBGrid
                 BeginInvoke(New Action(Sub() MoveTo(r, c)))
                 Return
             End If
-            _selSuppress += 1
+            _selSuppress += 1 : Programmatic += 1
             Try
                 Dgv.CurrentCell = Dgv(c, r)
             Catch ex As InvalidOperationException
             Finally
-                _selSuppress -= 1
+                _selSuppress -= 1 : Programmatic -= 1
             End Try
             ShowSelection()
         End Sub
+
+        Private Function FirstVisibleColumn() As Integer
+            For i = 0 To Dgv.Columns.Count - 1
+                If Dgv.Columns(i).Visible Then Return i
+            Next
+            Return -1
+        End Function
 
         Public Property EditActive As Boolean
             Get
@@ -291,16 +316,13 @@ Namespace C1.Win.C1TrueDBGrid
 
         Friend Overrides Sub SetValue(row As Integer, col As C1DataColumn, value As Object)
             MyBase.SetValue(row, col, value)
-            If row >= 0 AndAlso row < Dgv.Rows.Count Then Dgv.InvalidateRow(row)
+            If row >= 0 AndAlso row < Dgv.RowCount Then Dgv.InvalidateRow(row)
         End Sub
 
-        ' While a cell's edit is being validated (BeforeColUpdate), its column's Text / Value are the
+        ' While a cell's edit is being stored (BeforeColUpdate), its column's Text / Value are the
         ' edited ones, and setting them changes what will be stored.
         Friend Overrides Function CurrentText(col As C1DataColumn) As String
             If IsPending(col) Then Return _pendingText
-            If Dgv.IsCurrentCellInEditMode AndAlso Columns.IndexOf(col) = Dgv.CurrentCellAddress.X AndAlso Dgv.EditingControl IsNot Nothing Then
-                Return Dgv.EditingControl.Text
-            End If
             Return MyBase.CurrentText(col)
         End Function
 
@@ -331,12 +353,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Function ParsePending(col As C1DataColumn) As Object
             Dim dc = FieldOf(col)
-            Dim v As Object = col.ParseText(_pendingText)
-            If TypeOf Dgv.Columns(_pendingCol) Is DataGridViewComboBoxColumn AndAlso col.DropDown IsNot Nothing Then
-                Dim found = col.DropDown.ValueFor(_pendingText)
-                If found IsNot Nothing Then v = found
-            End If
-            Return ToStore(v, If(dc Is Nothing, GetType(String), dc.DataType))
+            Return ToStore(col.ParseText(_pendingText), If(dc Is Nothing, GetType(String), dc.DataType))
         End Function
 
         ' ---- rows ----
@@ -351,19 +368,17 @@ Namespace C1.Win.C1TrueDBGrid
             _suppress += 1 : _selSuppress += 1
             Try
                 If row = Dgv.CurrentCellAddress.Y Then
-                    If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit()
-                    _rowDirty = False : _insertRaised = False
-                    If drv.IsNew Then
-                        Manager()?.CancelCurrentEdit()
-                        Return
-                    End If
+                    If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
+                    _rowDirty = False
                 End If
-                If drv.IsEdit Then drv.CancelEdit()
-                drv.Delete()
+                If drv Is _newRow Then _newRow = Nothing
+                If drv.IsEdit OrElse drv.IsNew Then drv.CancelEdit()
+                If Not drv.IsNew AndAlso drv.Row.RowState <> DataRowState.Detached Then drv.Delete()
             Finally
                 _suppress -= 1 : _selSuppress -= 1
-                _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
             End Try
+            SyncRowsNow()
+            _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
         End Sub
 
         ' Ends the cell edit and stores the current row in the table.
@@ -372,25 +387,35 @@ Namespace C1.Win.C1TrueDBGrid
             CommitRow()
         End Sub
 
-        Private Function CommitRow() As Boolean
+        ' Stores the row being edited: BeforeUpdate may cancel; a new row goes into the table.
+        Friend Function CommitRow() As Boolean
             If Not _rowDirty Then Return True
             Dim ce As New CancelEventArgs
-            RaiseEvent BeforeUpdate(Me, ce)
-            If ce.Cancel Then Return False
-            _rowDirty = False : _insertRaised = False
-            _suppress += 1
+            Dgv.InEvent += 1
             Try
-                Manager()?.EndCurrentEdit()
+                RaiseEvent BeforeUpdate(Me, ce)
             Finally
-                _suppress -= 1
+                Dgv.InEvent -= 1
             End Try
-            RaiseEvent AfterUpdate(Me, EventArgs.Empty)
+            If ce.Cancel Then Return False
+            _rowDirty = False
+            If _newRow IsNot Nothing Then
+                Dim nr = _newRow
+                _newRow = Nothing
+                Try
+                    nr.EndEdit()
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                    nr.CancelEdit()
+                End Try
+                SyncRows()
+            End If
+            If IsHandleCreated Then
+                BeginInvoke(New Action(Sub() RaiseEvent AfterUpdate(Me, EventArgs.Empty)))
+            Else
+                RaiseEvent AfterUpdate(Me, EventArgs.Empty)
+            End If
             Return True
-        End Function
-
-        Private Function Manager() As CurrencyManager
-            If View Is Nothing OrElse Dgv.BindingContext Is Nothing Then Return Nothing
-            Return TryCast(Dgv.BindingContext(View), CurrencyManager)
         End Function
 
         Public Overrides Sub Refresh()
@@ -402,17 +427,67 @@ Namespace C1.Win.C1TrueDBGrid
         Friend Overrides Sub Bind()
             _suppress += 1 : _selSuppress += 1
             Try
-                If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit()
-                Dgv.DataSource = Nothing
-                _rowDirty = False : _insertRaised = False : _pendingCol = -1
+                If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
+                _rowDirty = False : _pendingCol = -1 : _newRow = Nothing
+                _sortField = ""
+                _view = View
                 SelectedRows.List.Clear() : SelectedCols.List.Clear()
+                Dgv.RowCount = 0
                 RebuildColumns()
-                If View IsNot Nothing Then Dgv.DataSource = View
+                SyncRowsNow()
+                If Dgv.RowCount > 0 AndAlso Dgv.Columns.Count > 0 Then
+                    Dim c = FirstVisibleColumn()
+                    If c >= 0 Then Dgv.CurrentCell = Dgv(c, 0)
+                End If
             Finally
                 _suppress -= 1 : _selSuppress -= 1
             End Try
             _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
             _rowNoView = 0
+            Dgv.Invalidate()
+        End Sub
+
+        ' The table changed (rows added, removed, refilled): the grid's line count follows.
+        Private Sub View_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles _view.ListChanged
+            If e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorChanged OrElse
+               e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorAdded OrElse
+               e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorDeleted Then Return
+            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset AndAlso _newRow IsNot Nothing AndAlso
+               (_newRow.Row.Table Is Nothing OrElse _newRow.Row.RowState = DataRowState.Detached AndAlso Not _newRow.IsNew) Then _newRow = Nothing
+            SyncRows()
+        End Sub
+
+        Private Sub SyncRows()
+            If Dgv.IsCurrentCellInEditMode OrElse Dgv.InEvent > 0 Then
+                If IsHandleCreated AndAlso Not _syncPending Then
+                    _syncPending = True
+                    BeginInvoke(New Action(AddressOf SyncRowsLater))
+                End If
+                Return
+            End If
+            SyncRowsNow()
+        End Sub
+
+        Private Sub SyncRowsLater()
+            _syncPending = False
+            SyncRows()
+        End Sub
+
+        Private Sub SyncRowsNow()
+            Dim n = RowCountInView + If(_allowAddNew AndAlso View IsNot Nothing, 1, 0)
+            If Dgv.Columns.Count = 0 Then n = 0
+            If Dgv.RowCount <> n Then
+                _suppress += 1 : _selSuppress += 1
+                Try
+                    If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
+                    Dgv.RowCount = n
+                Catch ex As Exception
+                Finally
+                    _suppress -= 1 : _selSuppress -= 1
+                End Try
+                _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
+            End If
+            Dgv.Invalidate()
         End Sub
 
         Friend Overrides Sub ColumnsChanged()
@@ -441,40 +516,41 @@ Namespace C1.Win.C1TrueDBGrid
 
         Friend Sub DropDownChanged(dd As C1TrueDBDropdown)
             For i = 0 To Math.Min(Columns.Count, Dgv.Columns.Count) - 1
-                If Columns(i).DropDown Is dd Then
-                    Dim cb = TryCast(Dgv.Columns(i), DataGridViewComboBoxColumn)
-                    If cb IsNot Nothing Then FillCombo(cb, Columns(i)) Else RebuildColumns() : Return
+                If Columns(i).DropDown Is dd AndAlso TypeOf Dgv.Columns(i) Is DataGridViewComboBoxColumn Then
+                    FillCombo(DirectCast(Dgv.Columns(i), DataGridViewComboBoxColumn), Columns(i))
                 End If
             Next
+            Dgv.Invalidate()
         End Sub
 
         Private Sub RebuildColumns()
             Dim r = Dgv.CurrentCellAddress.Y, c = Dgv.CurrentCellAddress.X
             _suppress += 1 : _selSuppress += 1
             Try
-                If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit()
+                If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
                 Dgv.Columns.Clear()
                 For Each dcol In Columns
                     Dim dc = FieldOf(dcol)
                     Dim g As DataGridViewColumn
                     If dcol.DropDown IsNot Nothing Then
                         If Not dcol.DropDown.Users.Contains(Me) Then dcol.DropDown.Users.Add(Me)
-                        Dim cb As New DataGridViewComboBoxColumn With {
+                        g = New DataGridViewComboBoxColumn With {
                             .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing,
                             .FlatStyle = FlatStyle.Flat}
-                        g = cb
                     ElseIf dc IsNot Nothing AndAlso dc.DataType Is GetType(Boolean) Then
                         g = New DataGridViewCheckBoxColumn
                     Else
                         g = New DataGridViewTextBoxColumn
                     End If
-                    g.DataPropertyName = If(dc Is Nothing, "", dc.ColumnName)
+                    g.ValueType = If(TypeOf g Is DataGridViewCheckBoxColumn, GetType(Boolean), GetType(String))
                     g.HeaderText = dcol.Caption
+                    g.SortMode = DataGridViewColumnSortMode.NotSortable
                     Dgv.Columns.Add(g)
                     If TypeOf g Is DataGridViewComboBoxColumn Then FillCombo(DirectCast(g, DataGridViewComboBoxColumn), dcol)
                     ApplyDisplay(dcol, g)
                 Next
-                If r >= 0 AndAlso r < Dgv.Rows.Count AndAlso c >= 0 AndAlso c < Dgv.Columns.Count AndAlso Dgv.Columns(c).Visible Then
+                SyncRowsNow()
+                If r >= 0 AndAlso r < Dgv.RowCount AndAlso c >= 0 AndAlso c < Dgv.Columns.Count AndAlso Dgv.Columns(c).Visible Then
                     Try
                         Dgv.CurrentCell = Dgv(c, r)
                     Catch ex As Exception
@@ -486,23 +562,13 @@ Namespace C1.Win.C1TrueDBGrid
             _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
         End Sub
 
-        ' The drop-down's rows as (value, text) items, the values in the type of this column's field.
+        ' A drop-down column offers the texts of the drop-down's rows; the text picked is stored as
+        ' the matching value.
         Private Sub FillCombo(cb As DataGridViewComboBoxColumn, col As C1DataColumn)
-            Dim dc = FieldOf(col)
-            Dim t = If(dc Is Nothing, Nothing, dc.DataType)
-            Dim items As New List(Of ComboItem)
+            cb.Items.Clear()
             For Each kv In col.DropDown.Items()
-                Dim v As Object = kv.Key
-                Try
-                    v = ToStore(kv.Key, t)
-                Catch ex As Exception
-                End Try
-                If Not IsDBNull(v) Then items.Add(New ComboItem(v, kv.Value))
+                If Not cb.Items.Contains(kv.Value) Then cb.Items.Add(kv.Value)
             Next
-            cb.DataSource = Nothing
-            cb.ValueMember = "Value"
-            cb.DisplayMember = "Text"
-            cb.DataSource = items
         End Sub
 
         Private Sub ApplyDisplay(col As C1DataColumn, g As DataGridViewColumn)
@@ -513,7 +579,6 @@ Namespace C1.Win.C1TrueDBGrid
                 g.Visible = d.Visible
                 g.ReadOnly = d.Locked OrElse Not _allowUpdate
                 g.Resizable = If(d.AllowSizing, DataGridViewTriState.True, DataGridViewTriState.False)
-                g.SortMode = If(_allowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
                 If Not d.ColumnDivider.Color.IsEmpty Then Dgv.GridColor = d.ColumnDivider.Color
             Finally
                 _suppress -= 1
@@ -542,24 +607,81 @@ Namespace C1.Win.C1TrueDBGrid
         Friend Sub SyncLook()
             If Not RowDivider.Color.IsEmpty AndAlso Dgv.GridColor <> RowDivider.Color Then Dgv.GridColor = RowDivider.Color
             For i = 0 To Math.Min(Columns.Count, Dgv.Columns.Count) - 1
-                Dim a = Align(Columns(i).Display.HeadingStyle.HorizontalAlignment, Nothing)
-                If Columns(i).Display.HeadingStyle.HorizontalAlignment = AlignHorzEnum.General Then a = DataGridViewContentAlignment.MiddleCenter
+                Dim h = Columns(i).Display.HeadingStyle.HorizontalAlignment
+                Dim a = If(h = AlignHorzEnum.General, DataGridViewContentAlignment.MiddleCenter, Align(h, Nothing))
                 If Dgv.Columns(i).HeaderCell.Style.Alignment <> a Then Dgv.Columns(i).HeaderCell.Style.Alignment = a
                 If Dgv.Columns(i).HeaderText <> Columns(i).Caption Then Dgv.Columns(i).HeaderText = Columns(i).Caption
             Next
+        End Sub
+
+        ' ---- cell values for the DataGridView ----
+        Private Sub Dgv_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs) Handles Dgv.CellValueNeeded
+            If e.ColumnIndex < 0 OrElse e.ColumnIndex >= Columns.Count Then Return
+            Dim col = Columns(e.ColumnIndex)
+            Dim v = GetValue(e.RowIndex, col)
+            If TypeOf Dgv.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                e.Value = Not IsDBNull(v) AndAlso CBool(v)
+            Else
+                e.Value = col.FormatValue(v)
+            End If
+        End Sub
+
+        ' The DataGridView hands back the edited text; what is stored is what BeforeColUpdate left.
+        Private Sub Dgv_CellValuePushed(sender As Object, e As DataGridViewCellValueEventArgs) Handles Dgv.CellValuePushed
+            If e.ColumnIndex <> _pendingCol OrElse e.RowIndex <> _pendingRow OrElse _pendingCancel Then Return
+            StorePending()
+        End Sub
+
+        Private _stored As Boolean
+
+        Private Sub StorePending()
+            If _stored Then Return
+            Dim col = Columns(_pendingCol)
+            Dim v As Object
+            Try
+                v = ParsePending(col)
+            Catch ex As Exception
+                Beep()
+                _pendingCancel = True
+                Return
+            End Try
+            Dim drv = RowView(_pendingRow)
+            If drv Is Nothing AndAlso _pendingRow = RowCountInView AndAlso _allowAddNew AndAlso View IsNot Nothing Then
+                _suppress += 1
+                Try
+                    drv = View.AddNew()
+                Finally
+                    _suppress -= 1
+                End Try
+                _newRow = drv
+                ApplyDefaults(drv)
+            End If
+            Dim dc = FieldOf(col)
+            If drv Is Nothing OrElse dc Is Nothing Then Return
+            _suppress += 1
+            Try
+                drv(dc.ColumnName) = v
+                _stored = True
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                _pendingCancel = True
+            Finally
+                _suppress -= 1
+            End Try
         End Sub
 
         ' ---- selection ----
         Private Sub Dgv_SelectionChanged(sender As Object, e As EventArgs) Handles Dgv.SelectionChanged
             If _selSuppress > 0 Then Return
             Dim rows As New SortedSet(Of Integer), cols As New SortedSet(Of Integer)
+            Dim last = RowCountInView
             If Dgv.SelectedRows.Count > 0 Then
                 For Each r As DataGridViewRow In Dgv.SelectedRows
-                    If Not r.IsNewRow Then rows.Add(r.Index)
+                    If r.Index < last Then rows.Add(r.Index)
                 Next
             ElseIf Dgv.SelectedCells.Count > 1 Then
                 For Each c As DataGridViewCell In Dgv.SelectedCells
-                    If c.RowIndex >= 0 AndAlso Not Dgv.Rows(c.RowIndex).IsNewRow Then rows.Add(c.RowIndex)
+                    If c.RowIndex >= 0 AndAlso c.RowIndex < last Then rows.Add(c.RowIndex)
                     If c.ColumnIndex >= 0 Then cols.Add(c.ColumnIndex)
                 Next
             End If
@@ -578,7 +700,7 @@ Namespace C1.Win.C1TrueDBGrid
             Try
                 Dgv.ClearSelection()
                 For Each r In SelectedRows.List
-                    If r < 0 OrElse r >= Dgv.Rows.Count Then Continue For
+                    If r < 0 OrElse r >= Dgv.RowCount Then Continue For
                     If SelectedCols.List.Count = 0 Then
                         Dgv.Rows(r).Selected = True
                     Else
@@ -589,17 +711,34 @@ Namespace C1.Win.C1TrueDBGrid
                     End If
                 Next
                 If SelectedRows.List.Count = 0 AndAlso Dgv.CurrentCell IsNot Nothing Then Dgv.CurrentCell.Selected = True
+            Catch ex As Exception
             Finally
                 _selSuppress -= 1
             End Try
         End Sub
 
-        ' ---- events from the DataGridView ----
-        Friend Function RaiseBeforeRowColChange() As Boolean
-            If _suppress > 0 OrElse Dgv.CurrentCellAddress.Y < 0 Then Return False
-            Dim ce As New CancelEventArgs
-            RaiseEvent BeforeRowColChange(Me, ce)
-            Return ce.Cancel
+        ' ---- moving the current cell ----
+        ' Called before the DataGridView moves its current cell: the user's moves ask BeforeRowColChange,
+        ' and leaving a row ends its cell edit and stores it (BeforeUpdate can keep the user there).
+        Friend Function BeforeMove(newCol As Integer, newRow As Integer) As Boolean
+            If _suppress > 0 Then Return True
+            Dim r = Dgv.CurrentCellAddress.Y, c = Dgv.CurrentCellAddress.X
+            If r < 0 OrElse (newRow = r AndAlso newCol = c) Then Return True
+            If Programmatic = 0 AndAlso Dgv.InEvent = 0 AndAlso newRow >= 0 Then
+                Dim ce As New CancelEventArgs
+                Dgv.InEvent += 1
+                Try
+                    RaiseEvent BeforeRowColChange(Me, ce)
+                Finally
+                    Dgv.InEvent -= 1
+                End Try
+                If ce.Cancel Then Return False
+            End If
+            If newRow <> r Then
+                If Dgv.IsCurrentCellInEditMode AndAlso Not Dgv.EndEdit() Then Return False
+                If Not CommitRow() Then Return False
+            End If
+            Return True
         End Function
 
         Private Sub Dgv_CurrentCellChanged(sender As Object, e As EventArgs) Handles Dgv.CurrentCellChanged
@@ -621,24 +760,20 @@ Namespace C1.Win.C1TrueDBGrid
             Dim r = Dgv.CurrentCellAddress.Y, c = Dgv.CurrentCellAddress.X
             If r < 0 OrElse (r = _lastRow AndAlso c = _lastCol) Then Return
             Dim e As New RowColChangeEventArgs(_lastRow, _lastCol)
-            If r <> _lastRow Then _insertRaised = False
             _lastRow = r : _lastCol = c
             RaiseEvent RowColChange(Me, e)
         End Sub
 
+        ' ---- editing ----
         Private Sub Dgv_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles Dgv.CellBeginEdit
             If _suppress > 0 OrElse e.ColumnIndex >= Columns.Count Then Return
             Dgv.InEvent += 1
             Try
-                Dim drv = RowView(e.RowIndex)
-                Dim isNew = Dgv.Rows(e.RowIndex).IsNewRow OrElse (drv IsNot Nothing AndAlso drv.IsNew)
-                If isNew AndAlso Not _insertRaised Then
+                If e.RowIndex >= RowCountInView Then
                     Dim ce As New CancelEventArgs
                     RaiseEvent BeforeInsert(Me, ce)
                     If ce.Cancel Then e.Cancel = True : Return
-                    _insertRaised = True
                 End If
-                ApplyDefaults(e.RowIndex)
                 Dim be As New BeforeColEditEventArgs(Columns(e.ColumnIndex).Display, e.ColumnIndex)
                 RaiseEvent BeforeColEdit(Me, be)
                 If be.Cancel Then e.Cancel = True
@@ -648,9 +783,7 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         ' A new row takes the columns' default values.
-        Private Sub ApplyDefaults(row As Integer)
-            Dim drv = RowView(row)
-            If drv Is Nothing OrElse Not drv.IsNew Then Return
+        Private Sub ApplyDefaults(drv As DataRowView)
             For Each dcol In Columns
                 If dcol.DefaultValue Is Nothing Then Continue For
                 Dim dc = FieldOf(dcol)
@@ -663,56 +796,45 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub Dgv_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles Dgv.CellValidating
-            If _suppress > 0 OrElse e.ColumnIndex >= Columns.Count Then Return
-            If Not Dgv.IsCurrentCellInEditMode OrElse Not Dgv.IsCurrentCellDirty Then Return
+            If _suppress > 0 OrElse e.ColumnIndex >= Columns.Count OrElse Not Dgv.IsCurrentCellInEditMode Then Return
+            If _pendingCol = e.ColumnIndex AndAlso _pendingRow = e.RowIndex Then Return
             Dim col = Columns(e.ColumnIndex)
-            _pendingOld = Dgv(e.ColumnIndex, e.RowIndex).Value
-            _pendingText = If(e.FormattedValue Is Nothing, "", CStr(e.FormattedValue))
+            Dim text As String
+            If TypeOf Dgv.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
+                Dim ev = Dgv.CurrentCell.EditedFormattedValue
+                text = CStr(Not (ev Is Nothing OrElse IsDBNull(ev)) AndAlso CBool(ev))
+            ElseIf Dgv.EditingControl IsNot Nothing Then
+                text = Dgv.EditingControl.Text
+            ElseIf e.FormattedValue Is Nothing OrElse IsDBNull(e.FormattedValue) Then
+                text = ""
+            Else
+                text = CStr(e.FormattedValue)
+            End If
+            Dim old = GetValue(e.RowIndex, col)
+            Dim oldText = If(TypeOf Dgv.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn, CStr(Not IsDBNull(old) AndAlso CBool(old)), col.FormatValue(old))
+            If text = oldText Then Return
+            _pendingOld = old
+            _pendingText = text
             _pendingCancel = False
-            _pendingCol = e.ColumnIndex
+            _stored = False
+            _pendingCol = e.ColumnIndex : _pendingRow = e.RowIndex
             Dgv.InEvent += 1
             Try
-                ApplyDefaults(e.RowIndex)
-                Dim ev As New BeforeColUpdateEventArgs(col.Display, e.ColumnIndex, _pendingOld)
+                Dim ev As New BeforeColUpdateEventArgs(col.Display, e.ColumnIndex, old)
                 RaiseEvent BeforeColUpdate(Me, ev)
                 _pendingCancel = ev.Cancel
-                If Not _pendingCancel Then
-                    Try
-                        ParsePending(col)
-                    Catch ex As Exception
-                        Beep()
-                        _pendingCancel = True
-                    End Try
-                End If
             Finally
                 Dgv.InEvent -= 1
             End Try
-        End Sub
-
-        ' The value stored is the one BeforeColUpdate left (or the old one when it cancelled).
-        Private Sub Dgv_CellParsing(sender As Object, e As DataGridViewCellParsingEventArgs) Handles Dgv.CellParsing
-            If e.ColumnIndex <> _pendingCol Then Return
-            If _pendingCancel Then
-                e.Value = If(_pendingOld, DBNull.Value)
-            Else
-                Try
-                    e.Value = ParsePending(Columns(e.ColumnIndex))
-                Catch ex As Exception
-                    e.Value = If(_pendingOld, DBNull.Value)
-                    _pendingCancel = True
-                End Try
-            End If
-            e.ParsingApplied = True
+            If Not _pendingCancel Then StorePending()
         End Sub
 
         Private Sub Dgv_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles Dgv.CellEndEdit
             If e.ColumnIndex <> _pendingCol Then Return
-            Dim cancelled = _pendingCancel
-            _pendingCol = -1
-            If cancelled Then
-                Dgv.InvalidateCell(e.ColumnIndex, e.RowIndex)
-                Return
-            End If
+            Dim cancelled = _pendingCancel OrElse Not _stored
+            _pendingCol = -1 : _pendingRow = -1 : _stored = False
+            If e.RowIndex < Dgv.RowCount Then Dgv.InvalidateRow(e.RowIndex)
+            If cancelled Then Return
             _rowDirty = True
             Dim col = Columns(e.ColumnIndex)
             If col.DropDown IsNot Nothing Then col.DropDown.Row = col.DropDown.IndexOfValue(GetValue(e.RowIndex, col))
@@ -722,30 +844,8 @@ Namespace C1.Win.C1TrueDBGrid
             Finally
                 Dgv.InEvent -= 1
             End Try
-            If e.RowIndex < Dgv.Rows.Count Then Dgv.InvalidateRow(e.RowIndex)
-        End Sub
-
-        Private Sub Dgv_RowValidating(sender As Object, e As DataGridViewCellCancelEventArgs) Handles Dgv.RowValidating
-            If _suppress > 0 OrElse Not _rowDirty Then Return
-            Dgv.InEvent += 1
-            Try
-                ApplyDefaults(e.RowIndex)
-                Dim ce As New CancelEventArgs
-                RaiseEvent BeforeUpdate(Me, ce)
-                If ce.Cancel Then e.Cancel = True Else _rowCommitted = True
-            Finally
-                Dgv.InEvent -= 1
-            End Try
-        End Sub
-
-        Private Sub Dgv_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles Dgv.RowValidated
-            If Not _rowCommitted Then Return
-            _rowCommitted = False : _rowDirty = False : _insertRaised = False
-            If IsHandleCreated Then
-                BeginInvoke(New Action(Sub() RaiseEvent AfterUpdate(Me, EventArgs.Empty)))
-            Else
-                RaiseEvent AfterUpdate(Me, EventArgs.Empty)
-            End If
+            SyncRows()
+            If e.RowIndex < Dgv.RowCount Then Dgv.InvalidateRow(e.RowIndex)
         End Sub
 
         ' Leaving the grid (for a Save button, say) stores the row being edited.
@@ -755,24 +855,44 @@ Namespace C1.Win.C1TrueDBGrid
             CommitRow()
         End Sub
 
-        Private Sub Dgv_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles Dgv.UserDeletingRow
+        Friend Function DeleteSelectedByKey() As Boolean
+            If Not _allowDelete OrElse Dgv.IsCurrentCellInEditMode OrElse Dgv.SelectedRows.Count = 0 Then Return False
             Dim ce As New CancelEventArgs
             RaiseEvent BeforeDelete(Me, ce)
-            e.Cancel = ce.Cancel
-        End Sub
-
-        Private Sub Dgv_UserDeletedRow(sender As Object, e As DataGridViewRowEventArgs) Handles Dgv.UserDeletedRow
+            If ce.Cancel Then Return True
+            Dim rows As New List(Of Integer)
+            For Each r As DataGridViewRow In Dgv.SelectedRows
+                If r.Index < RowCountInView Then rows.Add(r.Index)
+            Next
+            rows.Sort()
+            For i = rows.Count - 1 To 0 Step -1
+                Delete(rows(i))
+            Next
+            SelectedRows.List.Clear() : SelectedCols.List.Clear()
             RaiseEvent AfterDelete(Me, EventArgs.Empty)
-        End Sub
+            Return True
+        End Function
 
         Private Sub Dgv_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles Dgv.ColumnHeaderMouseClick
             If e.ColumnIndex < 0 OrElse e.ColumnIndex >= Columns.Count OrElse e.Button <> MouseButtons.Left Then Return
-            Dim ce As New ColEventArgs(Columns(e.ColumnIndex).Display, e.ColumnIndex)
+            Dim col = Columns(e.ColumnIndex)
+            Dim ce As New ColEventArgs(col.Display, e.ColumnIndex)
             If IsHandleCreated Then
-                BeginInvoke(New Action(Sub() RaiseEvent HeadClick(Me, ce)))
+                BeginInvoke(New Action(Sub() HeadClicked(col, ce)))
             Else
-                RaiseEvent HeadClick(Me, ce)
+                HeadClicked(col, ce)
             End If
+        End Sub
+
+        Private Sub HeadClicked(col As C1DataColumn, e As ColEventArgs)
+            Dim dc = FieldOf(col)
+            If _allowSort AndAlso dc IsNot Nothing AndAlso View IsNot Nothing AndAlso Not Dgv.IsCurrentCellInEditMode AndAlso CommitRow() Then
+                _sortDesc = String.Equals(_sortField, dc.ColumnName, StringComparison.OrdinalIgnoreCase) AndAlso Not _sortDesc
+                _sortField = dc.ColumnName
+                View.Sort = "[" & dc.ColumnName & "]" & If(_sortDesc, " DESC", "")
+                Dgv.Invalidate()
+            End If
+            RaiseEvent HeadClick(Me, e)
         End Sub
 
         Private Sub Dgv_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles Dgv.ColumnWidthChanged
@@ -787,16 +907,12 @@ Namespace C1.Win.C1TrueDBGrid
             RaiseEvent ColResize(Me, New ColResizeEventArgs(col.Display, e.Column.Index))
         End Sub
 
+        ' ---- painting ----
         Private Sub Dgv_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles Dgv.CellFormatting
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.ColumnIndex >= Columns.Count Then Return
             Dim col = Columns(e.ColumnIndex)
             Dim d = col.Display
-            Dim g = Dgv.Columns(e.ColumnIndex)
-            e.CellStyle.Alignment = Align(d.Style.HorizontalAlignment, e.Value)
-            If TypeOf g Is DataGridViewTextBoxColumn Then
-                e.Value = col.FormatValue(e.Value)
-                e.FormattingApplied = True
-            End If
+            e.CellStyle.Alignment = Align(d.Style.HorizontalAlignment, GetValue(e.RowIndex, col))
             d.Style.Apply(e.CellStyle)
             If FetchRowStyles Then
                 Dim s As New Style
@@ -810,15 +926,19 @@ Namespace C1.Win.C1TrueDBGrid
             End If
         End Sub
 
+        ' The empty line at the bottom (for a new row) is marked with a star.
+        Private Sub Dgv_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles Dgv.RowPostPaint
+            If Not _allowAddNew OrElse e.RowIndex <> RowCountInView OrElse Not Dgv.RowHeadersVisible Then Return
+            TextRenderer.DrawText(e.Graphics, "*", Dgv.Font, New Rectangle(e.RowBounds.Left, e.RowBounds.Top, Dgv.RowHeadersWidth, e.RowBounds.Height), Dgv.ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+        End Sub
+
         Private Sub Dgv_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles Dgv.DataError
             e.ThrowException = False
-            If (e.Context And DataGridViewDataErrorContexts.Commit) <> 0 AndAlso e.Exception IsNot Nothing Then
-                MsgBox(e.Exception.Message, MsgBoxStyle.Exclamation)
-            End If
         End Sub
 
         ' ---- keyboard and mouse reach the grid's own events ----
         Private Sub Dgv_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles Dgv.EditingControlShowing
+            If TypeOf e.Control Is ComboBox Then DirectCast(e.Control, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList
             If _hooked.Contains(e.Control) Then Return
             _hooked.Add(e.Control)
             AddHandler e.Control.KeyPress, AddressOf Child_KeyPress
@@ -866,16 +986,7 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
     End Class
 
-    ' One item of a drop-down column's list.
-    Friend Class ComboItem
-        Public ReadOnly Property Value As Object
-        Public ReadOnly Property Text As String
-        Public Sub New(value As Object, text As String)
-            Me.Value = value : Me.Text = text
-        End Sub
-    End Class
-
-    ' The DataGridView inside the grid: asks BeforeRowColChange before the user moves the current cell.
+    ' The DataGridView inside the grid: lets the grid check each move of the current cell first.
     Friend Class GridView
         Inherits DataGridView
         Private ReadOnly _owner As C1TrueDBGrid
@@ -886,30 +997,14 @@ Namespace C1.Win.C1TrueDBGrid
             DoubleBuffered = True
         End Sub
 
-        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            Dim h = HitTest(e.X, e.Y)
-            If h.RowIndex >= 0 AndAlso (h.RowIndex <> CurrentCellAddress.Y OrElse (h.ColumnIndex >= 0 AndAlso h.ColumnIndex <> CurrentCellAddress.X)) Then
-                If _owner.RaiseBeforeRowColChange() Then Return
-            End If
-            MyBase.OnMouseDown(e)
-        End Sub
+        Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+            If Not _owner.BeforeMove(columnIndex, rowIndex) Then Return False
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
 
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
-            If IsMove(e.KeyCode) AndAlso _owner.RaiseBeforeRowColChange() Then Return True
+            If e.KeyCode = Keys.Delete AndAlso _owner.DeleteSelectedByKey() Then Return True
             Return MyBase.ProcessDataGridViewKey(e)
-        End Function
-
-        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
-            If IsMove(keyData And Keys.KeyCode) AndAlso _owner.RaiseBeforeRowColChange() Then Return True
-            Return MyBase.ProcessDialogKey(keyData)
-        End Function
-
-        Private Shared Function IsMove(k As Keys) As Boolean
-            Select Case k
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Tab, Keys.Enter, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
-                    Return True
-            End Select
-            Return False
         End Function
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
