@@ -88,36 +88,50 @@ Namespace C1.Win.C1TrueDBGrid
             Next
         End Sub
 
+        Friend Overrides Sub RowsChanged()
+            NotifyUsers()
+        End Sub
+
+        Private Function Has(field As String) As Boolean
+            Return IsBound AndAlso field <> "" AndAlso Table.Columns.Contains(field)
+        End Function
+
+        Private Shared Function Text(v As Object) As String
+            Return If(v Is Nothing OrElse IsDBNull(v), "", CStr(v))
+        End Function
+
         ' The list the grid offers: (value, text) pairs.
         Friend Function Items() As List(Of KeyValuePair(Of Object, String))
             Dim l As New List(Of KeyValuePair(Of Object, String))
-            If View Is Nothing OrElse _value = "" OrElse Not View.Table.Columns.Contains(_value) Then Return l
-            Dim showName = If(_translate AndAlso _display <> "" AndAlso View.Table.Columns.Contains(_display), _display, _value)
-            For Each drv As DataRowView In View
-                l.Add(New KeyValuePair(Of Object, String)(drv(_value), CStr(If(IsDBNull(drv(showName)), "", drv(showName)))))
+            If Not Has(_value) Then Return l
+            Dim showName = If(_translate AndAlso Has(_display), _display, _value)
+            For i = 0 To RowCountInView - 1
+                Dim r = RowAt(i)
+                If r IsNot Nothing Then l.Add(New KeyValuePair(Of Object, String)(r(_value), Text(r(showName))))
             Next
             Return l
         End Function
 
         Friend Function IndexOfValue(v As Object) As Integer
-            If View Is Nothing OrElse _value = "" OrElse Not View.Table.Columns.Contains(_value) Then Return -1
-            For i = 0 To View.Count - 1
-                If ValueItems.SameValue(View(i)(_value), v) Then Return i
+            If Not Has(_value) Then Return -1
+            For i = 0 To RowCountInView - 1
+                Dim r = RowAt(i)
+                If r IsNot Nothing AndAlso ValueItems.SameValue(r(_value), v) Then Return i
             Next
             Return -1
         End Function
 
         Friend Function DisplayFor(v As Object) As String
             Dim i = IndexOfValue(v)
-            If i < 0 OrElse _display = "" OrElse Not View.Table.Columns.Contains(_display) Then Return Nothing
-            Dim d = View(i)(_display)
-            Return If(IsDBNull(d), "", CStr(d))
+            If i < 0 OrElse Not Has(_display) Then Return Nothing
+            Return Text(RowAt(i)(_display))
         End Function
 
-        Friend Function ValueFor(text As String) As Object
-            If View Is Nothing OrElse _value = "" OrElse _display = "" OrElse Not View.Table.Columns.Contains(_display) Then Return Nothing
-            For Each drv As DataRowView In View
-                If String.Equals(CStr(If(IsDBNull(drv(_display)), "", drv(_display))), text, StringComparison.OrdinalIgnoreCase) Then Return drv(_value)
+        Friend Function ValueFor(name As String) As Object
+            If Not Has(_value) OrElse Not Has(_display) Then Return Nothing
+            For i = 0 To RowCountInView - 1
+                Dim r = RowAt(i)
+                If r IsNot Nothing AndAlso String.Equals(Text(r(_display)), name, StringComparison.OrdinalIgnoreCase) Then Return r(_value)
             Next
             Return Nothing
         End Function

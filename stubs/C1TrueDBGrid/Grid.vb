@@ -14,7 +14,6 @@ Namespace C1.Win.C1TrueDBGrid
         Inherits GridBase
 
         Friend WithEvents Dgv As GridView
-        Private WithEvents _view As DataView
         Private ReadOnly _captionLabel As New Label
         Private _suppress As Integer          ' internal changes: raise no events
         Private _selSuppress As Integer       ' internal moves: keep the selection lists
@@ -28,7 +27,6 @@ Namespace C1.Win.C1TrueDBGrid
         Private _pendingOld As Object
         Private _pendingCancel As Boolean
         Private _rowDirty As Boolean
-        Private _newRow As DataRowView        ' a row added through the bottom line, not yet in the table
         Private _rowNoView As Integer
         Private _colNoView As Integer
         Private ReadOnly _hooked As New List(Of Control)
@@ -39,8 +37,6 @@ Namespace C1.Win.C1TrueDBGrid
         Private _multi As MultiSelectEnum = MultiSelectEnum.Extended
         Private _recordSelectors As Boolean = True
         Private _caption As String = ""
-        Private _sortField As String = ""
-        Private _sortDesc As Boolean
 
         Public ReadOnly Property SelectedRows As SelectedRowCollection
         Public ReadOnly Property SelectedCols As SelectedColumnCollection
@@ -77,12 +73,12 @@ Namespace C1.Win.C1TrueDBGrid
                 .RowHeadersWidth = 20
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
                 .ColumnHeadersHeight = 20
-                .RowTemplate.Height = RowHeight
                 .BackgroundColor = SystemColors.Window
             End With
             _captionLabel.Dock = DockStyle.Top
             _captionLabel.TextAlign = ContentAlignment.MiddleCenter
             _captionLabel.Visible = False
+            LookChanged()
             Controls.Add(Dgv)
             Controls.Add(_captionLabel)
         End Sub
@@ -186,7 +182,8 @@ Namespace C1.Win.C1TrueDBGrid
 
         Friend Overrides Sub LookChanged()
             If Dgv Is Nothing Then Return
-            Dgv.RowTemplate.Height = Math.Max(RowHeight, 4)
+            ' Mono's DataGridView paints no text in a row lower than the font plus its padding.
+            Dgv.RowTemplate.Height = Math.Max(RowHeight, Dgv.Font.Height + 6)
             Dgv.ColumnHeadersVisible = ColumnHeaders
             Dgv.AlternatingRowsDefaultCellStyle.BackColor = If(AlternatingRows, Color.FromArgb(238, 243, 250), Color.Empty)
         End Sub
@@ -197,7 +194,7 @@ Namespace C1.Win.C1TrueDBGrid
             Get
                 Dim r = Dgv.CurrentCellAddress.Y
                 If r >= 0 AndAlso r < Dgv.RowCount Then Return r
-                If RowCountInView = 0 Then Return If(_allowAddNew AndAlso View IsNot Nothing, 0, -1)
+                If RowCountInView = 0 Then Return If(_allowAddNew AndAlso IsBound, 0, -1)
                 Return Math.Max(0, Math.Min(_rowNoView, RowCountInView - 1))
             End Get
             Set(value As Integer)
@@ -314,6 +311,19 @@ Namespace C1.Win.C1TrueDBGrid
             Return Columns(CInt(col))
         End Function
 
+        ' The empty line at the bottom shows the columns' default values.
+        Friend Overrides Function GetValue(row As Integer, col As C1DataColumn) As Object
+            If row = RowCountInView AndAlso _allowAddNew AndAlso col.DefaultValue IsNot Nothing Then
+                Dim dc = FieldOf(col)
+                Try
+                    Return ToStore(col.DefaultValue, If(dc Is Nothing, GetType(Object), dc.DataType))
+                Catch ex As Exception
+                    Return col.DefaultValue
+                End Try
+            End If
+            Return MyBase.GetValue(row, col)
+        End Function
+
         Friend Overrides Sub SetValue(row As Integer, col As C1DataColumn, value As Object)
             MyBase.SetValue(row, col, value)
             If row >= 0 AndAlso row < Dgv.RowCount Then Dgv.InvalidateRow(row)
@@ -363,17 +373,20 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Public Sub Delete(row As Integer)
-            Dim drv = RowView(row)
-            If drv Is Nothing Then Return
+            Dim r = RowAt(row)
+            If r Is Nothing Then Return
             _suppress += 1 : _selSuppress += 1
             Try
                 If row = Dgv.CurrentCellAddress.Y Then
                     If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
                     _rowDirty = False
                 End If
-                If drv Is _newRow Then _newRow = Nothing
-                If drv.IsEdit OrElse drv.IsNew Then drv.CancelEdit()
-                If Not drv.IsNew AndAlso drv.Row.RowState <> DataRowState.Detached Then drv.Delete()
+                If r Is NewRow Then
+                    NewRow = Nothing
+                    _rowDirty = False
+                Else
+                    r.Delete()
+                End If
             Finally
                 _suppress -= 1 : _selSuppress -= 1
             End Try
@@ -399,14 +412,16 @@ Namespace C1.Win.C1TrueDBGrid
             End Try
             If ce.Cancel Then Return False
             _rowDirty = False
-            If _newRow IsNot Nothing Then
-                Dim nr = _newRow
-                _newRow = Nothing
+            If NewRow IsNot Nothing Then
+                Dim nr = NewRow
+                NewRow = Nothing
+                _suppress += 1
                 Try
-                    nr.EndEdit()
+                    Table.Rows.Add(nr)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-                    nr.CancelEdit()
+                Finally
+                    _suppress -= 1
                 End Try
                 SyncRows()
             End If
@@ -428,9 +443,7 @@ Namespace C1.Win.C1TrueDBGrid
             _suppress += 1 : _selSuppress += 1
             Try
                 If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
-                _rowDirty = False : _pendingCol = -1 : _newRow = Nothing
-                _sortField = ""
-                _view = View
+                _rowDirty = False : _pendingCol = -1
                 SelectedRows.List.Clear() : SelectedCols.List.Clear()
                 Dgv.RowCount = 0
                 RebuildColumns()
@@ -447,18 +460,17 @@ Namespace C1.Win.C1TrueDBGrid
             Dgv.Invalidate()
         End Sub
 
-        ' The table changed (rows added, removed, refilled): the grid's line count follows.
-        Private Sub View_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles _view.ListChanged
-            If e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorChanged OrElse
-               e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorAdded OrElse
-               e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorDeleted Then Return
-            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset AndAlso _newRow IsNot Nothing AndAlso
-               (_newRow.Row.Table Is Nothing OrElse _newRow.Row.RowState = DataRowState.Detached AndAlso Not _newRow.IsNew) Then _newRow = Nothing
-            SyncRows()
+        ' The table changed (rows added, removed, refilled): the grid's line count follows, once the
+        ' caller is done (a fill adds rows one by one).
+        Friend Overrides Sub RowsChanged()
+            If _suppress > 0 Then Return
+            If Columns.Count = 0 Then EnsureColumns()
+            SyncRows(True)
         End Sub
 
-        Private Sub SyncRows()
-            If Dgv.IsCurrentCellInEditMode OrElse Dgv.InEvent > 0 Then
+        Private Sub SyncRows(Optional later As Boolean = False)
+            If later OrElse Dgv.IsCurrentCellInEditMode OrElse Dgv.InEvent > 0 Then
+                If Not IsHandleCreated Then Return
                 If IsHandleCreated AndAlso Not _syncPending Then
                     _syncPending = True
                     BeginInvoke(New Action(AddressOf SyncRowsLater))
@@ -474,7 +486,7 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub SyncRowsNow()
-            Dim n = RowCountInView + If(_allowAddNew AndAlso View IsNot Nothing, 1, 0)
+            Dim n = RowCountInView + If(_allowAddNew AndAlso IsBound, 1, 0)
             If Dgv.Columns.Count = 0 Then n = 0
             If Dgv.RowCount <> n Then
                 _suppress += 1 : _selSuppress += 1
@@ -492,7 +504,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Friend Overrides Sub ColumnsChanged()
             RebuildColumns()
-            If Columns.Count = 0 AndAlso View IsNot Nothing AndAlso IsHandleCreated Then
+            If Columns.Count = 0 AndAlso IsBound AndAlso IsHandleCreated Then
                 BeginInvoke(New Action(AddressOf EnsureColumns))
             End If
         End Sub
@@ -515,11 +527,6 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Friend Sub DropDownChanged(dd As C1TrueDBDropdown)
-            For i = 0 To Math.Min(Columns.Count, Dgv.Columns.Count) - 1
-                If Columns(i).DropDown Is dd AndAlso TypeOf Dgv.Columns(i) Is DataGridViewComboBoxColumn Then
-                    FillCombo(DirectCast(Dgv.Columns(i), DataGridViewComboBoxColumn), Columns(i))
-                End If
-            Next
             Dgv.Invalidate()
         End Sub
 
@@ -532,12 +539,8 @@ Namespace C1.Win.C1TrueDBGrid
                 For Each dcol In Columns
                     Dim dc = FieldOf(dcol)
                     Dim g As DataGridViewColumn
-                    If dcol.DropDown IsNot Nothing Then
-                        If Not dcol.DropDown.Users.Contains(Me) Then dcol.DropDown.Users.Add(Me)
-                        g = New DataGridViewComboBoxColumn With {
-                            .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing,
-                            .FlatStyle = FlatStyle.Flat}
-                    ElseIf dc IsNot Nothing AndAlso dc.DataType Is GetType(Boolean) Then
+                    If dcol.DropDown IsNot Nothing AndAlso Not dcol.DropDown.Users.Contains(Me) Then dcol.DropDown.Users.Add(Me)
+                    If dc IsNot Nothing AndAlso dc.DataType Is GetType(Boolean) Then
                         g = New DataGridViewCheckBoxColumn
                     Else
                         g = New DataGridViewTextBoxColumn
@@ -546,7 +549,6 @@ Namespace C1.Win.C1TrueDBGrid
                     g.HeaderText = dcol.Caption
                     g.SortMode = DataGridViewColumnSortMode.NotSortable
                     Dgv.Columns.Add(g)
-                    If TypeOf g Is DataGridViewComboBoxColumn Then FillCombo(DirectCast(g, DataGridViewComboBoxColumn), dcol)
                     ApplyDisplay(dcol, g)
                 Next
                 SyncRowsNow()
@@ -560,15 +562,6 @@ Namespace C1.Win.C1TrueDBGrid
                 _suppress -= 1 : _selSuppress -= 1
             End Try
             _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
-        End Sub
-
-        ' A drop-down column offers the texts of the drop-down's rows; the text picked is stored as
-        ' the matching value.
-        Private Sub FillCombo(cb As DataGridViewComboBoxColumn, col As C1DataColumn)
-            cb.Items.Clear()
-            For Each kv In col.DropDown.Items()
-                If Not cb.Items.Contains(kv.Value) Then cb.Items.Add(kv.Value)
-            Next
         End Sub
 
         Private Sub ApplyDisplay(col As C1DataColumn, g As DataGridViewColumn)
@@ -645,22 +638,18 @@ Namespace C1.Win.C1TrueDBGrid
                 _pendingCancel = True
                 Return
             End Try
-            Dim drv = RowView(_pendingRow)
-            If drv Is Nothing AndAlso _pendingRow = RowCountInView AndAlso _allowAddNew AndAlso View IsNot Nothing Then
-                _suppress += 1
-                Try
-                    drv = View.AddNew()
-                Finally
-                    _suppress -= 1
-                End Try
-                _newRow = drv
+            Dim drv = RowAt(_pendingRow)
+            If drv Is Nothing AndAlso _pendingRow = RowCountInView AndAlso _allowAddNew AndAlso IsBound Then
+                drv = Table.NewRow()
                 ApplyDefaults(drv)
+                NewRow = drv
+                SyncRows()
             End If
             Dim dc = FieldOf(col)
             If drv Is Nothing OrElse dc Is Nothing Then Return
             _suppress += 1
             Try
-                drv(dc.ColumnName) = v
+                drv(dc) = v
                 _stored = True
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -672,6 +661,11 @@ Namespace C1.Win.C1TrueDBGrid
 
         ' ---- selection ----
         Private Sub Dgv_SelectionChanged(sender As Object, e As EventArgs) Handles Dgv.SelectionChanged
+            ReadSelection()
+        End Sub
+
+        ' The user's selection becomes the selection lists (also read when a mouse button or key is released).
+        Private Sub ReadSelection()
             If _selSuppress > 0 Then Return
             Dim rows As New SortedSet(Of Integer), cols As New SortedSet(Of Integer)
             Dim last = RowCountInView
@@ -776,20 +770,25 @@ Namespace C1.Win.C1TrueDBGrid
                 End If
                 Dim be As New BeforeColEditEventArgs(Columns(e.ColumnIndex).Display, e.ColumnIndex)
                 RaiseEvent BeforeColEdit(Me, be)
-                If be.Cancel Then e.Cancel = True
+                If be.Cancel Then e.Cancel = True : Return
+                If Columns(e.ColumnIndex).DropDown IsNot Nothing Then
+                    e.Cancel = True
+                    Dim r = e.RowIndex, c = e.ColumnIndex
+                    If IsHandleCreated Then BeginInvoke(New Action(Sub() OpenList(r, c)))
+                End If
             Finally
                 Dgv.InEvent -= 1
             End Try
         End Sub
 
         ' A new row takes the columns' default values.
-        Private Sub ApplyDefaults(drv As DataRowView)
+        Private Sub ApplyDefaults(drv As DataRow)
             For Each dcol In Columns
                 If dcol.DefaultValue Is Nothing Then Continue For
                 Dim dc = FieldOf(dcol)
-                If dc Is Nothing OrElse Not IsDBNull(drv(dc.ColumnName)) Then Continue For
+                If dc Is Nothing OrElse Not IsDBNull(drv(dc)) Then Continue For
                 Try
-                    drv(dc.ColumnName) = ToStore(dcol.DefaultValue, dc.DataType)
+                    drv(dc) = ToStore(dcol.DefaultValue, dc.DataType)
                 Catch ex As Exception
                 End Try
             Next
@@ -805,22 +804,30 @@ Namespace C1.Win.C1TrueDBGrid
                 text = CStr(Not (ev Is Nothing OrElse IsDBNull(ev)) AndAlso CBool(ev))
             ElseIf Dgv.EditingControl IsNot Nothing Then
                 text = Dgv.EditingControl.Text
+            ElseIf Dgv.CurrentCell IsNot Nothing AndAlso TypeOf Dgv.CurrentCell.EditedFormattedValue Is String Then
+                text = CStr(Dgv.CurrentCell.EditedFormattedValue)
             ElseIf e.FormattedValue Is Nothing OrElse IsDBNull(e.FormattedValue) Then
                 text = ""
             Else
                 text = CStr(e.FormattedValue)
             End If
-            Dim old = GetValue(e.RowIndex, col)
-            Dim oldText = If(TypeOf Dgv.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn, CStr(Not IsDBNull(old) AndAlso CBool(old)), col.FormatValue(old))
+            BeginCommit(e.RowIndex, e.ColumnIndex, text)
+        End Sub
+
+        ' A cell edit ends with this text: BeforeColUpdate may change or cancel it, then it is stored.
+        Private Sub BeginCommit(row As Integer, colIndex As Integer, text As String)
+            Dim col = Columns(colIndex)
+            Dim old = GetValue(row, col)
+            Dim oldText = If(TypeOf Dgv.Columns(colIndex) Is DataGridViewCheckBoxColumn, CStr(Not IsDBNull(old) AndAlso CBool(old)), col.FormatValue(old))
             If text = oldText Then Return
             _pendingOld = old
             _pendingText = text
             _pendingCancel = False
             _stored = False
-            _pendingCol = e.ColumnIndex : _pendingRow = e.RowIndex
+            _pendingCol = colIndex : _pendingRow = row
             Dgv.InEvent += 1
             Try
-                Dim ev As New BeforeColUpdateEventArgs(col.Display, e.ColumnIndex, old)
+                Dim ev As New BeforeColUpdateEventArgs(col.Display, colIndex, old)
                 RaiseEvent BeforeColUpdate(Me, ev)
                 _pendingCancel = ev.Cancel
             Finally
@@ -830,22 +837,91 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub Dgv_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles Dgv.CellEndEdit
-            If e.ColumnIndex <> _pendingCol Then Return
+            FinishCommit(e.RowIndex, e.ColumnIndex)
+        End Sub
+
+        ' After the value is stored: AfterColUpdate (a drop-down column first moves its drop-down to the row picked).
+        Private Sub FinishCommit(row As Integer, colIndex As Integer)
+            If colIndex <> _pendingCol Then Return
             Dim cancelled = _pendingCancel OrElse Not _stored
             _pendingCol = -1 : _pendingRow = -1 : _stored = False
-            If e.RowIndex < Dgv.RowCount Then Dgv.InvalidateRow(e.RowIndex)
+            If row < Dgv.RowCount Then Dgv.InvalidateRow(row)
             If cancelled Then Return
             _rowDirty = True
-            Dim col = Columns(e.ColumnIndex)
-            If col.DropDown IsNot Nothing Then col.DropDown.Row = col.DropDown.IndexOfValue(GetValue(e.RowIndex, col))
+            Dim col = Columns(colIndex)
+            If col.DropDown IsNot Nothing Then col.DropDown.Row = col.DropDown.IndexOfValue(GetValue(row, col))
             Dgv.InEvent += 1
             Try
-                RaiseEvent AfterColUpdate(Me, New ColEventArgs(col.Display, e.ColumnIndex))
+                RaiseEvent AfterColUpdate(Me, New ColEventArgs(col.Display, colIndex))
             Finally
                 Dgv.InEvent -= 1
             End Try
             SyncRows()
-            If e.RowIndex < Dgv.RowCount Then Dgv.InvalidateRow(e.RowIndex)
+            If row < Dgv.RowCount Then Dgv.InvalidateRow(row)
+        End Sub
+
+        ' ---- drop-down list (the grid's own: Mono's DataGridView combo box cell does not edit) ----
+        Private WithEvents _list As ListBox
+        Private _listRow As Integer = -1
+        Private _listCol As Integer = -1
+
+        Private Sub OpenList(row As Integer, colIndex As Integer)
+            Dim col = Columns(colIndex)
+            If col.DropDown Is Nothing Then Return
+            If _list Is Nothing Then
+                _list = New ListBox With {.Visible = False, .IntegralHeight = True, .BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle}
+                Controls.Add(_list)
+            End If
+            _list.Items.Clear()
+            For Each kv In col.DropDown.Items()
+                _list.Items.Add(kv.Value)
+            Next
+            Dim cur = col.FormatValue(GetValue(row, col))
+            _list.SelectedIndex = _list.Items.IndexOf(cur)
+            Dim rc = Dgv.GetCellDisplayRectangle(colIndex, row, False)
+            Dim top = Dgv.Top + rc.Bottom
+            Dim h = Math.Min(_list.ItemHeight * Math.Min(Math.Max(_list.Items.Count, 1), 8) + 4, Math.Max(Height - top, 40))
+            If top + h > Height AndAlso Dgv.Top + rc.Top - h >= 0 Then top = Dgv.Top + rc.Top - h
+            _list.SetBounds(rc.Left, top, Math.Max(rc.Width, 175), h)
+            _listRow = row : _listCol = colIndex
+            _list.Visible = True
+            _list.BringToFront()
+            _list.Focus()
+        End Sub
+
+        Private Sub CloseList(pick As Boolean)
+            If _list Is Nothing OrElse Not _list.Visible Then Return
+            Dim text = If(pick AndAlso _list.SelectedIndex >= 0, CStr(_list.SelectedItem), Nothing)
+            _list.Visible = False
+            Dgv.Focus()
+            If text IsNot Nothing AndAlso _listRow >= 0 AndAlso _listRow < Dgv.RowCount Then
+                BeginCommit(_listRow, _listCol, text)
+                FinishCommit(_listRow, _listCol)
+            End If
+            _listRow = -1 : _listCol = -1
+        End Sub
+
+        Private Sub List_MouseClick(sender As Object, e As MouseEventArgs) Handles _list.MouseClick
+            CloseList(True)
+        End Sub
+
+        Private Sub List_KeyDown(sender As Object, e As KeyEventArgs) Handles _list.KeyDown
+            If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Tab Then
+                e.Handled = True : CloseList(True)
+            ElseIf e.KeyCode = Keys.Escape Then
+                e.Handled = True : CloseList(False)
+            End If
+        End Sub
+
+        Private Sub List_Leave(sender As Object, e As EventArgs) Handles _list.Leave
+            CloseList(False)
+        End Sub
+
+        Private Sub Dgv_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles Dgv.CellClick
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.ColumnIndex >= Columns.Count Then Return
+            If Columns(e.ColumnIndex).DropDown IsNot Nothing AndAlso e.RowIndex = Dgv.CurrentCellAddress.Y AndAlso e.ColumnIndex = Dgv.CurrentCellAddress.X Then
+                Dgv.BeginEdit(True)
+            End If
         End Sub
 
         ' Leaving the grid (for a Save button, say) stores the row being edited.
@@ -886,10 +962,10 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub HeadClicked(col As C1DataColumn, e As ColEventArgs)
             Dim dc = FieldOf(col)
-            If _allowSort AndAlso dc IsNot Nothing AndAlso View IsNot Nothing AndAlso Not Dgv.IsCurrentCellInEditMode AndAlso CommitRow() Then
-                _sortDesc = String.Equals(_sortField, dc.ColumnName, StringComparison.OrdinalIgnoreCase) AndAlso Not _sortDesc
-                _sortField = dc.ColumnName
-                View.Sort = "[" & dc.ColumnName & "]" & If(_sortDesc, " DESC", "")
+            If _allowSort AndAlso dc IsNot Nothing AndAlso Not Dgv.IsCurrentCellInEditMode AndAlso CommitRow() Then
+                SortDescending = String.Equals(SortField, dc.ColumnName, StringComparison.OrdinalIgnoreCase) AndAlso Not SortDescending
+                SortField = dc.ColumnName
+                Resort()
                 Dgv.Invalidate()
             End If
             RaiseEvent HeadClick(Me, e)
@@ -912,7 +988,9 @@ Namespace C1.Win.C1TrueDBGrid
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.ColumnIndex >= Columns.Count Then Return
             Dim col = Columns(e.ColumnIndex)
             Dim d = col.Display
-            e.CellStyle.Alignment = Align(d.Style.HorizontalAlignment, GetValue(e.RowIndex, col))
+            Dim shown = GetValue(e.RowIndex, col)
+            If col.ValueItems.Translate OrElse (col.DropDown IsNot Nothing AndAlso col.DropDown.ValueTranslate) Then shown = CStr(If(e.Value, ""))
+            e.CellStyle.Alignment = Align(d.Style.HorizontalAlignment, shown)
             d.Style.Apply(e.CellStyle)
             If FetchRowStyles Then
                 Dim s As New Style
@@ -938,8 +1016,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ' ---- keyboard and mouse reach the grid's own events ----
         Private Sub Dgv_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles Dgv.EditingControlShowing
-            If TypeOf e.Control Is ComboBox Then DirectCast(e.Control, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList
-            If _hooked.Contains(e.Control) Then Return
+            If e.Control Is Nothing OrElse _hooked.Contains(e.Control) Then Return
             _hooked.Add(e.Control)
             AddHandler e.Control.KeyPress, AddressOf Child_KeyPress
             AddHandler e.Control.KeyDown, AddressOf Child_KeyDown
@@ -956,10 +1033,12 @@ Namespace C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub Child_KeyUp(sender As Object, e As KeyEventArgs) Handles Dgv.KeyUp
+            If sender Is Dgv AndAlso e.Shift Then ReadSelection()
             OnKeyUp(e)
         End Sub
 
         Private Sub Dgv_MouseUp(sender As Object, e As MouseEventArgs) Handles Dgv.MouseUp
+            ReadSelection()
             OnMouseUp(e)
         End Sub
 
@@ -975,6 +1054,11 @@ Namespace C1.Win.C1TrueDBGrid
             OnDoubleClick(e)
         End Sub
 
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            LookChanged()
+        End Sub
+
         Protected Overrides Sub OnGotFocus(e As EventArgs)
             MyBase.OnGotFocus(e)
             Dgv.Focus()
@@ -983,6 +1067,7 @@ Namespace C1.Win.C1TrueDBGrid
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
             MyBase.OnHandleCreated(e)
             If Columns.Count = 0 Then EnsureColumns()
+            SyncRowsNow()
         End Sub
     End Class
 

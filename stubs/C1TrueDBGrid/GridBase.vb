@@ -7,7 +7,12 @@ Namespace C1.Win.C1TrueDBGrid
         Inherits UserControl
 
         Private _source As Object
-        Friend View As DataView
+        Private _table As DataTable
+        Private ReadOnly _rows As New List(Of DataRow)
+        Private _stale As Boolean = True
+        Friend NewRow As DataRow              ' a row being added, not yet in the table (shown last)
+        Friend SortField As String = ""
+        Friend SortDescending As Boolean
         Private _columns As C1DataColumnCollection
         Private _splits As SplitCollection
         Private _rowHeight As Integer = 17
@@ -44,15 +49,28 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
             Set(value As Object)
                 _source = value
+                Dim t As DataTable = Nothing
                 If TypeOf value Is DataTable Then
-                    View = DirectCast(value, DataTable).DefaultView
+                    t = DirectCast(value, DataTable)
                 ElseIf TypeOf value Is DataView Then
-                    View = DirectCast(value, DataView)
+                    t = DirectCast(value, DataView).Table
                 ElseIf TypeOf value Is DataSet AndAlso DirectCast(value, DataSet).Tables.Count > 0 Then
-                    View = DirectCast(value, DataSet).Tables(0).DefaultView
-                Else
-                    View = Nothing
+                    t = DirectCast(value, DataSet).Tables(0)
                 End If
+                If _table IsNot Nothing Then
+                    RemoveHandler _table.RowChanged, AddressOf Table_RowChanged
+                    RemoveHandler _table.RowDeleted, AddressOf Table_Changed
+                    RemoveHandler _table.TableCleared, AddressOf Table_Changed
+                    RemoveHandler _table.Columns.CollectionChanged, AddressOf Table_Changed
+                End If
+                _table = t
+                If t IsNot Nothing Then
+                    AddHandler t.RowChanged, AddressOf Table_RowChanged
+                    AddHandler t.RowDeleted, AddressOf Table_Changed
+                    AddHandler t.TableCleared, AddressOf Table_Changed
+                    AddHandler t.Columns.CollectionChanged, AddressOf Table_Changed
+                End If
+                NewRow = Nothing : SortField = "" : _stale = True
                 _columns.Reset(MakeColumns())
                 Bind()
             End Set
@@ -60,8 +78,8 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Function MakeColumns() As List(Of C1DataColumn)
             Dim l As New List(Of C1DataColumn)
-            If View IsNot Nothing Then
-                For Each dc As DataColumn In View.Table.Columns
+            If _table IsNot Nothing Then
+                For Each dc As DataColumn In _table.Columns
                     l.Add(New C1DataColumn(dc.ColumnName, dc.ColumnName))
                 Next
             End If
@@ -70,7 +88,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ' A bound grid left with no columns (no layout was given) shows every field of its table.
         Friend Sub EnsureColumns()
-            If _columns.Count = 0 AndAlso View IsNot Nothing AndAlso View.Table.Columns.Count > 0 Then
+            If _columns.Count = 0 AndAlso _table IsNot Nothing AndAlso _table.Columns.Count > 0 Then
                 _columns.Reset(MakeColumns())
                 ColumnsChanged()
             End If
@@ -126,37 +144,115 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
-        ' ---- cells ----
-        Friend ReadOnly Property RowCountInView As Integer
+        ' ---- rows ----
+        ' The grid's rows: the table's rows that are not deleted, in table order or sorted by the
+        ' heading clicked, then the row being added. (The grid keeps this list itself rather than
+        ' use the table's DataView, which Mono leaves empty after the table is Reset and filled again.)
+        Friend ReadOnly Property Table As DataTable
             Get
-                If View Is Nothing Then Return 0
-                Return View.Count
+                Return _table
             End Get
         End Property
 
-        Friend Function RowView(row As Integer) As DataRowView
-            If View Is Nothing OrElse row < 0 OrElse row >= View.Count Then Return Nothing
-            Return View(row)
+        Friend ReadOnly Property IsBound As Boolean
+            Get
+                Return _table IsNot Nothing
+            End Get
+        End Property
+
+        Private Sub Table_RowChanged(sender As Object, e As DataRowChangeEventArgs)
+            If e.Action = DataRowAction.Change OrElse e.Action = DataRowAction.Commit Then Return
+            Table_Changed(sender, e)
+        End Sub
+
+        Private Sub Table_Changed(sender As Object, e As EventArgs)
+            _stale = True
+            RowsChanged()
+        End Sub
+
+        ' The table's rows changed (added, deleted, cleared, refilled).
+        Friend Overridable Sub RowsChanged()
+        End Sub
+
+        Friend Sub Resort()
+            _stale = True
+            RowsChanged()
+        End Sub
+
+        Private Sub Rebuild()
+            _stale = False
+            _rows.Clear()
+            If _table Is Nothing Then Return
+            For Each r As DataRow In _table.Rows
+                If r.RowState <> DataRowState.Deleted AndAlso r.RowState <> DataRowState.Detached Then _rows.Add(r)
+            Next
+            If SortField <> "" AndAlso _table.Columns.Contains(SortField) Then
+                Dim f = _table.Columns(SortField)
+                Dim keyed = _rows.Select(Function(r, i) New KeyValuePair(Of Integer, DataRow)(i, r)).ToList()
+                keyed.Sort(Function(a, b)
+                               Dim c = CompareValues(a.Value(f), b.Value(f))
+                               If SortDescending Then c = -c
+                               Return If(c <> 0, c, a.Key.CompareTo(b.Key))
+                           End Function)
+                _rows.Clear()
+                _rows.AddRange(keyed.Select(Function(k) k.Value))
+            End If
+        End Sub
+
+        Private Shared Function CompareValues(a As Object, b As Object) As Integer
+            Dim an = a Is Nothing OrElse IsDBNull(a), bn = b Is Nothing OrElse IsDBNull(b)
+            If an OrElse bn Then Return If(an AndAlso bn, 0, If(an, -1, 1))
+            If TypeOf a Is String Then Return String.Compare(CStr(a), CStr(b), StringComparison.CurrentCultureIgnoreCase)
+            Try
+                Return Comparer.Default.Compare(a, b)
+            Catch ex As ArgumentException
+                Return String.Compare(CStr(a), CStr(b), StringComparison.CurrentCultureIgnoreCase)
+            End Try
+        End Function
+
+        ' Rows in the grid, counting a row being added.
+        Friend ReadOnly Property RowCountInView As Integer
+            Get
+                If _stale Then Rebuild()
+                Return _rows.Count + If(NewRow IsNot Nothing, 1, 0)
+            End Get
+        End Property
+
+        Friend Function RowAt(row As Integer) As DataRow
+            If _stale Then Rebuild()
+            If row >= 0 AndAlso row < _rows.Count Then
+                Dim r = _rows(row)
+                If r.RowState = DataRowState.Deleted OrElse r.RowState = DataRowState.Detached Then Return Nothing
+                Return r
+            End If
+            If row = _rows.Count AndAlso NewRow IsNot Nothing Then Return NewRow
+            Return Nothing
+        End Function
+
+        Friend Function IndexOfRow(r As DataRow) As Integer
+            If _stale Then Rebuild()
+            If r Is NewRow AndAlso r IsNot Nothing Then Return _rows.Count
+            Return _rows.IndexOf(r)
         End Function
 
         Friend Function FieldOf(col As C1DataColumn) As DataColumn
-            If View Is Nothing OrElse col Is Nothing OrElse col.DataField = "" Then Return Nothing
-            Dim i = View.Table.Columns.IndexOf(col.DataField)
+            If _table Is Nothing OrElse col Is Nothing OrElse col.DataField = "" Then Return Nothing
+            Dim i = _table.Columns.IndexOf(col.DataField)
             If i < 0 Then Return Nothing
-            Return View.Table.Columns(i)
+            Return _table.Columns(i)
         End Function
 
-        Friend Function GetValue(row As Integer, col As C1DataColumn) As Object
-            Dim drv = RowView(row)
+        Friend Overridable Function GetValue(row As Integer, col As C1DataColumn) As Object
+            Dim r = RowAt(row)
             Dim dc = FieldOf(col)
-            If drv Is Nothing OrElse dc Is Nothing Then Return DBNull.Value
-            Return drv(dc.ColumnName)
+            If r Is Nothing OrElse dc Is Nothing Then Return DBNull.Value
+            Return r(dc)
         End Function
 
         Friend Overridable Sub SetValue(row As Integer, col As C1DataColumn, value As Object)
-            Dim drv = RowView(row)
+            Dim r = RowAt(row)
             Dim dc = FieldOf(col)
-            If drv Is Nothing OrElse dc Is Nothing Then Return
+            If r Is Nothing OrElse dc Is Nothing Then Return
             Dim v As Object
             Try
                 v = ToStore(value, dc.DataType)
@@ -164,7 +260,7 @@ Namespace C1.Win.C1TrueDBGrid
                 Return
             End Try
             If Not dc.AllowDBNull AndAlso IsDBNull(v) AndAlso dc.DataType Is GetType(String) Then v = ""
-            drv(dc.ColumnName) = v
+            r(dc) = v
         End Sub
 
         Friend Overridable Function CurrentValue(col As C1DataColumn) As Object
