@@ -2,8 +2,8 @@
 ' ShapeContainer / Shape / RectangleShape), written from their callers in src/: the designer files put
 ' rectangles into a ShapeContainer that covers the form or a panel, and mProcedure.SetGraph,
 ' SaveSatellite and the report forms read and move them by Left, Top, Width and Height. The container
-' draws its rectangles on its parent's surface, under the parent's controls, and stays hidden itself,
-' so it takes no clicks and hides nothing of the parent.
+' draws its rectangles on its parent's surface, under the parent's controls, and stays hidden and
+' sizeless itself, so it takes no clicks and hides nothing of the parent.
 Namespace Microsoft.VisualBasic.PowerPacks
 
     Public Enum BackStyle
@@ -25,6 +25,12 @@ Namespace Microsoft.VisualBasic.PowerPacks
 
         Protected Overrides Sub SetVisibleCore(value As Boolean)
             MyBase.SetVisibleCore(False)
+        End Sub
+
+        ''' <summary>Keeps the designer's location but no size: under Mono a child covering its
+        ''' parent, even hidden, keeps the parent's Paint from running.</summary>
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            MyBase.SetBoundsCore(x, y, 0, 0, specified)
         End Sub
 
         Protected Overrides Sub OnParentChanged(e As EventArgs)
