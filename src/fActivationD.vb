@@ -1,6 +1,6 @@
 Option Compare Text
 
-Imports Gartelio.Comp
+Imports Ekc.Comp
 
 Public Class fActivationD
     Public KeyA As KeyActivation

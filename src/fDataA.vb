@@ -151,11 +151,11 @@ Public Class fDataA
         Dim Str As String
         Dim J As Integer
 
-        mProcedure.GetData(DTP, "SELECT * FROM Category", True)
+        mFunction.GetData(DTP, "SELECT * FROM Category", True)
 
         For J = 0 To DTP.Rows.Count - 1
 
-            mProcedure.GetData(DTS, QSQL2("SELECT Count(ID) FROM [" & DTP.Rows(J)("Name") & "]"), True)
+            mFunction.GetData(DTS, QSQL2("SELECT Count(ID) FROM [" & DTP.Rows(J)("Name") & "]"), True)
 
             If DTS.Rows(0)(0) <= 0 Then Continue For
 
@@ -184,7 +184,7 @@ Public Class fDataA
             HasS(TT) = DTP.Rows(J)("ColumnS") & "" <> ""
             HasD(TT) = DTP.Rows(J)("ColumnD") & "" <> ""
             HasDp(TT) = DTP.Rows(J)("ColumnDpF") & "" <> "" And DTP.Rows(J)("ColumnDpT") & "" <> ""
-            mProcedure.GetData(DTS, QSQL2("SELECT Min(ID) AS IDMin, Max(ID) AS IDMax FROM" & Table(TT)), True)
+            mFunction.GetData(DTS, QSQL2("SELECT Min(ID) AS IDMin, Max(ID) AS IDMax FROM" & Table(TT)), True)
             If IsDBNull(DTS.Rows(0)("IDMax")) Then
                 ID(TT) = 1
             Else
@@ -196,7 +196,7 @@ Public Class fDataA
                     ID(TT) = IDMax(TT) + 1
                 End If
             End If
-            mProcedure.GetData(DTC(TT), QSQL2("SELECT Name FROM CategoryD WHERE CategoryID = " & DTP.Rows(J)("ID") & " ORDER BY [Column]"), True)
+            mFunction.GetData(DTC(TT), QSQL2("SELECT Name FROM CategoryD WHERE CategoryID = " & DTP.Rows(J)("ID") & " ORDER BY [Column]"), True)
 
             CT(TT) = "SELECT" & Table(TT) & ".ID, " & IIf(HasS(TT), "Station.", "") & "ProjectID, StationID, [Date], DepthF, DepthT"
             CT2(TT) = CT(TT)
@@ -215,7 +215,7 @@ Public Class fDataA
             tData.TabPages(TT).TabForeColorSelected = Me.ForeColor
 
             If DBType = 0 Then
-                mProcedure.GetData(DT(TT), CT(TT) & " WHERE " & IIf(HasS(TT), "StationID = -1", "ProjectID = -1"), True)
+                mFunction.GetData(DT(TT), CT(TT) & " WHERE " & IIf(HasS(TT), "StationID = -1", "ProjectID = -1"), True)
                 ShowData()
             Else
                 GetData()
@@ -223,8 +223,8 @@ Public Class fDataA
 
         Next
 
-        mProcedure.GetData(DTP, "SELECT ID, Name FROM Project ORDER BY Name", True)
-        mProcedure.GetData(DTS, "SELECT Station.ID, ProjectID, Project.Name AS ProjectN, Station.Name FROM Station LEFT JOIN Project ON Station.ProjectID = Project.ID ORDER BY Project.Name, Station.Name", True)
+        mFunction.GetData(DTP, "SELECT ID, Name FROM Project ORDER BY Name", True)
+        mFunction.GetData(DTS, "SELECT Station.ID, ProjectID, Project.Name AS ProjectN, Station.Name FROM Station LEFT JOIN Project ON Station.ProjectID = Project.ID ORDER BY Project.Name, Station.Name", True)
 
         gDataP.DataSource = DTP
         gDataP.DisplayColumns(0).Visible = False
@@ -470,12 +470,12 @@ Public Class fDataA
 
         If DBType = 0 Then
             For I = 0 To TT
-                mProcedure.GetData(DT(I), CT(I) & " WHERE " & IIf(HasS(I), IDS, IDP) & " ORDER BY " & IIf(Sort(I) = 0, "Project.Name" & IIf(HasS(I), ", Station.Name", "") & "," & DateC & " DESC", Field(I) & IIf(Sort(I) = 1, "", " DESC")) & "," & Table(I) & ".ID", False)
+                mFunction.GetData(DT(I), CT(I) & " WHERE " & IIf(HasS(I), IDS, IDP) & " ORDER BY " & IIf(Sort(I) = 0, "Project.Name" & IIf(HasS(I), ", Station.Name", "") & "," & DateC & " DESC", Field(I) & IIf(Sort(I) = 1, "", " DESC")) & "," & Table(I) & ".ID", False)
             Next
         Else
             Dim DTX As New DataTable
             For I = 0 To TT
-                mProcedure.GetData(DTX, QSQL2(CT2(I) & " WHERE " & IIf(HasS(I), IDS, IDP) & " ORDER BY " & IIf(Sort(I) = 0, "Project.Name" & IIf(HasS(I), ", Station.Name", "") & "," & DateC & " DESC", Field(I) & IIf(Sort(I) = 1, "", " DESC")) & "," & Table(I) & ".ID"), True)
+                mFunction.GetData(DTX, QSQL2(CT2(I) & " WHERE " & IIf(HasS(I), IDS, IDP) & " ORDER BY " & IIf(Sort(I) = 0, "Project.Name" & IIf(HasS(I), ", Station.Name", "") & "," & DateC & " DESC", Field(I) & IIf(Sort(I) = 1, "", " DESC")) & "," & Table(I) & ".ID"), True)
                 If DBType = 1 Then
                     For I2 = 0 To DTX.Rows.Count - 1
                         For I3 = 6 To DTX.Columns.Count - 1 Step 3
@@ -582,7 +582,7 @@ Public Class fDataA
 
     Sub SortData()
 
-        mProcedure.GetData(DT(IT), QSQL2(CT(IT) & " WHERE " & IIf(HasS(IT), IDS, IDP) & " ORDER BY " & IIf(Sort(IT) = 0, "Project.Name" & IIf(HasS(IT), ", Station.Name", "") & QSQL2(", [Date] DESC"), Field(IT) & IIf(Sort(IT) = 1, "", " DESC") & "," & Table(IT) & ".ID")), False)
+        mFunction.GetData(DT(IT), QSQL2(CT(IT) & " WHERE " & IIf(HasS(IT), IDS, IDP) & " ORDER BY " & IIf(Sort(IT) = 0, "Project.Name" & IIf(HasS(IT), ", Station.Name", "") & QSQL2(", [Date] DESC"), Field(IT) & IIf(Sort(IT) = 1, "", " DESC") & "," & Table(IT) & ".ID")), False)
 
         ShowData()
 
@@ -671,7 +671,7 @@ Public Class fDataA
             Str &= " UNION SELECT DISTINCT" & IIf(HasS(I), " Project.ID AS ProjectID", Table(I) & ".ProjectID") & ", Project.Name AS ProjectN, " & IIf(HasS(I), "StationID", "Station.ID AS StationID") & ", Station.Name AS StationN, [Date] FROM (" & Table(I) & IIf(HasS(I), " LEFT JOIN Station ON" & Table(I) & ".StationID = Station.ID) LEFT JOIN Project ON Station.ProjectID = Project.ID", " LEFT JOIN Project ON" & Table(I) & ".ProjectID = Project.ID) LEFT JOIN Station ON Project.ID = Station.ProjectID") & IIf(cGroup.Checked, QSQL(" WHERE Station.[Group] = """ & lsGroup.Text & """"), "")
         Next
 
-        mProcedure.GetData(DT, QSQL2(Mid(Str, 8) & " ORDER BY " & IIf(TT = 0, "Project.Name, Station.Name", "ProjectN, StationN") & ", [Date]"), True)
+        mFunction.GetData(DT, QSQL2(Mid(Str, 8) & " ORDER BY " & IIf(TT = 0, "Project.Name, Station.Name", "ProjectN, StationN") & ", [Date]"), True)
 
         Dim NP As TreeNode
         Dim NS As TreeNode

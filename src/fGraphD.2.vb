@@ -131,7 +131,7 @@ Partial Public Class fGraphD
         AddLine(lsLine)
         ' SetGraph handles only the first chart and its frame, so Graph2 is fitted to it
         ' afterwards.
-        SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
+        mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
         lsGraph.AddItem("Distance")
         lsGraph.AddItem("Average")
         lsGraph.AddItem("Distance & Average")

@@ -111,9 +111,9 @@ Public Class fProjectPr
         '
         Call ConnectionClose()
         '
-        Call GetData(DTU1, "SELECT ID, Name, Description FROM Unit WHERE Type = 1 UNION SELECT 0, ' ', '(Other)' FROM Unit", True)
-        Call GetData(DTU2, "SELECT ID, Name, Description FROM Unit WHERE Type = 2 ", True)
-        Call GetData(DTU3, "SELECT ID, Name, Description FROM Unit WHERE Type = 3 UNION SELECT 0, ' ', '(Other)' FROM Unit", True)
+        Call mFunction.GetData(DTU1, "SELECT ID, Name, Description FROM Unit WHERE Type = 1 UNION SELECT 0, ' ', '(Other)' FROM Unit", True)
+        Call mFunction.GetData(DTU2, "SELECT ID, Name, Description FROM Unit WHERE Type = 2 ", True)
+        Call mFunction.GetData(DTU3, "SELECT ID, Name, Description FROM Unit WHERE Type = 3 UNION SELECT 0, ' ', '(Other)' FROM Unit", True)
         '
         gDataU1.DataSource = DTU1
         gDataU1.DisplayColumns(0).Visible = False
@@ -203,7 +203,7 @@ Public Class fProjectPr
 
     End Sub
     Private Sub gData_BeforeInsert(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles gData.BeforeInsert
-        Call GetData(DTD, QSQL2("SELECT 0 AS ID, [Lock], Name, UnitID, Unit, LimitH, LimitL FROM CategoryD WHERE CategoryID = -1"), False)
+        Call mFunction.GetData(DTD, QSQL2("SELECT 0 AS ID, [Lock], Name, UnitID, Unit, LimitH, LimitL FROM CategoryD WHERE CategoryID = -1"), False)
 
         ID2 = 1
 
@@ -313,7 +313,7 @@ Public Class fProjectPr
     Public Sub GetData()
         Dim DTAUX As New DataTable
 
-        Call GetData(DTAUX, "SELECT Min(ID) AS IDMin, Max(ID) AS IDMax FROM Category", True)
+        Call mFunction.GetData(DTAUX, "SELECT Min(ID) AS IDMin, Max(ID) AS IDMax FROM Category", True)
         '
         If IsDBNull(DTAUX.Rows(0)("IDMax")) Then
             ID = 1
@@ -331,7 +331,7 @@ Public Class fProjectPr
         '
         DTAUX.Dispose()
         '
-        Call GetData(DT, QSQL2("SELECT ID, [Lock], 1 AS [Commit], Name FROM Category"), False)
+        Call mFunction.GetData(DT, QSQL2("SELECT ID, [Lock], 1 AS [Commit], Name FROM Category"), False)
 
     End Sub
     Public Sub GetDataD()
@@ -353,7 +353,7 @@ Public Class fProjectPr
         End If
         '
         'Get Data
-        I2 = GetData(DTD, QSQL2("SELECT 0 AS ID, [Lock], Name, UnitID, Unit, LimitH, LimitL, LimitD FROM CategoryD WHERE CategoryID = ") & IDD, False)
+        I2 = mFunction.GetData(DTD, QSQL2("SELECT 0 AS ID, [Lock], Name, UnitID, Unit, LimitH, LimitL, LimitD FROM CategoryD WHERE CategoryID = ") & IDD, False)
         '
         For I = 0 To I2
             DTD.Rows(I)("ID") = I + 1
@@ -388,7 +388,7 @@ Public Class fProjectPr
                     " (ID int CONSTRAINT [PK_" & .Item("Name") & "] PRIMARY KEY, ProjectID tinyint, StationID smallint, [Date] date, DepthF real, DepthT real", _
                     " (ID number, ProjectID number(3), StationID number(5), ""Date"" date, DepthF real, DepthT real"})(mVariable.DBType)
 
-                    Call GetData(DTAUX, "SELECT Name FROM CategoryD WHERE CategoryID = " & .Item("ID"), True)
+                    Call mFunction.GetData(DTAUX, "SELECT Name FROM CategoryD WHERE CategoryID = " & .Item("ID"), True)
                     '
                     For I2 = 0 To DTAUX.Rows.Count - 1
                         Name = DTAUX.Rows(I2)("Name")
@@ -502,9 +502,9 @@ Public Class fProjectPr
                     " WHERE CategoryID = " & IDD & " AND Name = " & SqlText(OldName))
                     '
                     If gData.Columns("Commit").Value = 1 And Name2 <> OldName Then
-                        If mVariable.DBType < DBType.SQLite Then
+                        If mVariable.DBType < SvrType.MSOracle Then
                             Call ExecuteQuery("ALTER TABLE" & Field & " ADD " & _
-                            IIf(mVariable.DBType = DBType.Access, "COLUMN" & Field2 & " Double, [" & Name2 & "<] YesNo", _
+                            IIf(mVariable.DBType = SvrType.MSAccess, "COLUMN" & Field2 & " Double, [" & Name2 & "<] YesNo", _
                             Field2 & " float, [" & Name2 & "<] bit CONSTRAINT DF_" & Name & "_" & Name2 & " DEFAULT 0"))
                             '
                             Call ExecuteQuery("UPDATE" & Field & " SET" & Field2 & " =" & OldField & "," & QSign(Name2 & "<") & " =" & QSign(OldName & "<"))
@@ -523,7 +523,7 @@ Public Class fProjectPr
                     Call ExecuteQuery("DELETE * FROM CategoryD WHERE CategoryID = " & IDD & " AND Name = " & SqlText(OldName))
 
                     If gData.Columns("Commit").Value = 1 Then
-                        If mVariable.DBType < DBType.SQLite Then
+                        If mVariable.DBType < SvrType.MSOracle Then
                             Call ExecuteQuery("ALTER TABLE" & Field & " DROP COLUMN" & OldField & "," & QSign(OldName & "<"))
                         Else
                             Call ExecuteQuery("ALTER TABLE" & Field & " DROP COLUMN" & OldField)

@@ -11,9 +11,6 @@ Partial Public Class fReportA
 
 #Region " Declarations "
 
-    Private Parameter As String
-    Private ParameterQ As String
-    Private RC As Integer
 
 #End Region
 

@@ -3,7 +3,6 @@ Option Compare Text
 Partial Public Class fReportA
     Inherits System.Windows.Forms.Form
 
-    Dim ParameterC As Color
 
 #Region "Graph"
     Sub ViewGraphD()

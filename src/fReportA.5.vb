@@ -20,7 +20,7 @@ Partial Public Class fReportA
         ' station.
         HasS = CBool(DT.Rows(0).Item("ColumnS") & "" <> "")
 
-        HasID(TV, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, 0, Table, Y, C, HasS, Project, Station, SQL)
+        HasID(TV, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, 0, Table, Y, C, HasS, Project, Station, SQL, "", "")
         GetData(DT, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & ", Color FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = """ & Table & """ AND CategoryID = " & Group))
 
         With GraphEF

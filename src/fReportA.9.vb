@@ -10,7 +10,6 @@ Partial Public Class fReportA
 
 #Region "Variables"
 
-    Dim Report As String
 
 #End Region
 
@@ -28,7 +27,7 @@ Partial Public Class fReportA
 
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, _
                      Table, _
-                     Nothing, Parameter, ParameterQ, Nothing, HasS, Project, Station, FromQ, , IDS, True) Then Exit Sub
+                     Nothing, Parameter, ParameterQ, Nothing, HasS, Project, Station, FromQ, "", IDS, True) Then Exit Sub
 
         IU = lsTimeU.SelectedIndex
 

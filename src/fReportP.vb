@@ -664,10 +664,10 @@ ErrorHandler:
         FileWriter.Dispose()
         wReport.Navigate(HTMLS)
         ' Waits about 5 seconds of Timer for the map to load, ending early on cancel.
-        I = Timer
+        I = DateAndTime.Timer
         Do
             Application.DoEvents()
-        Loop While Timer - I <= 5 And Not Cancel
+        Loop While DateAndTime.Timer - I <= 5 And Not Cancel
         fMain.lStatus.Text = "Generating report... (press Esc to cancel)"
     End Sub
 

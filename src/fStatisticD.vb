@@ -397,7 +397,7 @@ L1:
         Dim Avg As Double
         Dim HasMinimum As Boolean
         Dim Count, Count2, Count3 As Long
-        If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, 0, Parameter, ParameterQ, , HasS, Project, Station, FromQ, ID, , Message) Then Exit Sub
+        If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, 0, Parameter, ParameterQ, Nothing, HasS, Project, Station, FromQ, ID, "", Message) Then Exit Sub
         On Error GoTo L1
         'Untuk menyimpan separator untuk pemisah decimal value
         Dim SeparatorDecimal As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture

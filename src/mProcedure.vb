@@ -91,7 +91,7 @@ Module mProcedure
         End If
     End Sub
 
-    Public Sub Dialog_FileOk(sender As Object, e As CancelEventArgs)
+    Public Sub Dialog_FileOk(sender As Object, e As System.ComponentModel.CancelEventArgs)
         If File.Exists(sender.FileName) Then e.Cancel = (MsgBox("File already exists." & vbNewLine & "Do you want to replace existing file?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No)
 
         If Not e.Cancel Then FileName = sender.FileName
@@ -442,9 +442,9 @@ Module mProcedure
 
         WB.Navigate(HTMLS)
 
-        T = Timer
+        T = DateAndTime.Timer
 
-        Do : My.Application.DoEvents() : Loop While Timer - T <= 5 And Not Cancel
+        Do : My.Application.DoEvents() : Loop While DateAndTime.Timer - T <= 5 And Not Cancel
 
         fMain.lStatus.Text = "Generating report... (press Esc to cancel)"
     End Sub
@@ -472,7 +472,7 @@ Module mProcedure
         Else
             T1 = DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month")), 1)
 
-            If lsTimeU.SelectedIndex = 0 AndAlso Day(CDate(DT.Rows(0)("Date"))) > 1 Then
+            If lsTimeU.SelectedIndex = 0 AndAlso DateAndTime.Day(CDate(DT.Rows(0)("Date"))) > 1 Then
                 T1 = CDate(IIf(Month(CDate(DT.Rows(0)("Date"))) = 12, DateSerial(CInt(DT.Rows(0)("Year") + 1), 1, 1), DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month") + 1), 1)))
 
                 DS = CInt(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), T1))
@@ -532,7 +532,7 @@ Module mProcedure
             Case 1
                 YY = DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month")), 1)
 
-                If TimeU = 0 AndAlso Day(CDate(DT.Rows(0)("Date"))) > 1 Then
+                If TimeU = 0 AndAlso DateAndTime.Day(CDate(DT.Rows(0)("Date"))) > 1 Then
                     YY = CDate(IIf(Month(CDate(DT.Rows(0)("Date"))) = 12, DateSerial(CInt(DT.Rows(0)("Year") + 1), 1, 1), DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month") + 1), 1)))
 
                     DS = CInt(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), YY))
@@ -626,7 +626,7 @@ Module mProcedure
         Else
             I2 = CInt(DT.Rows(0)("Month"))
 
-            If lsTimeU.SelectedIndex = 0 AndAlso Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True))
+            If lsTimeU.SelectedIndex = 0 AndAlso DateAndTime.Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True))
 
             For I = 1 To LR
                 If I2 <> DT.Rows(I)("Month") Then
@@ -686,7 +686,7 @@ Module mProcedure
                     I2 = CInt(DT.Rows(0)("Month"))
                     I3 = CInt(DT.Rows(0)("Year"))
 
-                    If Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True) & " " & CStr(I3))
+                    If DateAndTime.Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True) & " " & CStr(I3))
                 End If
 
                 For I = CInt(IIf(TimeU = 0, 1, 0)) To LR

@@ -1,0 +1,3 @@
+Public Class fAnalysisL
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class fAnalysisM
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class fAnalysisT
+    Inherits System.Windows.Forms.Form
+End Class

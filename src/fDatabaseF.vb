@@ -1,0 +1,3 @@
+Public Class fDatabaseF
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,5 @@
+Public Class fDatabaseNOO
+    Inherits System.Windows.Forms.Form
+    Public Wizard As Boolean
+    Public Open As Boolean
+End Class

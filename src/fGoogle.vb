@@ -1,0 +1,3 @@
+Public Class fGoogle
+    Inherits System.Windows.Forms.Form
+End Class

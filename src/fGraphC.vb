@@ -1,0 +1,3 @@
+Public Class fGraphC
+    Inherits System.Windows.Forms.Form
+End Class

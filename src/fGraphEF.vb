@@ -1,0 +1,3 @@
+Public Class fGraphEF
+    Inherits System.Windows.Forms.Form
+End Class

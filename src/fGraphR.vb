@@ -1,0 +1,3 @@
+Public Class fGraphR
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class fGraphT
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class fGraphTS
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class fHelpA
+    Inherits System.Windows.Forms.Form
+End Class

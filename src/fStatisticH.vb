@@ -1,0 +1,3 @@
+Public Class fStatisticH
+    Inherits System.Windows.Forms.Form
+End Class
