@@ -1,0 +1,36 @@
+''' <summary>The start: the licence check, the main window and its menus.</summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub LicenceCheckOpensActivationAndRefusesATypedKey()
+        Dim Main As fMain = My.MyProject.Forms.fMain
+        Dim Seen As fActivationA = Nothing
+        Watch(Function(F)
+                  If TypeOf F IsNot fActivationA Then Return False
+                  Seen = F
+                  Seen.tKey.Text = "AAAA-BBBB-CCCC-DDDD"
+                  Seen.bActivateN.PerformClick()
+                  Seen.Close()
+                  Return True
+              End Function)
+        Main.Show()
+        Dim Until As Date = Now.AddSeconds(20)
+        Do While Seen Is Nothing AndAlso Now < Until
+            Application.DoEvents()
+        Loop
+        Assert.NotNull(Seen)
+        Assert.False(Main.KeyA.IsRegistered)
+        Assert.Contains(Main.KeyA.ErrStr, Messages)
+        ' Left unregistered, the activation form closes the main window.
+        Assert.True(Main.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub StartBuildsTheMenus()
+        Dim Main As fMain = MainWindow()
+        Assert.Equal(13, Main.rGraph.Items.Count)
+        Assert.Equal({"Default Database", "Database By Wizard"}, Main.rDatabaseN.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
+        Assert.Equal({"MS Access", "MS SQL", "Oracle"}, Main.rDatabaseO.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
+        Assert.False(Main.rgGraph.Enabled)
+    End Sub
+End Class

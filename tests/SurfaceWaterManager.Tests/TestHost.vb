@@ -1,0 +1,76 @@
+Imports System.Reflection
+Imports SurfaceWaterManager.My
+
+''' <summary>
+''' Starts the program's main window behind the licence check the way a test may (KeyD switched
+''' off before the form is shown), answers the message boxes and dialogs that the jobs open, and
+''' makes databases from the program's own template.
+''' </summary>
+Public Module TestHost
+    ''' <summary>The texts of the message boxes shown since the last Watch().</summary>
+    Public Messages As New List(Of String)
+    ''' <summary>How the next message boxes are answered.</summary>
+    Public Answer As DialogResult = DialogResult.Yes
+    ''' <summary>Called with each other modal form that opens; it returns True when it dealt with it.</summary>
+    Public OnDialog As Func(Of Form, Boolean)
+    Private WithEvents Ticker As Timer
+    Private ReadOnly Handled As New HashSet(Of Form)
+
+    Public ReadOnly Folder As String = Path.GetDirectoryName(GetType(TestHost).Assembly.Location) & "\"
+
+    Public Sub Watch(Optional Dialog As Func(Of Form, Boolean) = Nothing)
+        Messages.Clear()
+        Answer = DialogResult.Yes
+        OnDialog = Dialog
+        If Ticker Is Nothing Then Ticker = New Timer With {.Interval = 50}
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If F.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
+                F.DialogResult = Answer
+            ElseIf F.Modal AndAlso OnDialog IsNot Nothing AndAlso Handled.Add(F) Then
+                OnDialog(F)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The main window, shown with the licence detection switched off by the test.</summary>
+    Public Function MainWindow() As fMain
+        Dim F As fMain = MyProject.Forms.fMain
+        If Not F.Visible Then
+            F.KeyD.Active = False
+            F.Show()
+            Application.DoEvents()
+            ApPath = Folder
+        End If
+        Return F
+    End Function
+
+    ''' <summary>A new MS Access database made as NewDBA makes it, then opened through SetDBA.</summary>
+    Public Function NewDatabase(Name As String) As fMain
+        Dim F As fMain = MainWindow()
+        Dim DB As String = Path.Combine(Path.GetTempPath(), Name & "-" & Guid.NewGuid().ToString("N") & ".MDB")
+        File.Copy(Folder & "Template.MDB", DB)
+        DBFile = DB
+        F.SetDBA()
+        F.GetData()
+        Return F
+    End Function
+
+    ''' <summary>Runs a statement on the active database.</summary>
+    Public Sub Execute(SQL As String)
+        mProcedure.ConnectionOpen()
+        mProcedure.ExecuteQuery(SQL)
+        mProcedure.ConnectionClose()
+    End Sub
+
+    ''' <summary>Reads a table from the active database.</summary>
+    Public Function Query(SQL As String) As DataTable
+        Dim DT As New DataTable
+        mFunction.GetData(DT, SQL)
+        Return DT
+    End Function
+End Module
