@@ -205,6 +205,8 @@ Namespace Global.SqliteStandIn
                     R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(ParseDate(Nx.Kids(0).Text.Replace("-", "/")))}) : I += 1
                 ElseIf Dl = Dialect.Oracle AndAlso T.IsWord("SysDate") Then
                     R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(Date.Now)})
+                ElseIf T.IsP("/") Then
+                    R.Add(New Tok With {.Kind = "P"c, .Lead = T.Lead, .Text = "* 1.0 /"}) ' / divides as real numbers, never as integers
                 ElseIf Dl = Dialect.Oracle AndAlso T.Kind = "S"c AndAlso T.Text = "" Then
                     R.Add(W("NULL", T.Lead)) ' Oracle keeps no empty text: '' is Null
                 Else
