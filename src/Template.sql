@@ -45,7 +45,9 @@ INSERT INTO Unit VALUES (8, 'cells/mL', 'cells per milliliter', 3);
 INSERT INTO Unit VALUES (9, 'mg/m³', 'milligrams per cubic meter', 3);
 
 -- The categories the program names: Field (1, profiles and stratification), Elevation (2, project level),
--- Flow (3) and the plankton (10 to 13). All locked, with their locked parameters.
+-- Flow (3) and the plankton (10 to 13). All locked; the parameters the program names are locked too. The
+-- plankton's Total is not: the database wizard (fDatabasePr) rewrites their sheets' unlocked parameters
+-- from column F, and one in 11 (13) must also be in 10 (12).
 INSERT INTO Category VALUES (1, -1, 'Field', 'B', 'C', 'D', 'E');
 INSERT INTO Category VALUES (2, -1, 'Elevation', '', 'B', '', '');
 INSERT INTO Category VALUES (3, -1, 'Flow', 'B', 'C', '', '');
@@ -57,10 +59,10 @@ INSERT INTO Category VALUES (13, -1, 'Phytoplankton Biomass', 'B', 'C', 'D', 'E'
 INSERT INTO CategoryD VALUES (1, -1, 'Temperature', 0, '°C', 0, 0, 0, 'F', NULL);
 INSERT INTO CategoryD VALUES (2, -1, 'Elevation', 1, '', 0, 0, 0, 'C', NULL);
 INSERT INTO CategoryD VALUES (3, -1, 'Flow', 3, '', 0, 0, 0, 'D', NULL);
-INSERT INTO CategoryD VALUES (10, -1, 'Total', 7, '', 0, 0, 0, 'F', NULL);
-INSERT INTO CategoryD VALUES (11, -1, 'Total', 6, '', 0, 0, 0, 'F', NULL);
-INSERT INTO CategoryD VALUES (12, -1, 'Total', 8, '', 0, 0, 0, 'F', NULL);
-INSERT INTO CategoryD VALUES (13, -1, 'Total', 9, '', 0, 0, 0, 'F', NULL);
+INSERT INTO CategoryD VALUES (10, 0, 'Total', 7, '', 0, 0, 0, 'F', NULL);
+INSERT INTO CategoryD VALUES (11, 0, 'Total', 6, '', 0, 0, 0, 'F', NULL);
+INSERT INTO CategoryD VALUES (12, 0, 'Total', 8, '', 0, 0, 0, 'F', NULL);
+INSERT INTO CategoryD VALUES (13, 0, 'Total', 9, '', 0, 0, 0, 'F', NULL);
 
 -- One table per category, named as it: ID, ProjectID (project-level rows), StationID (station-level rows),
 -- Date, depths, then per parameter its value and its "<" (below detection limit) flag.
