@@ -34,7 +34,7 @@ Namespace Global.SqliteStandIn
     End Class
 
     ''' <summary>Date and time as stored: sortable text, the same form everywhere.</summary>
-    Friend Module SqlText
+    Friend Module SqlTokens
         Public Const DateFormat As String = "yyyy-MM-dd HH:mm:ss"
         ReadOnly US As CultureInfo = CultureInfo.GetCultureInfo("en-US")
 
@@ -191,8 +191,8 @@ Namespace Global.SqliteStandIn
                 ElseIf Dl = Dialect.Jet AndAlso T.IsWord("IsNull") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "G"c Then
                     ' IsNull is an SQLite keyword: IsNull(x) becomes ((x) IS NULL).
                     R.Add(Group(New List(Of Tok) From {Group(Expr(Nx.Kids)), W("IS"), W("NULL")}, T.Lead)) : I += 1
-                ElseIf Dl = Dialect.Jet AndAlso T.IsWord("Date", "Now") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "G"c AndAlso Nx.Kids.Count = 0 Then
-                    R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(If(T.IsWord("Date"), Date.Today, Now))}) : I += 1
+                ElseIf Dl = Dialect.Jet AndAlso T.IsWord("Date") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "G"c AndAlso Nx.Kids.Count = 0 Then
+                    R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(Date.Today)}) : I += 1
                 ElseIf Dl = Dialect.Jet AndAlso T.IsWord("Round") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "G"c Then
                     R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = "JetRound"})
                 ElseIf Dl = Dialect.Jet AndAlso T.IsWord("True", "False") Then
@@ -415,7 +415,7 @@ Namespace Global.SqliteStandIn
 
         Function Open(File As String, FailIfMissing As Boolean) As SqliteConnection
             If Not Registered Then
-                For Each T In {GetType(FnYear), GetType(FnMonth), GetType(FnDay), GetType(FnLen), GetType(FnRound1), GetType(FnRound2), GetType(FnConcat)}
+                For Each T In {GetType(FnYear), GetType(FnMonth), GetType(FnDay), GetType(FnLen), GetType(FnRound), GetType(FnConcat)}
                     SqliteFunction.RegisterFunction(T)
                 Next
                 Registered = True
@@ -675,19 +675,11 @@ Namespace Global.SqliteStandIn
 
     ''' <summary>Jet rounds half to even.</summary>
     <SqliteFunction(Name:="JetRound", Arguments:=2, FuncType:=FunctionType.Scalar)>
-    Friend Class FnRound2 : Inherits SqliteFunction
+    Friend Class FnRound : Inherits SqliteFunction
         Public Overrides Function Invoke(A() As Object) As Object
             If A(0) Is Nothing OrElse IsDBNull(A(0)) Then Return DBNull.Value
             Dim N = If(A(1) Is Nothing OrElse IsDBNull(A(1)), 0, Convert.ToInt32(A(1)))
             Return Math.Round(Convert.ToDouble(A(0), CultureInfo.InvariantCulture), N, MidpointRounding.ToEven)
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="JetRound", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Friend Class FnRound1 : Inherits SqliteFunction
-        Public Overrides Function Invoke(A() As Object) As Object
-            If A(0) Is Nothing OrElse IsDBNull(A(0)) Then Return DBNull.Value
-            Return Math.Round(Convert.ToDouble(A(0), CultureInfo.InvariantCulture), MidpointRounding.ToEven)
         End Function
     End Class
 
