@@ -518,6 +518,10 @@ Namespace Global.SqliteStandIn
                 If T.IsWord("Count", "Len", "Length") Then Return GetType(Integer)
                 If T.IsWord("Year", "Month", "Day") Then Return GetType(Short)
                 If T.IsWord("Avg", "StDev") Then Return GetType(Double)
+                If T.IsWord("IIf") Then
+                    Dim Args = SplitCommas(E(1).Kids)
+                    If Args.Count = 3 Then Return If(TypeOfExpr(Args(1)), TypeOfExpr(Args(2)))
+                End If
             End If
             Return Nothing
         End Function
