@@ -92,6 +92,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         ''' <summary>Adds this chart to the package as a chart sheet.</summary>
+        Private Const ChartNs = "http://schemas.openxmlformats.org/drawingml/2006/chart"
+
         Friend Sub Write(Pkg As ExcelPackage)
             Dim Markers = _series.Items.Any(Function(S) S.MarkerStyle IsNot Nothing AndAlso CInt(S.MarkerStyle) = XlMarkerStyle.xlMarkerStyleCircle)
             Dim Sheet = Pkg.Workbook.Worksheets.AddChart(_name, ToEPPlus(CInt(ChartType), Markers))
@@ -99,11 +101,15 @@ Namespace Microsoft.Office.Interop.Excel
             Dim Scatter = TypeOf C Is ExcelScatterChart
             ' Series after the first take its categories, as Excel's category axis does.
             Dim FirstX = If(_series.Items.Count > 0, Ref(_series.Items(0).XValues), Nothing)
+            Dim NoX As New List(Of Integer)
             For Each S In _series.Items
                 Dim V = Ref(S.Values)
                 If V Is Nothing Then Continue For
                 Dim XV = Ref(S.XValues)
                 If XV Is Nothing AndAlso Not Scatter Then XV = FirstX
+                ' With no X values Excel numbers the points 1, 2, ...: the series is added with its own
+                ' values as X values, and those are taken out again below.
+                If XV Is Nothing Then NoX.Add(C.Series.Count) : XV = V
                 Dim E = C.Series.Add(V, XV)
                 If S.Name IsNot Nothing Then
                     Dim N = CStr(S.Name)
@@ -122,6 +128,16 @@ Namespace Microsoft.Office.Interop.Excel
                 End If
                 If S.Border.LineStyle IsNot Nothing AndAlso CInt(S.Border.LineStyle) = XlLineStyle.xlContinuous Then E.Border.LineStyle = eLineStyle.Solid
             Next
+            If NoX.Count > 0 Then
+                Dim Ns As New XmlNamespaceManager(C.ChartXml.NameTable)
+                Ns.AddNamespace("c", ChartNs)
+                Dim Sers = C.ChartXml.SelectNodes("//c:plotArea/*/c:ser", Ns)
+                For Each K In NoX
+                    For Each X In Sers(K).SelectNodes("c:cat|c:xVal", Ns).Cast(Of XmlNode)().ToList()
+                        X.ParentNode.RemoveChild(X)
+                    Next
+                Next
+            End If
             If Not HasLegend Then C.Legend.Remove()
             If TitleShown OrElse _title.Text <> "" Then C.Title.Text = If(_title.Text <> "", _title.Text, "Chart Title")
             If C.XAxis IsNot Nothing Then
@@ -138,7 +154,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Makes the category axis a date axis (time scale): c:catAx becomes c:dateAx.</summary>
         Private Shared Sub ToDateAxis(Xml As XmlDocument)
-            Const CNs = "http://schemas.openxmlformats.org/drawingml/2006/chart"
+            Const CNs = ChartNs
             Dim Ns As New XmlNamespaceManager(Xml.NameTable)
             Ns.AddNamespace("c", CNs)
             Dim Cat = Xml.SelectSingleNode("//c:plotArea/c:catAx", Ns)
