@@ -134,10 +134,18 @@ Namespace Microsoft.Office.Interop.Excel
             For Each S In Items
                 Pkg.Workbook.Worksheets.MoveToEnd(SheetName(S))
             Next
-            Dim A = TryCast(Active, Worksheet)
-            If A Is Nothing Then A = WorksheetItems().FirstOrDefault()
-            If A IsNot Nothing Then A.X.Select()
+            ' The active sheet is the tab the file opens on.
+            Dim A = If(Active, Items(0))
+            For Each S In Items
+                Dim X = If(TypeOf S Is Worksheet, DirectCast(S, Worksheet).X, DirectCast(S, Chart).Written)
+                Dim V = TryCast(X.WorksheetXml.GetElementsByTagName("sheetView", MainNs).Item(0), Xml.XmlElement)
+                If V IsNot Nothing Then V.SetAttribute("tabSelected", If(S Is A, "1", "0"))
+            Next
+            Dim BookView = TryCast(Pkg.Workbook.WorkbookXml.GetElementsByTagName("workbookView", MainNs).Item(0), Xml.XmlElement)
+            If BookView IsNot Nothing Then BookView.SetAttribute("activeTab", Items.IndexOf(A).ToString())
         End Sub
+
+        Private Const MainNs = "http://schemas.openxmlformats.org/spreadsheetml/2006/main"
     End Class
 
     ''' <summary>Workbook.Worksheets: Count, Item (by number from 1 or by name) and Add(Before, After).</summary>
