@@ -88,7 +88,9 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>A series formula "=Data!B3:B40" as an address "Data!B3:B40"; Nothing when unset.</summary>
         Private Shared Function Ref(F As Object) As String
             If F Is Nothing OrElse CStr(F) = "" Then Return Nothing
-            Return CStr(F).TrimStart("="c).Replace(" ", "")
+            Dim A = CStr(F).TrimStart("="c).Replace(" ", "")
+            ' A union of areas is written in parentheses, as Excel writes it in a chart.
+            Return If(A.Contains(",") AndAlso Not A.StartsWith("("), "(" & A & ")", A)
         End Function
 
         ''' <summary>Adds this chart to the package as a chart sheet.</summary>
@@ -101,7 +103,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim Scatter = TypeOf C Is ExcelScatterChart
             ' Series after the first take its categories, as Excel's category axis does.
             Dim FirstX = If(_series.Items.Count > 0, Ref(_series.Items(0).XValues), Nothing)
-            Dim NoX As New List(Of Integer)
+            Dim NoX As New List(Of Integer), TextX As New List(Of Integer)
             For Each S In _series.Items
                 Dim V = Ref(S.Values)
                 If V Is Nothing Then Continue For
@@ -110,6 +112,7 @@ Namespace Microsoft.Office.Interop.Excel
                 ' With no X values Excel numbers the points 1, 2, ...: the series is added with its own
                 ' values as X values, and those are taken out again below.
                 If XV Is Nothing Then NoX.Add(C.Series.Count) : XV = V
+                If Not Scatter AndAlso IsText(Pkg, XV) Then TextX.Add(C.Series.Count)
                 Dim E = C.Series.Add(V, XV)
                 If S.Name IsNot Nothing Then
                     Dim N = CStr(S.Name)
@@ -128,7 +131,7 @@ Namespace Microsoft.Office.Interop.Excel
                 End If
                 If S.Border.LineStyle IsNot Nothing AndAlso CInt(S.Border.LineStyle) = XlLineStyle.xlContinuous Then E.Border.LineStyle = eLineStyle.Solid
             Next
-            If NoX.Count > 0 Then
+            If NoX.Count > 0 OrElse TextX.Count > 0 Then
                 Dim Ns As New XmlNamespaceManager(C.ChartXml.NameTable)
                 Ns.AddNamespace("c", ChartNs)
                 Dim Sers = C.ChartXml.SelectNodes("//c:plotArea/*/c:ser", Ns)
@@ -136,6 +139,14 @@ Namespace Microsoft.Office.Interop.Excel
                     For Each X In Sers(K).SelectNodes("c:cat|c:xVal", Ns).Cast(Of XmlNode)().ToList()
                         X.ParentNode.RemoveChild(X)
                     Next
+                Next
+                ' Text categories are a string reference.
+                For Each K In TextX.Except(NoX)
+                    Dim NumRef = Sers(K).SelectSingleNode("c:cat/c:numRef", Ns)
+                    If NumRef Is Nothing Then Continue For
+                    Dim StrRef = C.ChartXml.CreateElement("c", "strRef", ChartNs)
+                    Do While NumRef.HasChildNodes : StrRef.AppendChild(NumRef.FirstChild) : Loop
+                    NumRef.ParentNode.ReplaceChild(StrRef, NumRef)
                 Next
             End If
             If Not HasLegend Then C.Legend.Remove()
@@ -151,6 +162,15 @@ Namespace Microsoft.Office.Interop.Excel
             If _axes(0).CategoryType IsNot Nothing AndAlso CInt(_axes(0).CategoryType) = XlCategoryType.xlTimeScale Then ToDateAxis(C.ChartXml)
             Written = Sheet
         End Sub
+
+        ''' <summary>True when the first cell of a reference such as "Data!B1:C1" holds text.</summary>
+        Private Shared Function IsText(Pkg As ExcelPackage, Address As String) As Boolean
+            Dim P = Address.Trim("("c, ")"c).Split(","c)(0).Split("!"c)
+            If P.Length <> 2 Then Return False
+            Dim A As New ExcelAddress(P(1))
+            Dim WS = Pkg.Workbook.Worksheets(P(0).Trim("'"c))
+            Return WS IsNot Nothing AndAlso TypeOf WS.Cells(A.Start.Row, A.Start.Column).Value Is String
+        End Function
 
         ''' <summary>Makes the category axis a date axis (time scale): c:catAx becomes c:dateAx.</summary>
         Private Shared Sub ToDateAxis(Xml As XmlDocument)
