@@ -13,6 +13,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' set on all cells go into it; Nothing once it has been split or for a sheet read from a file.</summary>
         Private AllColumns As ExcelColumn
         Private ReadOnly IsNew As Boolean
+        ''' <summary>Set once a column has a record of its own (width, format, deletion).</summary>
+        Private ColumnsTouched As Boolean
 
         Friend Sub New(Book As Workbook, X As ExcelWorksheet, IsNew As Boolean)
             Me.Book = Book : Me.X = X : Me.IsNew = IsNew
@@ -93,9 +95,19 @@ Namespace Microsoft.Office.Interop.Excel
             Return N
         End Function
 
+        ''' <summary>Column C of the sheet, for its width (EPPlus splits a record spanning several columns).</summary>
+        Friend Function Column(C As Integer) As ExcelColumn
+            ColumnsTouched = True
+            Return X.Column(C)
+        End Function
+
+        Friend Sub TouchColumns()
+            ColumnsTouched = True
+        End Sub
+
         ''' <summary>The column record spanning the whole sheet (see AllColumns), or Nothing.</summary>
         Friend Function SheetColumns() As ExcelColumn
-            If AllColumns Is Nothing AndAlso IsNew AndAlso X.Dimension Is Nothing Then
+            If AllColumns Is Nothing AndAlso IsNew AndAlso Not ColumnsTouched AndAlso X.Dimension Is Nothing Then
                 Dim First = X.Column(1)
                 If First.ColumnMin = 1 AndAlso First.ColumnMax = 1 Then
                     First.ColumnMax = MaxColumns
@@ -134,7 +146,11 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>The EPPlus cells of this range, for formats.</summary>
         Friend ReadOnly Property XR As ExcelRange
             Get
-                If WholeColumns AndAlso WholeRows Then Sheet.SheetColumns()
+                If WholeColumns AndAlso WholeRows Then
+                    Sheet.SheetColumns()
+                ElseIf WholeColumns Then
+                    Sheet.TouchColumns()
+                End If
                 Return Sheet.X.Cells(R1, C1, R2, C2)
             End Get
         End Property
@@ -289,6 +305,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Deletes whole columns or whole rows; the cells after them move up or left.</summary>
         Public Sub Delete()
             If WholeColumns Then
+                Sheet.TouchColumns()
                 Sheet.X.DeleteColumn(C1, C2 - C1 + 1)
             ElseIf WholeRows Then
                 Sheet.X.DeleteRow(R1, R2 - R1 + 1)
@@ -359,7 +376,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Column width in characters; on all cells it is every column's width.</summary>
         Public Property ColumnWidth As Object
             Get
-                Return Sheet.X.Column(C1).Width
+                Return Sheet.Column(C1).Width
             End Get
             Set(value As Object)
                 Dim W = CDbl(value)
@@ -369,10 +386,10 @@ Namespace Microsoft.Office.Interop.Excel
                     If All IsNot Nothing Then
                         All.Width = W
                     ElseIf Sheet.X.Dimension IsNot Nothing Then
-                        For C = 1 To Sheet.X.Dimension.End.Column : Sheet.X.Column(C).Width = W : Next
+                        For C = 1 To Sheet.X.Dimension.End.Column : Sheet.Column(C).Width = W : Next
                     End If
                 Else
-                    For C = C1 To C2 : Sheet.X.Column(C).Width = W : Next
+                    For C = C1 To C2 : Sheet.Column(C).Width = W : Next
                 End If
             End Set
         End Property
@@ -382,7 +399,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim Last = C2
             If WholeRows Then Last = If(Sheet.X.Dimension Is Nothing, 0, Sheet.X.Dimension.End.Column)
             For C = C1 To Last
-                Sheet.X.Column(C).AutoFit()
+                Sheet.Column(C).AutoFit()
             Next
         End Sub
     End Class
