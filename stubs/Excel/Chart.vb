@@ -160,6 +160,7 @@ Namespace Microsoft.Office.Interop.Excel
                 C.YAxis.Title.Rotation = 270
             End If
             If _axes(0).CategoryType IsNot Nothing AndAlso CInt(_axes(0).CategoryType) = XlCategoryType.xlTimeScale Then ToDateAxis(C.ChartXml)
+            LineBreaks(C.ChartXml)
             Written = Sheet
         End Sub
 
@@ -171,6 +172,23 @@ Namespace Microsoft.Office.Interop.Excel
             Dim WS = Pkg.Workbook.Worksheets(P(0).Trim("'"c))
             Return WS IsNot Nothing AndAlso TypeOf WS.Cells(A.Start.Row, A.Start.Column).Value Is String
         End Function
+
+        ''' <summary>A title with Chr(13) or Chr(10) in it gets one paragraph per line, as Excel shows it.</summary>
+        Private Shared Sub LineBreaks(Xml As XmlDocument)
+            Const A = "http://schemas.openxmlformats.org/drawingml/2006/main"
+            For Each T In Xml.GetElementsByTagName("t", A).Cast(Of XmlElement)().ToList()
+                Dim Lines = T.InnerText.Replace(vbCrLf, vbCr).Split(ChrW(13), ChrW(10))
+                Dim P = T.ParentNode?.ParentNode
+                If Lines.Length < 2 OrElse P Is Nothing OrElse P.LocalName <> "p" Then Continue For
+                T.InnerText = Lines(0)
+                Dim After = P
+                For Each L In Lines.Skip(1)
+                    Dim Copy = P.CloneNode(True)
+                    DirectCast(Copy, XmlElement).GetElementsByTagName("t", A)(0).InnerText = L
+                    After = P.ParentNode.InsertAfter(Copy, After)
+                Next
+            Next
+        End Sub
 
         ''' <summary>Makes the category axis a date axis (time scale): c:catAx becomes c:dateAx.</summary>
         Private Shared Sub ToDateAxis(Xml As XmlDocument)
