@@ -216,7 +216,8 @@ Namespace Microsoft.Office.Interop.Excel
                     Cell.Value = Nothing
                 ElseIf S.StartsWith("'") Then
                     Cell.Value = S.Substring(1) : Cell.Style.QuotePrefix = True
-                ElseIf Double.TryParse(S, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, D) Then
+                ElseIf Double.TryParse(S, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, D) _
+                       AndAlso Not Double.IsNaN(D) AndAlso Not Double.IsInfinity(D) Then
                     Cell.Value = D
                 ElseIf DateEntry.IsMatch(S) AndAlso Date.TryParse(S.Replace("-", "/"), Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.AllowWhiteSpaces, T) Then
                     SetDate(Cell, T)
