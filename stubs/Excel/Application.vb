@@ -34,7 +34,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly Open_ As New List(Of Workbook)
 
         ''' <summary>A new workbook with three empty worksheets, Sheet1 to Sheet3, as Excel makes one.</summary>
-        Public Function Add(Optional Template As Object = Nothing) As Workbook
+        Public Function Add() As Workbook
             Dim B As New Workbook(Me, New ExcelPackage(), Nothing)
             For I = 1 To 3
                 B.NewWorksheet(B.Items.Count)
