@@ -46,7 +46,7 @@ Public Class fActivationA
             My.Application.DoEvents()
         End If
 
-        If IIf(Online, KeyA.ActivateLicense(tKey.Text), KeyA.ActivateCode(tCode.Text)) Then
+        If If(Online, KeyA.ActivateLicense(tKey.Text), KeyA.ActivateCode(tCode.Text)) Then
             MsgBox("Activation Complete.", MsgBoxStyle.Information)
             fMain.rActivationD.Enabled = KeyA.IsRegistered
             Me.Close()
