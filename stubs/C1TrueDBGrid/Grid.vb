@@ -468,9 +468,13 @@ Namespace C1.Win.C1TrueDBGrid
             SyncRows(True)
         End Sub
 
+        Private _syncNeeded As Boolean
+
+        ' Brings the DataGridView's line count to the rows', at once or (during an edit or an event,
+        ' or when asked) once the current message is done.
         Private Sub SyncRows(Optional later As Boolean = False)
             If later OrElse Dgv.IsCurrentCellInEditMode OrElse Dgv.InEvent > 0 Then
-                If Not IsHandleCreated Then Return
+                _syncNeeded = True
                 If IsHandleCreated AndAlso Not _syncPending Then
                     _syncPending = True
                     BeginInvoke(New Action(AddressOf SyncRowsLater))
@@ -482,10 +486,12 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub SyncRowsLater()
             _syncPending = False
-            SyncRows()
+            If Dgv.IsCurrentCellInEditMode OrElse Dgv.InEvent > 0 Then Return
+            If _syncNeeded Then SyncRowsNow()
         End Sub
 
         Private Sub SyncRowsNow()
+            _syncNeeded = False
             Dim n = RowCountInView + If(_allowAddNew AndAlso IsBound, 1, 0)
             If Dgv.Columns.Count = 0 Then n = 0
             If Dgv.RowCount <> n Then
@@ -731,6 +737,7 @@ Namespace C1.Win.C1TrueDBGrid
             If newRow <> r Then
                 If Dgv.IsCurrentCellInEditMode AndAlso Not Dgv.EndEdit() Then Return False
                 If Not CommitRow() Then Return False
+                DropUntypedNewRow()
             End If
             Return True
         End Function
@@ -767,6 +774,13 @@ Namespace C1.Win.C1TrueDBGrid
                     Dim ce As New CancelEventArgs
                     RaiseEvent BeforeInsert(Me, ce)
                     If ce.Cancel Then e.Cancel = True : Return
+                    ' The new row exists from here on (with the columns' defaults); it goes into the
+                    ' table when it is left with something typed, and is dropped otherwise.
+                    If IsBound AndAlso NewRow Is Nothing AndAlso e.RowIndex = RowCountInView Then
+                        NewRow = Table.NewRow()
+                        ApplyDefaults(NewRow)
+                        SyncRows(True)
+                    End If
                 End If
                 Dim be As New BeforeColEditEventArgs(Columns(e.ColumnIndex).Display, e.ColumnIndex)
                 RaiseEvent BeforeColEdit(Me, be)
@@ -838,6 +852,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub Dgv_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles Dgv.CellEndEdit
             FinishCommit(e.RowIndex, e.ColumnIndex)
+            If _syncNeeded Then SyncRows(True)
         End Sub
 
         ' After the value is stored: AfterColUpdate (a drop-down column first moves its drop-down to the row picked).
@@ -928,7 +943,13 @@ Namespace C1.Win.C1TrueDBGrid
         Private Sub Dgv_Leave(sender As Object, e As EventArgs) Handles Dgv.Leave
             If _suppress > 0 Then Return
             If Dgv.IsCurrentCellInEditMode Then Dgv.EndEdit()
-            CommitRow()
+            If CommitRow() Then DropUntypedNewRow()
+        End Sub
+
+        Private Sub DropUntypedNewRow()
+            If NewRow Is Nothing OrElse _rowDirty Then Return
+            NewRow = Nothing
+            SyncRows(True)
         End Sub
 
         Friend Function DeleteSelectedByKey() As Boolean

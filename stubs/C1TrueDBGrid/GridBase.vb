@@ -5,6 +5,7 @@ Namespace C1.Win.C1TrueDBGrid
 
     Public MustInherit Class GridBase
         Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Private _source As Object
         Private _table As DataTable
@@ -92,6 +93,13 @@ Namespace C1.Win.C1TrueDBGrid
                 _columns.Reset(MakeColumns())
                 ColumnsChanged()
             End If
+        End Sub
+
+        ' The designer files bracket their settings with these; nothing waits for them.
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
         Friend MustOverride Sub Bind()
