@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+d4e6a9824ff6ff7fd7355a8c7bf7dc2594753351"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+b3b875e2379f71f4bcc6c623a17d94b5bdebfb02"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
