@@ -11,8 +11,10 @@
 '     <AxisX Min="" Max="" Reversed="False" Grid="False" Text="" />   (AxisY alike)
 '     <Group Type="XYPlot|Bar|Area|Pie" Stacked="False" Series="0" Trends="0" NumTerms="2" TrendColor="" />
 '     <Label Name="" Text="" X="" Y="" Width="" Height="" Compass="East|West|North|South|Center"
-'            Rotation="Rotate0|Rotate270|Rotate90" ForeColor="" BackColor="" Bold="False" Size="" Visible="True" />
+'            Rotation="Rotate0|Rotate270|Rotate90" ForeColor="" BackColor="" Border="" Bold="False" Size="" Visible="True" />
+'     <Series Label="" Color="" Pattern="Solid" Shape="Box" Thickness="1" />   (one per designer series)
 '     <Zone Name="" BackColor="" Visible="False" />
+'     <ValueLabel Value="" Text="" />   (annotations of the X axis)
 '   </Chart>
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
@@ -127,6 +129,8 @@ Namespace C1.Win.C1Chart
                     Case "Label"
                         Dim L As Label = ChartLabels.LabelsCollection.AddNewLabel()
                         L.Name = E.GetAttribute("Name")
+                        L.Compass = CompassEnum.East
+                        If E.HasAttribute("Border") Then L.Border = ColorTranslator.FromHtml(E.GetAttribute("Border"))
                         L.Text = E.GetAttribute("Text")
                         L.AttachMethodData.X = Num(E, "X")
                         L.AttachMethodData.Y = Num(E, "Y")
@@ -140,6 +144,18 @@ Namespace C1.Win.C1Chart
                             L.Style.Font = New Font(Font.FontFamily, Sz, If(E.GetAttribute("Bold") = "True", FontStyle.Bold, FontStyle.Regular))
                         End If
                         If E.HasAttribute("Visible") Then L.Visible = CBool(E.GetAttribute("Visible"))
+                    Case "Series"
+                        Dim S As ChartDataSeries = ChartGroups(0).ChartData.SeriesList.AddNewSeries()
+                        S.Label = E.GetAttribute("Label")
+                        If E.HasAttribute("Color") Then
+                            S.FillStyle.Color1 = ColorTranslator.FromHtml(E.GetAttribute("Color"))
+                            S.SymbolStyle.Color = S.FillStyle.Color1
+                        End If
+                        If E.HasAttribute("Pattern") Then S.LineStyle.Pattern = CType([Enum].Parse(GetType(LinePatternEnum), E.GetAttribute("Pattern")), LinePatternEnum)
+                        If E.HasAttribute("Shape") Then S.SymbolStyle.Shape = CType([Enum].Parse(GetType(SymbolShapeEnum), E.GetAttribute("Shape")), SymbolShapeEnum)
+                        If E.HasAttribute("Thickness") Then S.LineStyle.Thickness = Num(E, "Thickness")
+                    Case "ValueLabel"
+                        ChartArea.AxisX.ValueLabels.Add(Val(E.GetAttribute("Value")), E.GetAttribute("Text"))
                     Case "Zone"
                         Dim Z As New AlarmZone With {.Name = E.GetAttribute("Name")}
                         If E.HasAttribute("BackColor") Then Z.BackColor = ColorTranslator.FromHtml(E.GetAttribute("BackColor"))
@@ -286,8 +302,10 @@ Namespace C1.Win.C1Chart
             End If
             If DMin > DMax Then Dim T As Double = DMin : DMin = DMax : DMax = T
             Dim Unit As Double = NiceStep((DMax - DMin) / Math.Max(2, Math.Min(10, Length \ 50)))
-            If A.AutoMin Then DMin = Math.Floor(DMin / Unit + 0.000000001) * Unit
-            If A.AutoMax Then DMax = Math.Ceiling(DMax / Unit - 0.000000001) * Unit
+            ' A time axis annotated by value labels keeps the data extent; others round out to the step.
+            Dim Exact As Boolean = A.ValueLabels.Any(Function(V) V.Appearance = ValueLabelAppearanceEnum.Standard AndAlso V.Text <> "")
+            If A.AutoMin AndAlso Not Exact Then DMin = Math.Floor(DMin / Unit + 0.000000001) * Unit
+            If A.AutoMax AndAlso Not Exact Then DMax = Math.Ceiling(DMax / Unit - 0.000000001) * Unit
             If DMax <= DMin Then DMax = DMin + Unit
             A.ShownMin = DMin : A.ShownMax = DMax : A.ShownUnit = Unit
         End Sub
@@ -303,6 +321,12 @@ Namespace C1.Win.C1Chart
         Private Sub DataExtent(A As Axis, ByRef DMin As Double, ByRef DMax As Double)
             Dim List = Shown()
             If Not A.IsX AndAlso Group.ChartType <> Chart2DTypeEnum.XYPlot AndAlso List.Count > 0 Then DMin = 0 : DMax = 0
+            If Not A.IsX AndAlso Group.Stacked AndAlso Group.ChartType = Chart2DTypeEnum.Bar Then
+                For Each Sum In List.SelectMany(Function(S) S.PointData).GroupBy(Function(P) P.X).Select(Function(Gr) Gr.Sum(Function(P) CDbl(P.Y)))
+                    DMin = Math.Min(DMin, Sum) : DMax = Math.Max(DMax, Sum)
+                Next
+                Return
+            End If
             If Not A.IsX AndAlso Group.Stacked AndAlso Group.ChartType <> Chart2DTypeEnum.XYPlot Then
                 For Each Tp In StackedTops(List)
                     For Each P In Tp
@@ -318,7 +342,16 @@ Namespace C1.Win.C1Chart
                     DMin = Math.Min(DMin, V) : DMax = Math.Max(DMax, V)
                 Next
             Next
-            If A.IsX AndAlso Group.ChartType = Chart2DTypeEnum.Bar AndAlso DMin <= DMax Then DMin -= 0.5 : DMax += 0.5
+            If A.IsX AndAlso Group.ChartType = Chart2DTypeEnum.Bar AndAlso DMin <= DMax Then
+                ' Room for half a bar at each end: half the closest spacing of the X values.
+                Dim Xs = List.SelectMany(Function(S) S.PointData.Select(Function(P) CDbl(P.X))).Distinct().OrderBy(Function(X) X).ToArray()
+                Dim Pad As Double = Double.MaxValue
+                For I As Integer = 1 To Xs.Length - 1
+                    Pad = Math.Min(Pad, (Xs(I) - Xs(I - 1)) / 2)
+                Next
+                If Pad = Double.MaxValue Then Pad = 0.5
+                DMin -= Pad : DMax += Pad
+            End If
         End Sub
 
         ' Cumulative tops of stacked series: each point sits on the previous top at its X.
@@ -555,16 +588,26 @@ Namespace C1.Win.C1Chart
         Private Sub DrawBars(G As Graphics, Plot As Rectangle)
             Dim List = Shown()
             If List.Count = 0 Then Return
-            Dim AX = ChartArea.AxisX
-            Dim Slot As Double = Plot.Width / Math.Max(1, AX.ShownMax - AX.ShownMin) * 0.8
-            Dim BW As Single = CSng(Math.Max(2, Slot / List.Count))
+            ' A bar slot is 80 % of the closest spacing of the X values.
+            Dim Xs = List.SelectMany(Function(S) S.PointData.Select(Function(P) ToPixel(P.X, 0).X)).Distinct().OrderBy(Function(X) X).ToArray()
+            Dim Gap As Single = Plot.Width / 10.0F
+            For I As Integer = 1 To Xs.Length - 1
+                If Xs(I) - Xs(I - 1) > 0.5F Then Gap = Math.Min(Gap, Xs(I) - Xs(I - 1))
+            Next
+            Dim Slot As Single = Math.Max(2, Gap * 0.8F)
+            Dim BW As Single = If(Group.Stacked, Slot, Math.Max(1, Slot / List.Count))
             Dim Base As Double = Math.Max(ChartArea.AxisY.ShownMin, Math.Min(0, ChartArea.AxisY.ShownMax))
+            Dim Level As New Dictionary(Of Single, Double)
             For I As Integer = 0 To List.Count - 1
                 Using B As New SolidBrush(List(I).FillStyle.Color1)
                     For Each Q In List(I).PointData
-                        Dim A = ToPixel(Q.X, Q.Y), Z = ToPixel(Q.X, Base)
-                        Dim X As Single = CSng(A.X - Slot / 2 + I * BW)
-                        G.FillRectangle(B, X, Math.Min(A.Y, Z.Y), BW - 1, Math.Abs(Z.Y - A.Y))
+                        Dim Y0 As Double = Base
+                        If Group.Stacked AndAlso Level.ContainsKey(Q.X) Then Y0 = Level(Q.X)
+                        Dim Y1 As Double = If(Group.Stacked, Y0 + Q.Y, Q.Y)
+                        If Group.Stacked Then Level(Q.X) = Y1
+                        Dim A = ToPixel(Q.X, Y1), Z = ToPixel(Q.X, Y0)
+                        Dim X As Single = If(Group.Stacked, A.X - Slot / 2, A.X - Slot / 2 + I * BW)
+                        G.FillRectangle(B, X, Math.Min(A.Y, Z.Y), Math.Max(1, BW - 1), Math.Abs(Z.Y - A.Y))
                     Next
                 End Using
             Next
@@ -709,6 +752,11 @@ Namespace C1.Win.C1Chart
                 If Not L.Style.BackColor.IsEmpty AndAlso L.Style.BackColor.A > 0 Then
                     Using BB As New SolidBrush(L.Style.BackColor)
                         G.FillRectangle(BB, R)
+                    End Using
+                End If
+                If Not L.Border.IsEmpty Then
+                    Using BP As New Pen(L.Border)
+                        G.DrawRectangle(BP, R.X, R.Y, R.Width, R.Height)
                     End Using
                 End If
                 If L.Text = "" Then Continue For

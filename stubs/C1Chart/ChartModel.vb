@@ -360,17 +360,19 @@ Namespace C1.Win.C1Chart
     End Class
 
     Public Class PlotArea
-        Friend Rect As Rectangle
+        Friend Rect As Rectangle, Chart As C1Chart
         Public ReadOnly Property AlarmZones As New AlarmZonesCollection
 
         Public ReadOnly Property Location As Point
             Get
+                Chart.EnsureLayout()
                 Return Rect.Location
             End Get
         End Property
 
         Public ReadOnly Property Size As Size
             Get
+                Chart.EnsureLayout()
                 Return Rect.Size
             End Get
         End Property
@@ -380,7 +382,7 @@ Namespace C1.Win.C1Chart
         Friend Chart As C1Chart
         Friend LocationSet As Boolean, SizeSet As Boolean, Rect As Rectangle
         ' Space kept inside the area around the plot for the axis annotations and the axis titles.
-        Friend Margins As New System.Windows.Forms.Padding(34, 8, 12, 26)
+        Friend Margins As New System.Windows.Forms.Padding(34, 20, 12, 26)
         Private mLocation As Point, mSize As Size
         Public ReadOnly Property AxisX As Axis
         Public ReadOnly Property AxisY As Axis
@@ -391,6 +393,7 @@ Namespace C1.Win.C1Chart
             AxisX = New Axis With {.Chart = C, .IsX = True}
             AxisY = New Axis With {.Chart = C, .IsX = False}
             AxisX.GridMajor.Visible = False
+            PlotArea.Chart = C
         End Sub
 
         Public Property Location As Point
@@ -439,7 +442,9 @@ Namespace C1.Win.C1Chart
         Public Property Name As String = ""
         Public Property Text As String = ""
         Public Property Visible As Boolean = True
-        Public Property Compass As CompassEnum = CompassEnum.East
+        ' Labels made by code sit above their point; the designer state gives its own labels a side.
+        Public Property Compass As CompassEnum = CompassEnum.North
+        Friend Border As Color = Color.Empty
         Public ReadOnly Property AttachMethodData As New AttachMethodData
         Public ReadOnly Property Style As New Style
 
@@ -471,7 +476,7 @@ Namespace C1.Win.C1Chart
                     If String.Equals(L.Name, name, StringComparison.OrdinalIgnoreCase) Then Return L
                 Next
                 ' A named label the designer state did not hold is made, ahead of the unnamed ones.
-                Dim N As New Label With {.Chart = Chart, .Name = name}
+                Dim N As New Label With {.Chart = Chart, .Name = name, .Compass = CompassEnum.East}
                 Dim I As Integer = 0
                 While I < Count AndAlso MyBase.Item(I).Name <> ""
                     I += 1

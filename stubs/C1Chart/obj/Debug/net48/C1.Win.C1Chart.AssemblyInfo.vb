@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+b3b875e2379f71f4bcc6c623a17d94b5bdebfb02"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+58c1f8c6826c751ac01806cca5c0e9891e6e3187"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("C1.Win.C1Chart"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
