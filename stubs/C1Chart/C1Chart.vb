@@ -72,14 +72,37 @@ Namespace C1.Win.C1Chart
             Using G As Graphics = Graphics.FromImage(B)
                 Render(G)
             End Using
+            ' The callers mostly drop the image at once; its pixel memory is told to the collector.
+            B.Tag = New Pressure(CLng(B.Width) * B.Height * 3)
             Invalidate()
             Return B
         End Function
+
+        Private Class Pressure
+            Private ReadOnly Bytes As Long
+            Sub New(N As Long)
+                Bytes = N : GC.AddMemoryPressure(N)
+            End Sub
+            Protected Overrides Sub Finalize()
+                GC.RemoveMemoryPressure(Bytes)
+            End Sub
+        End Class
 
         Public Sub SaveImage(fileName As String, format As Imaging.ImageFormat)
             Using B As Image = GetImage()
                 B.Save(fileName, format)
             End Using
+        End Sub
+
+        ' Hover and click handlers change labels and colours; show what they did.
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            MyBase.OnClick(e)
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)

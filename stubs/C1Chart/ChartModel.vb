@@ -57,31 +57,86 @@ Namespace C1.Win.C1Chart
         Center = 4
     End Enum
 
+    ' A part of the chart that has it repainted when the callers change it.
+    Public MustInherit Class ChartPart
+        Friend Notify As Action
+
+        Protected Sub Changed()
+            If Notify IsNot Nothing Then Notify()
+        End Sub
+    End Class
+
     '---------------------------------------------------------------- styles
     Public Class ChartLineStyle
+        Inherits ChartPart
         Friend ColorSet As Boolean
-        Private mColor As Color = Color.Black
-        Public Property Pattern As LinePatternEnum = LinePatternEnum.Solid
-        Public Property Thickness As Integer = 1
+        Private mColor As Color = Color.Black, mPattern As LinePatternEnum = LinePatternEnum.Solid, mThickness As Integer = 1
+
+        Public Property Pattern As LinePatternEnum
+            Get
+                Return mPattern
+            End Get
+            Set(value As LinePatternEnum)
+                mPattern = value : Changed()
+            End Set
+        End Property
+
+        Public Property Thickness As Integer
+            Get
+                Return mThickness
+            End Get
+            Set(value As Integer)
+                mThickness = value : Changed()
+            End Set
+        End Property
+
         Public Property Color As Color
             Get
                 Return mColor
             End Get
             Set(value As Color)
-                mColor = value : ColorSet = True
+                mColor = value : ColorSet = True : Changed()
             End Set
         End Property
     End Class
 
     Public Class ChartSymbolStyle
-        Public Property Shape As SymbolShapeEnum = SymbolShapeEnum.Box
+        Inherits ChartPart
+        Private mShape As SymbolShapeEnum = SymbolShapeEnum.Box, mColor As Color = Color.Black
         Public Property Size As Integer = 5
-        Public Property Color As Color = Color.Black
         Public Property OutlineColor As Color = Color.Empty
+
+        Public Property Shape As SymbolShapeEnum
+            Get
+                Return mShape
+            End Get
+            Set(value As SymbolShapeEnum)
+                mShape = value : Changed()
+            End Set
+        End Property
+
+        Public Property Color As Color
+            Get
+                Return mColor
+            End Get
+            Set(value As Color)
+                mColor = value : Changed()
+            End Set
+        End Property
     End Class
 
     Public Class ChartFillStyle
-        Public Property Color1 As Color = Color.Gray
+        Inherits ChartPart
+        Private mColor1 As Color = Color.Gray
+
+        Public Property Color1 As Color
+            Get
+                Return mColor1
+            End Get
+            Set(value As Color)
+                mColor1 = value : Changed()
+            End Set
+        End Property
     End Class
 
     Public Class Style
@@ -97,14 +152,28 @@ Namespace C1.Win.C1Chart
     End Class
 
     Public Class ChartDataSeries
+        Inherits ChartPart
+        Private mFitType As FitTypeEnum = FitTypeEnum.Line
         Public ReadOnly Property PointData As New PointDataCollection
         Public ReadOnly Property LineStyle As New ChartLineStyle
         Public ReadOnly Property SymbolStyle As New ChartSymbolStyle
         Public ReadOnly Property FillStyle As New ChartFillStyle
-        Public Property FitType As FitTypeEnum = FitTypeEnum.Line
         Public Property Label As String = ""
         Public Property Tag As Object
         Public Property Visible As Boolean = True
+
+        Friend Sub New(N As Action)
+            Notify = N : LineStyle.Notify = N : SymbolStyle.Notify = N : FillStyle.Notify = N
+        End Sub
+
+        Public Property FitType As FitTypeEnum
+            Get
+                Return mFitType
+            End Get
+            Set(value As FitTypeEnum)
+                mFitType = value : Changed()
+            End Set
+        End Property
 
         ' Line colour: the line's own colour when one was given, otherwise the series colour.
         Friend ReadOnly Property DrawColor As Color
@@ -116,6 +185,7 @@ Namespace C1.Win.C1Chart
 
     Public Class ChartDataSeriesCollection
         Inherits System.Collections.ObjectModel.Collection(Of ChartDataSeries)
+        Friend Notify As Action
 
         ' Default colours a new series takes, by its index.
         Friend Shared ReadOnly Palette As Color() = {
@@ -125,7 +195,7 @@ Namespace C1.Win.C1Chart
             Color.FromArgb(100, 200, 120), Color.FromArgb(250, 200, 40), Color.FromArgb(180, 140, 220), Color.FromArgb(100, 220, 230)}
 
         Public Function AddNewSeries() As ChartDataSeries
-            Dim S As New ChartDataSeries
+            Dim S As New ChartDataSeries(Notify)
             Dim C As Color = Palette(Count Mod Palette.Length)
             S.FillStyle.Color1 = C
             S.SymbolStyle.Color = C
@@ -210,9 +280,25 @@ Namespace C1.Win.C1Chart
 
     Public Class ChartGroup
         Friend Chart As C1Chart
-        Public Property ChartType As Chart2DTypeEnum = Chart2DTypeEnum.XYPlot
+        Private mChartType As Chart2DTypeEnum = Chart2DTypeEnum.XYPlot
         Public Property Stacked As Boolean
         Public ReadOnly Property ChartData As New ChartData
+
+        Public Sub New()
+            ChartData.SeriesList.Notify = Sub()
+                                              If Chart IsNot Nothing Then Chart.Invalidate()
+                                          End Sub
+        End Sub
+
+        Public Property ChartType As Chart2DTypeEnum
+            Get
+                Return mChartType
+            End Get
+            Set(value As Chart2DTypeEnum)
+                mChartType = value
+                If Chart IsNot Nothing Then Chart.Invalidate()
+            End Set
+        End Property
 
         ' Pixel position (in the control) of a data point, from the last layout.
         Public Sub DataCoordToCoord(x As Double, y As Double, ByRef px As Integer, ByRef py As Integer)
@@ -296,7 +382,7 @@ Namespace C1.Win.C1Chart
                 Return ShownMin
             End Get
             Set(value As Double)
-                mMin = value : AutoMin = False
+                mMin = value : AutoMin = False : Chart.Invalidate()
             End Set
         End Property
 
@@ -307,7 +393,7 @@ Namespace C1.Win.C1Chart
                 Return ShownMax
             End Get
             Set(value As Double)
-                mMax = value : AutoMax = False
+                mMax = value : AutoMax = False : Chart.Invalidate()
             End Set
         End Property
 
@@ -439,14 +525,31 @@ Namespace C1.Win.C1Chart
         Friend Chart As C1Chart
         Friend SizeSet As Boolean
         Private mSize As Size
+        Private mText As String = "", mVisible As Boolean = True
         Public Property Name As String = ""
-        Public Property Text As String = ""
-        Public Property Visible As Boolean = True
         ' Labels made by code sit above their point; the designer state gives its own labels a side.
         Public Property Compass As CompassEnum = CompassEnum.North
         Friend Border As Color = Color.Empty
         Public ReadOnly Property AttachMethodData As New AttachMethodData
         Public ReadOnly Property Style As New Style
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(value As String)
+                mText = If(value, "") : If Chart IsNot Nothing Then Chart.Invalidate()
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(value As Boolean)
+                mVisible = value : If Chart IsNot Nothing Then Chart.Invalidate()
+            End Set
+        End Property
 
         ' The size given, or else the size of the text (unrotated) in the label's font.
         Public Property Size As Size
