@@ -205,11 +205,20 @@ Namespace C1.Win.C1Chart
             End Get
         End Property
 
+        Private mHeaderFont As Font
+
         Private ReadOnly Property HeaderFont As Font
             Get
-                Return If(Header.Style.Font, New Font(Font.FontFamily, Font.Size + 2, FontStyle.Bold))
+                If Header.Style.Font IsNot Nothing Then Return Header.Style.Font
+                If mHeaderFont Is Nothing Then mHeaderFont = New Font(Font.FontFamily, Font.Size + 2, FontStyle.Bold)
+                Return mHeaderFont
             End Get
         End Property
+
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            mHeaderFont = Nothing
+            MyBase.OnFontChanged(e)
+        End Sub
 
         Friend Function MeasureLabel(L As Label) As Size
             Dim F As SizeF = Measure.MeasureString(If(L.Text = "", " ", L.Text), If(L.Style.Font, Font))
