@@ -32,7 +32,8 @@ Public Module TestHost
                 Messages.Add(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
                 F.DialogResult = Answer
             ElseIf F.Modal AndAlso OnDialog IsNot Nothing AndAlso Handled.Add(F) Then
-                OnDialog(F)
+                ' Run after this tick, so that a message box it opens is answered by later ticks.
+                F.BeginInvoke(Sub() OnDialog(F))
             End If
         Next
     End Sub
