@@ -19,6 +19,7 @@ Namespace C1.Win.C1TrueDBGrid
         Private _rowHeight As Integer = 17
         Private _columnHeaders As Boolean = True
         Private _alternating As Boolean
+        Private _propBag As String
 
         Protected Sub New()
             _columns = New C1DataColumnCollection(Me)
@@ -112,7 +113,37 @@ Namespace C1.Win.C1TrueDBGrid
         Public MustOverride Property Row As Integer
 
         ' ---- settings shared by the grid and the drop-down ----
+        ' The saved layout. When it holds a column list as the grid writes it,
+        '   <Layout><Column Caption="..." DataField="..." Width="100" Visible="True" Locked="False"
+        '           Align="General|Near|Center|Far" Translate="False" /> ...</Layout>
+        ' the grid takes those columns (unbound until a DataSource is set); other text is kept as is.
         Public Property PropBag As String
+            Get
+                Return _propBag
+            End Get
+            Set(value As String)
+                _propBag = value
+                If value Is Nothing OrElse Not value.TrimStart().StartsWith("<Layout", StringComparison.OrdinalIgnoreCase) Then Return
+                Dim doc As New System.Xml.XmlDocument
+                Try
+                    doc.LoadXml(value)
+                Catch ex As System.Xml.XmlException
+                    Return
+                End Try
+                Dim cols As New List(Of C1DataColumn)
+                For Each n As System.Xml.XmlElement In doc.DocumentElement.SelectNodes("Column")
+                    Dim c As New C1DataColumn(n.GetAttribute("Caption"), n.GetAttribute("DataField"))
+                    If n.HasAttribute("Width") Then c.Display.Width = CInt(n.GetAttribute("Width"))
+                    If n.HasAttribute("Visible") Then c.Display.Visible = CBool(n.GetAttribute("Visible"))
+                    If n.HasAttribute("Locked") Then c.Display.Locked = CBool(n.GetAttribute("Locked"))
+                    If n.HasAttribute("Align") Then c.Display.Style.HorizontalAlignment = DirectCast([Enum].Parse(GetType(AlignHorzEnum), n.GetAttribute("Align"), True), AlignHorzEnum)
+                    If n.HasAttribute("Translate") Then c.ValueItems.Translate = CBool(n.GetAttribute("Translate"))
+                    cols.Add(c)
+                Next
+                _columns.Reset(cols)
+                ColumnsChanged()
+            End Set
+        End Property
         Public ReadOnly Property Images As New List(Of Image)
         Public Property VisualStyle As VisualStyle = VisualStyle.Custom
         Public ReadOnly Property RowDivider As New GridLines

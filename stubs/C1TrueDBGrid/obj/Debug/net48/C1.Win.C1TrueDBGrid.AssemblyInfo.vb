@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("C1.Win.C1TrueDBGrid"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+875677941187517eb9fc13541676ecf4e6345818"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+56185a02ed06f5796e645f2ccfa20ed3517cfa84"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("C1.Win.C1TrueDBGrid"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("C1.Win.C1TrueDBGrid"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
