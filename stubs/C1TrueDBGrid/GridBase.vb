@@ -123,7 +123,7 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
             Set(value As String)
                 _propBag = value
-                If value Is Nothing OrElse Not value.TrimStart().StartsWith("<Layout", StringComparison.OrdinalIgnoreCase) Then Return
+                If value Is Nothing OrElse value.IndexOf("<Layout", StringComparison.OrdinalIgnoreCase) < 0 Then Return
                 Dim doc As New System.Xml.XmlDocument
                 Try
                     doc.LoadXml(value)
