@@ -17,7 +17,7 @@ Namespace C1.Win.C1TrueDBGrid
             Display = New C1DisplayColumn(Me)
         End Sub
 
-        Public Sub New(caption As String, field As String)
+        Friend Sub New(caption As String, field As String)
             Me.New()
             _caption = caption : _field = field
         End Sub
@@ -109,12 +109,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ' What a stored value looks like in the grid.
         Friend Function FormatValue(v As Object) As String
-            If v Is Nothing OrElse IsDBNull(v) Then
-                If _valueItems.Translate Then
-                    Return ""
-                End If
-                Return ""
-            End If
+            If v Is Nothing OrElse IsDBNull(v) Then Return ""
             If _valueItems.Translate Then
                 Dim it = _valueItems.Find(v)
                 If it IsNot Nothing Then Return CStr(If(it.DisplayValue, ""))
@@ -129,7 +124,6 @@ Namespace C1.Win.C1TrueDBGrid
                 Catch ex As Exception
                 End Try
             End If
-            If TypeOf v Is Boolean Then Return CStr(v)
             Return CStr(v)
         End Function
 
@@ -196,7 +190,7 @@ Namespace C1.Win.C1TrueDBGrid
             Return Nothing
         End Function
 
-        Public Function IndexOf(col As C1DataColumn) As Integer
+        Friend Function IndexOf(col As C1DataColumn) As Integer
             Return _list.IndexOf(col)
         End Function
 
@@ -206,18 +200,6 @@ Namespace C1.Win.C1TrueDBGrid
             _owner.ColumnsChanged()
             Return _list.Count - 1
         End Function
-
-        Public Sub Insert(index As Integer, col As C1DataColumn)
-            col.Owner = _owner
-            _list.Insert(index, col)
-            _owner.ColumnsChanged()
-        End Sub
-
-        Public Sub RemoveAt(index As Integer)
-            _list(index).Owner = Nothing
-            _list.RemoveAt(index)
-            _owner.ColumnsChanged()
-        End Sub
 
         Public Sub Clear()
             For Each c In _list
@@ -263,12 +245,6 @@ Namespace C1.Win.C1TrueDBGrid
         Public ReadOnly Property DataColumn As C1DataColumn
             Get
                 Return _col
-            End Get
-        End Property
-
-        Public ReadOnly Property Name As String
-            Get
-                Return _col.Caption
             End Get
         End Property
 
@@ -412,19 +388,6 @@ Namespace C1.Win.C1TrueDBGrid
                 Return List(index)
             End Get
         End Property
-
-        Public Function Add(row As Integer) As Integer
-            If Not List.Contains(row) Then
-                List.Add(row)
-                List.Sort()
-                _owner.ShowSelection()
-            End If
-            Return List.IndexOf(row)
-        End Function
-
-        Public Function Contains(row As Integer) As Boolean
-            Return List.Contains(row)
-        End Function
 
         Public Sub Clear()
             List.Clear()

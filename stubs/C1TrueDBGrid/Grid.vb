@@ -213,21 +213,6 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
-        Public Property Bookmark As Integer
-            Get
-                Return Row
-            End Get
-            Set(value As Integer)
-                Row = value
-            End Set
-        End Property
-
-        Public ReadOnly Property RowCount As Integer
-            Get
-                Return RowCountInView
-            End Get
-        End Property
-
         Friend Programmatic As Integer
 
         ' Moves the current cell (storing the row being left). Inside an event of this grid the move
@@ -266,17 +251,10 @@ Namespace C1.Win.C1TrueDBGrid
             Return -1
         End Function
 
-        Public Property EditActive As Boolean
+        Public ReadOnly Property EditActive As Boolean
             Get
                 Return Dgv.IsCurrentCellInEditMode
             End Get
-            Set(value As Boolean)
-                If value Then
-                    Dgv.BeginEdit(True)
-                ElseIf Dgv.IsCurrentCellInEditMode Then
-                    Dgv.EndEdit()
-                End If
-            End Set
         End Property
 
         ' True when a block of cells is selected (its rows are SelectedRows, its columns SelectedCols).
@@ -293,15 +271,6 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
             Set(value As Object)
                 SetValue(row, ColumnOf(col), value)
-            End Set
-        End Property
-
-        Default Public Property Item(col As Object) As Object
-            Get
-                Return ColumnOf(col).Value
-            End Get
-            Set(value As Object)
-                ColumnOf(col).Value = value
             End Set
         End Property
 

@@ -173,21 +173,11 @@ Namespace C1.Win.C1TrueDBGrid
         Inherits System.Collections.ObjectModel.Collection(Of ValueItem)
     End Class
 
-    Public Enum PresentationEnum
-        Normal
-        RadioButton
-        ComboBox
-        SortedComboBox
-        CheckBox
-    End Enum
-
     ' A column's value list: with Translate on, a cell shows the DisplayValue of the item whose Value
-    ' matches; with Validate on, typed text must be one of the items.
+    ' matches, and text typed as a DisplayValue is stored as its Value.
     Public Class ValueItems
         Public ReadOnly Property Values As New ValueItemCollection
         Public Property Translate As Boolean
-        Public Property Validate As Boolean
-        Public Property Presentation As PresentationEnum = PresentationEnum.Normal
 
         Friend Function Find(value As Object) As ValueItem
             If value Is Nothing OrElse IsDBNull(value) Then Return Nothing
