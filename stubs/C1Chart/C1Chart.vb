@@ -111,9 +111,11 @@ Namespace C1.Win.C1Chart
         End Sub
 
         '------------------------------------------------------------ PropBag
+        ' Parts that handlers running earlier in InitializeComponent already made are taken over in place.
         Private Sub LoadPropBag(Xml As String)
             Dim D As New System.Xml.XmlDocument
             D.LoadXml(Xml)
+            Dim NSeries As Integer = 0, NTrends As Integer = 0
             For Each E As System.Xml.XmlElement In D.DocumentElement.ChildNodes.OfType(Of System.Xml.XmlElement)()
                 Select Case E.Name
                     Case "Header"
@@ -141,16 +143,15 @@ Namespace C1.Win.C1Chart
                         Dim G As ChartGroup = ChartGroups(0)
                         If E.HasAttribute("Type") Then G.ChartType = CType([Enum].Parse(GetType(Chart2DTypeEnum), E.GetAttribute("Type")), Chart2DTypeEnum)
                         If E.HasAttribute("Stacked") Then G.Stacked = CBool(E.GetAttribute("Stacked"))
-                        For I As Integer = 1 To Num(E, "Series")
-                            G.ChartData.SeriesList.AddNewSeries()
-                        Next
+                        If Num(E, "Series") > 0 Then NSeries = Num(E, "Series") : Dim S0 = G.ChartData.SeriesList(NSeries - 1)
                         For I As Integer = 1 To Num(E, "Trends")
-                            Dim T = G.ChartData.TrendsList.AddNewTrendLine()
+                            Dim T = G.ChartData.TrendsList(NTrends) : NTrends += 1
                             If E.HasAttribute("NumTerms") Then T.RegressionOptions.NumTerms = Num(E, "NumTerms")
                             If E.HasAttribute("TrendColor") Then T.LineStyle.Color = ColorTranslator.FromHtml(E.GetAttribute("TrendColor"))
                         Next
                     Case "Label"
-                        Dim L As Label = ChartLabels.LabelsCollection.AddNewLabel()
+                        Dim L As Label = ChartLabels.LabelsCollection.FirstOrDefault(Function(X) X.Name <> "" AndAlso String.Equals(X.Name, E.GetAttribute("Name"), StringComparison.OrdinalIgnoreCase))
+                        If L IsNot Nothing Then ChartLabels.LabelsCollection.Remove(L) : ChartLabels.LabelsCollection.Add(L) Else L = ChartLabels.LabelsCollection.AddNewLabel()
                         L.Name = E.GetAttribute("Name")
                         L.Compass = CompassEnum.East
                         If E.HasAttribute("Border") Then L.Border = ColorTranslator.FromHtml(E.GetAttribute("Border"))
@@ -168,7 +169,7 @@ Namespace C1.Win.C1Chart
                         End If
                         If E.HasAttribute("Visible") Then L.Visible = CBool(E.GetAttribute("Visible"))
                     Case "Series"
-                        Dim S As ChartDataSeries = ChartGroups(0).ChartData.SeriesList.AddNewSeries()
+                        Dim S As ChartDataSeries = ChartGroups(0).ChartData.SeriesList(NSeries) : NSeries += 1
                         S.Label = E.GetAttribute("Label")
                         If E.HasAttribute("Color") Then
                             S.FillStyle.Color1 = ColorTranslator.FromHtml(E.GetAttribute("Color"))
@@ -180,7 +181,8 @@ Namespace C1.Win.C1Chart
                     Case "ValueLabel"
                         ChartArea.AxisX.ValueLabels.Add(Val(E.GetAttribute("Value")), E.GetAttribute("Text"))
                     Case "Zone"
-                        Dim Z As New AlarmZone With {.Name = E.GetAttribute("Name")}
+                        Dim Z As AlarmZone = ChartArea.PlotArea.AlarmZones.FirstOrDefault(Function(X) String.Equals(X.Name, E.GetAttribute("Name"), StringComparison.OrdinalIgnoreCase))
+                        If Z IsNot Nothing Then ChartArea.PlotArea.AlarmZones.Remove(Z) Else Z = New AlarmZone With {.Name = E.GetAttribute("Name")}
                         If E.HasAttribute("BackColor") Then Z.BackColor = ColorTranslator.FromHtml(E.GetAttribute("BackColor"))
                         If E.HasAttribute("Visible") Then Z.Visible = CBool(E.GetAttribute("Visible"))
                         ChartArea.PlotArea.AlarmZones.Add(Z)
