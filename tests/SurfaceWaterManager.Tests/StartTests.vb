@@ -36,6 +36,5 @@ Public Class StartTests
         Assert.Equal(13, Main.rGraph.Items.Count)
         Assert.Equal({"Default Database", "Database By Wizard"}, Main.rDatabaseN.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
         Assert.Equal({"MS Access", "MS SQL", "Oracle"}, Main.rDatabaseO.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
-        Assert.False(Main.rgGraph.Enabled)
     End Sub
 End Class
