@@ -101,6 +101,66 @@ Public Class ExcelTests
         Assert.Equal({"Field 5 B Station doesn't exist"}, Errors.Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
         Assert.Equal({"St1 20.5 False", "St1 0.1 True", "St3 19 False"}, FieldRows())
     End Sub
+
+    ''' <summary>Lake A with stations St1 (distance 0) and St2 (distance 1); Field temperatures at St1 on five dates
+    ''' (5, 3, 3, 9, 5: two modes, 5 met first) and at St2 on the first date ("&lt;7").</summary>
+    Private Sub FiveValues(Name As String)
+        NewDatabase(Name)
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Execute("INSERT INTO Station VALUES (1, 1, 'St1', 10, 20, '', 0, Null)")
+        Execute("INSERT INTO Station VALUES (2, 1, 'St2', 11, 21, '', 1, Null)")
+        Dim V = {5, 3, 3, 9, 5}
+        For I = 0 To 4
+            Execute("INSERT INTO Field VALUES (" & I + 1 & ", 1, 1, #6/" & I + 1 & "/2020#, 0, 1, " & V(I) & ", 0)")
+        Next
+        Execute("INSERT INTO Field VALUES (6, 1, 2, #6/1/2020#, 0, 1, 7, -1)")
+        MainWindow().GetData()
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheRowsBackToTheirSheet()
+        FiveValues("Export")
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Export-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Watch(Function(D)
+                  If TypeOf D Is fDataE Then
+                      Dim F As fDataE = D
+                      F.bFile.PerformClick()
+                      F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Field"), True)
+                      F.TV.Nodes(0).Checked = True
+                      F.bExport.PerformClick()
+                      F.Close()
+                      Return True
+                  End If
+                  Return Choose(D, File)
+              End Function)
+        CType(MainWindow().rDataE.View, ToolStripItem).PerformClick()
+        Assert.Contains("Export data finished.", Messages)
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Field")
+            Assert.Equal({"Project Name", "Station Name", "Date", "From Depth", "To Depth", "Temperature"}, Enumerable.Range(1, 6).Select(Function(C) S.Cells(1, C).Text).ToArray())
+            Assert.Equal({"Lake A St1 6/1/2020 0 1 5", "Lake A St1 6/2/2020 0 1 3", "Lake A St1 6/3/2020 0 1 3", "Lake A St1 6/4/2020 0 1 9", "Lake A St1 6/5/2020 0 1 5", "Lake A St2 6/1/2020 0 1 <7"},
+                         Enumerable.Range(3, 6).Select(Function(R) String.Join(" ", Enumerable.Range(1, 6).Select(Function(C) S.Cells(R, C).Text))).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>Excel's definitions on 3, 3, 5, 5, 9 (in the order 5, 3, 3, 9, 5): MODE the first of the tied values, STDEV with n - 1, PERCENTILE interpolated at
+    ''' (n - 1)k, SKEW and KURT with their sample corrections.</summary>
+    <Fact>
+    Public Sub DescriptiveStatisticsFollowExcelsWorksheetFunctions()
+        FiveValues("Descriptive")
+        Dim Main As fMain = MainWindow()
+        CType(Main.rStatistic.Items(0).View, ToolStripItem).PerformClick()
+        Dim F As fStatisticD = MyProject.Forms.fStatisticD
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.bView.PerformClick()
+        Dim DT As DataTable = F.gData.DataSource
+        Dim Value = Function(Name As String) CStr(DT.Rows.Cast(Of DataRow).First(Function(R) R("Description") = Name)("Value"))
+        Assert.Equal({"5", "5", "5", "5", "9", "3", "1.3608", "2", "6"}, {"Points Collected", "Mode", "Mean", "Median", "Maximum Value", "Minimum Value", "Skewness", "Kurtosis", "Range"}.Select(Value).ToArray())
+        Assert.Equal({"7.4", "5.8", "5", "5", "5", "4.2", "3.4", "3", "3"}, Enumerable.Range(1, 9).Select(Function(K) Value((100 - 10 * K) & " Percentile")).ToArray())
+        Assert.Equal({"2.4495", "1.0954"}, {"Standard Deviation", "Standard Error"}.Select(Value).ToArray())
+        F.bClose.PerformClick()
+    End Sub
 End Class
 
 ''' <summary>What a person does in the program's file dialogs.</summary>
