@@ -83,7 +83,7 @@ Partial Public Class fGraphD
                lMonth = rR.Item("Month")
                lYear = rR.Item("Year")
             End If
-            objSheetData.Cells(lRecord, 1) = "'" & Month(rR.Item("Month")) & " " & rR.Item("Year")
+            objSheetData.Cells(lRecord, 1) = "'" & MonthName(rR.Item("Month"), True) & " " & rR.Item("Year")
          Else
             lC = (lYear <> rR.Item("Year"))
             If lC Then

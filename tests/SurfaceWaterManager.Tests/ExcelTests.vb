@@ -161,6 +161,33 @@ Public Class ExcelTests
         Assert.Equal({"2.4495", "1.0954"}, {"Standard Deviation", "Standard Error"}.Select(Value).ToArray())
         F.bClose.PerformClick()
     End Sub
+
+    ''' <summary>Graph > Distance Plot, viewed for Lake A by month (as it opens), then Export: the Data sheet holds
+    ''' the chart's points and its series name (June's averages: 5 at St1, "&lt;7" as 3.5 at St2).</summary>
+    <Fact>
+    Public Sub GraphExportWritesTheChartsPoints()
+        FiveValues("GraphExport")
+        Dim Main As fMain = MainWindow()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Graph-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        CType(Main.rGraph.Items.First(Function(I) I.Text = "Distance Plot").View, ToolStripItem).PerformClick()
+        Dim F As fGraphD = MyProject.Forms.fGraphD
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.bView.PerformClick()
+        Watch(Function(D) Choose(D, File))
+        F.bExport.PerformClick()
+        Assert.Contains("Exporting graph finished.", Messages)
+        Dim Points = F.Graph.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries) _
+            .SelectMany(Function(S) S.PointData.Cast(Of PointF)).Select(Function(P) P.X & " " & P.Y).ToArray()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Data")
+            Assert.Equal(Points, Enumerable.Range(3, Points.Length).Select(Function(R) S.Cells(R, 3).Text & " " & S.Cells(R, 4).Text).ToArray())
+            Assert.Equal({"0 5", "1 3.5"}, Points)
+            Assert.Equal(F.Graph.ChartGroups(0).ChartData(0).Label, S.Cells("A3").Text)
+            Assert.Equal(1, CType(P.Workbook.Worksheets("Graph"), ExcelChartsheet).Chart.Series.Count)
+        End Using
+        F.bClose.PerformClick()
+    End Sub
 End Class
 
 ''' <summary>What a person does in the program's file dialogs.</summary>
