@@ -1,0 +1,104 @@
+Imports SurfaceWaterManager.My
+
+''' <summary>The PDF reports: Report > Yearly > Trend (J40) and Report > All Graphs (J46), viewed and saved
+''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext.</summary>
+Public Class ReportTests
+
+    ''' <summary>Lake A with stations St1 (10, 20) and St2 (11, 21); Field temperatures at St1 in 2019 and 2020; one
+    ''' species (Daphnia, column G) in each plankton category, as Project > Parameters adds it.</summary>
+    Private Function Lake(Name As String) As fMain
+        ' GDI+ (libgdiplus) opens the chart pictures itself and does not see MONO_IOMAP: the scratch folder is given with "/".
+        ADPath = Path.GetTempPath() & "SurfaceWaterManager-Reports/"
+        Directory.CreateDirectory(ADPath)
+        Dim Main As fMain = NewDatabase(Name)
+        For Each C In {10, 11, 12, 13}
+            Execute("INSERT INTO CategoryD VALUES (" & C & ", 0, 'Daphnia', 7, '', 0, 0, 0, 'G', Null)")
+            Execute("ALTER TABLE [" & Query("SELECT Name FROM Category WHERE ID = " & C).Rows(0)(0) & "] ADD COLUMN Daphnia DOUBLE, [Daphnia<] BIT")
+        Next
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Execute("INSERT INTO Station VALUES (1, 1, 'St1', 10, 20, '', 0, Null)")
+        Execute("INSERT INTO Station VALUES (2, 1, 'St2', 11, 21, '', 1, Null)")
+        Dim Dates = {#5/1/2019#, #6/1/2019#, #7/1/2019#, #5/1/2020#, #6/1/2020#, #7/1/2020#}
+        For I = 0 To 5
+            Execute("INSERT INTO Field VALUES (" & I + 1 & ", 1, 1, #" & Dates(I).ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture) & "#, 0, 1, " & 10 + I & ", 0)")
+        Next
+        Main.GetData()
+        Return Main
+    End Function
+
+    ''' <summary>The page count and the text of a PDF, as poppler reads them.</summary>
+    Private Function Pdf(File As String) As (Pages As Integer, Text As String)
+        Dim Run = Function(Tool As String, Args As String)
+                      Dim P = Process.Start(New ProcessStartInfo(Tool, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                      Dim Output = P.StandardOutput.ReadToEnd()
+                      P.WaitForExit()
+                      Return Output
+                  End Function
+        Dim Info As String = Run("pdfinfo", """" & File & """")
+        Dim Pages = CInt(Info.Split({vbLf}, StringSplitOptions.None).First(Function(L) L.StartsWith("Pages:")).Substring(6).Trim())
+        Return (Pages, Run("pdftotext", "-layout """ & File & """ -"))
+    End Function
+
+    ''' <summary>Save, with the file chosen in its dialog: the bytes written there.</summary>
+    Private Function Save(Click As Action, File As String) As Byte()
+        Watch(Function(D) Choose(D, File))
+        Click()
+        Return IO.File.ReadAllBytes(File)
+    End Function
+
+    Private Function NewFile() As String
+        Return Path.Combine(Path.GetTempPath(), "Report-" & Guid.NewGuid().ToString("N") & ".pdf")
+    End Function
+
+    <Fact>
+    Public Sub YearlyTrendReportWritesTheHeaderTheMapAndAChartPerYear()
+        Dim Main As fMain = Lake("YearlyTrend")
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Trend").View, ToolStripItem).PerformClick()
+        Dim F As fReportT = Main.MdiChildren.OfType(Of fReportT).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Dim Report As String = ADPath & "ReportYT.PDF"
+        Dim Read = Pdf(Report)
+        ' Page 1: title, project, stations, date range and the station map; page 2: the charts of 2019 and 2020.
+        Assert.Equal(2, Read.Pages)
+        For Each Line In {"Surface Water Manager", "Temperature Trend Yearly Report", "Project Name :", "Lake A", "Station List :",
+                          "1. St1 (10, 20)", "Date Range :", #5/1/2019# & " to " & #7/1/2020#}
+            Assert.Contains(Line, Read.Text)
+        Next
+        Assert.Equal(IO.File.ReadAllBytes(Report), Save(AddressOf F.bSave.PerformClick, NewFile()))
+
+        ' A date range with no data: the message, and no report written.
+        IO.File.Delete(Report)
+        F.cRangeD.Checked = True
+        F.lsDate1.Value = #1/1/2015#
+        F.lsDate2.Value = #12/31/2015#
+        Watch()
+        F.bView.PerformClick()
+        Assert.Equal({"There is no data for selected project / station / date range."}, Messages)
+        Assert.False(IO.File.Exists(Report))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportWritesTheHeaderTheMapAndEveryChart()
+        Dim Main As fMain = Lake("AllGraphs")
+        CType(Main.rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Dim Read = Pdf(ADPath & "Report.PDF")
+        ' Page 1: title, project, stations and map; then two charts a page for the 18 charts.
+        Assert.Equal(10, Read.Pages)
+        For Each Line In {"Surface Water Manager", "Temperature Report", "Project Name :", "Lake A", "Station List :", "1. St1 (10, 20)", "2. St2 (11, 21)"}
+            Assert.Contains(Line, Read.Text)
+        Next
+        Assert.Equal(IO.File.ReadAllBytes(ADPath & "Report.PDF"), Save(AddressOf F.bSave.PerformClick, NewFile()))
+        F.bClose.PerformClick()
+    End Sub
+End Class
