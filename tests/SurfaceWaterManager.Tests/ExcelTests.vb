@@ -4,6 +4,13 @@ Imports SurfaceWaterManager.My
 ''' <summary>The Excel jobs: template (J11), import to screen (J16), direct import (J17), export (J18),
 ''' descriptive statistics (J30) and a graph's export, each through its form's own buttons.</summary>
 Public Class ExcelTests
+    Implements IDisposable
+
+    ''' <summary>Closes the main window, whose progress bar the jobs painted: left to the end of the run, Mono finalizes that
+    ''' bar's back buffer and then disposes it again from its tool strip host, which ends the run.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.fMain.Close()
+    End Sub
 
     ''' <summary>Project > Template > Generate Template, written to a new file in the temp folder.</summary>
     Private Function GenerateTemplate() As String
@@ -195,6 +202,12 @@ Public Module FileDialogs
     ''' <summary>Types the path into a file dialog's name box and presses its Open / Save button; other forms are left alone.</summary>
     Public Function Choose(D As Form, FilePath As String) As Boolean
         If D.AcceptButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+        ' Mono lists the folder on a thread of its own that calls back into the dialog: the dialog is closed only after it ends.
+        Dim View = D.Controls.Cast(Of Control).First(Function(C) C.GetType().Name = "MWFFileView")
+        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Vfs = View.GetType().GetField("vfs", Flags).GetValue(View)
+        Dim Worker = CType(Vfs.GetType().GetField("worker", Flags).GetValue(Vfs), Threading.Thread)
+        If Worker IsNot Nothing Then Worker.Join(10000)
         D.Controls.OfType(Of ComboBox).First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = FilePath
         D.AcceptButton.PerformClick()
         Return True

@@ -3,6 +3,13 @@ Imports SurfaceWaterManager.My
 ''' <summary>The PDF reports: Report > Yearly > Trend (J40) and Report > All Graphs (J46), viewed and saved
 ''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext.</summary>
 Public Class ReportTests
+    Implements IDisposable
+
+    ''' <summary>Closes the main window, whose progress bar the jobs painted: left to the end of the run, Mono finalizes that
+    ''' bar's back buffer and then disposes it again from its tool strip host, which ends the run.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.fMain.Close()
+    End Sub
 
     ''' <summary>Lake A with stations St1 (10, 20) and St2 (11, 21); Field temperatures at St1 in 2019 and 2020; one
     ''' species (Daphnia, column G) in each plankton category, as Project > Parameters adds it.</summary>
