@@ -14,9 +14,13 @@ Public Class DatabaseTests
     <Fact>
     Public Sub OpenShowsRowsWrittenBefore()
         NewDatabase("Open")
+        Dim First As String = DBFile
         Execute("INSERT INTO Project VALUES (1, ""Lake One"", ""Lake"", """")")
-        Dim Main As fMain = MainWindow()
-        Main.SetDBA()
+        Dim Main As fMain = NewDatabase("Other")
+        Watch(ChooseFile(Main.dFile, First))
+        Click(Main.rDatabaseO, 0)
+        Assert.Equal(First, DBFile)
+        Assert.Contains(First, Main.lStatus.Text)
         Assert.Equal("Lake One", Query("SELECT Name FROM Project").Rows(0)(0))
     End Sub
 

@@ -6,7 +6,7 @@ Public Class ProjectTests
     <Fact>
     Public Sub ProjectsAddedRenamedAndDeletedAreSaved()
         Dim Main As fMain = NewDatabase("Projects")
-        CType(Main.rProjectP.View, ToolStripItem).PerformClick()
+        Click(Main.rProjectP)
         Dim F As fProjectP = MyProject.Forms.fProjectP
         Dim DT As DataTable = F.gData.DataSource
         DT.Rows.Add(1, "Lake A", "A", "")

@@ -20,6 +20,7 @@ Public Module TestHost
 
     Public Sub Watch(Optional Dialog As Func(Of Form, Boolean) = Nothing)
         Messages.Clear()
+        Handled.Clear()
         Answer = DialogResult.Yes
         OnDialog = Dialog
         If Ticker Is Nothing Then Ticker = New Timer With {.Interval = 50}
@@ -50,14 +51,29 @@ Public Module TestHost
         Return F
     End Function
 
-    ''' <summary>A new MS Access database made as NewDBA makes it, then opened through SetDBA.</summary>
+    ''' <summary>A callback for Watch that answers the file dialog D with the file FileName.</summary>
+    Public Function ChooseFile(D As FileDialog, FileName As String) As Func(Of Form, Boolean)
+        Return Function(F)
+                   Dim Field = Function(Name As String) GetType(FileDialog).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
+                   Field("fileNameComboBox").Text = FileName
+                   Field("openSaveButton").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Clicks a ribbon item, or an item of its menus given by their positions.</summary>
+    Public Sub Click(Item As Object, ParamArray Path() As Integer)
+        For Each I In Path : Item = Item.Items(I) : Next
+        CType(Item, C1.Win.C1Ribbon.RibbonItem).View.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A new MS Access database through Database > New > Default Database > MS Access.</summary>
     Public Function NewDatabase(Name As String) As fMain
         Dim F As fMain = MainWindow()
         Dim DB As String = Path.Combine(Path.GetTempPath(), Name & "-" & Guid.NewGuid().ToString("N") & ".MDB")
-        File.Copy(Folder & "Template.MDB", DB)
-        DBFile = DB
-        F.SetDBA()
-        F.GetData()
+        Watch(ChooseFile(F.dFileS, DB))
+        Click(F.rDatabaseN, 0, 0)
         Return F
     End Function
 
