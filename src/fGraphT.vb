@@ -1,3 +1,292 @@
+Option Compare Text
+
+Imports C1.Win.C1Chart
+
+''' <summary>
+''' Graph > Trend: a parameter's values over the chosen range with the regression line and its
+''' statistics, as fReportT / fReportA.ViewGraphT draw one period, in the program's graph-form style.
+''' </summary>
 Public Class fGraphT
-    Inherits System.Windows.Forms.Form
+    Dim DT As New DataTable
+    Dim Table As String, CategoryID As Integer, Parameter As String, ParameterQ As String, ParameterC As Color = DefaultColor
+    Dim HasS As Boolean, Project As String, Station As String, FromQ As String, Unit As String
+    Dim RC As Integer = -1
+    Dim I, IU As Integer
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Private Sub fGraphT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AddLabel("Y", "", 5, 200).Style.Rotation = RotationEnum.Rotate270
+        AddLabel("X", "", 300, 480)
+        AddLabel("Project", "Project :", 10, 45)
+        AddLabel("ProjectV", "", 115, 45)
+        AddLabel("Station", "Station :", 10, 62)
+        AddLabel("StationV", "", 115, 62)
+        AddLabel("RegressionF", "Regression Line :", 10, 62)
+        AddLabel("RegressionFV", "", 115, 62)
+        AddLabel("RegressionC", "R", 10, 79)
+        AddLabel("RegressionC2", "2", 18, 76)
+        AddLabel("RegressionCV", "", 115, 79)
+        AddLabel("Stratification", "Stratification :", 10, 96)
+        AddLabel("StratificationV", "", 115, 96)
+        Graph.Legend.Visible = False
+        Graph.ChartArea.Location = New Point(15, 74)
+
+        AddGroup(lsGroup)
+        ViewTree(TV, cGroup, lsGroup)
+        ViewParameter(tvP, False, False)
+        AddTimeUnit(lsTimeU, True, True)
+        AddTimeLabel(lsTimeI, True, True)
+        AddStratification(lsStratification)
+        AddLine(lsLine)
+        mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
+    End Sub
+
+    Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
+        AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
+        AddLabel.Name = Name : AddLabel.Text = Text
+        AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
+    End Function
+
+    ''' <summary>The start of the period of a row: its date, month or year (IU 0, 1, 2).</summary>
+    Private Function RowDate(ByVal R As DataRow) As Date
+        Return If(IU = 0, CDate(R("Date")), DateSerial(R("Year"), If(IU = 1, R("Month"), 1), 1))
+    End Function
+
+    Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
+        If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
+
+        ' The query, points, labels and regression of fReportA.ViewGraphT: x is days from the first period.
+        IU = lsTimeU.SelectedIndex
+        Unit = Mid(tvP.SelectedNode.Name, 4)
+        RC = GetData(DT, QSQL2("SELECT" & DateF1(IU, Table) & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & " GROUP BY" & DateF2(IU, Table) & "ORDER BY" & DateF2(IU, Table)), True)
+        Graph.ChartGroups(0).ChartData.TrendsList(0).LineStyle.Color = MiscColor(0)
+        With Graph.ChartGroups(0).ChartData(0)
+            .LineStyle.Pattern = IIf(cViewL.Checked, LinePatternEnum.Solid, LinePatternEnum.None)
+            .FitType = CType(lsLine.SelectedIndex, FitTypeEnum)
+            .FillStyle.Color1 = ParameterC
+            .SymbolStyle.Shape = IIf(cViewP.Checked, SymbolShapeEnum.Box, SymbolShapeEnum.None)
+            .SymbolStyle.Color = ParameterC
+            .PointData.Clear()
+            For I = 0 To RC
+                If Not IsDBNull(DT.Rows(I)(Parameter)) Then .PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), CSng(DT.Rows(I)(Parameter))))
+            Next
+        End With
+        Graph.Header.Text = Parameter & " Trend"
+
+        With Graph.ChartArea
+            .Location = New Point(.Location.X, IIf(cStratification.Checked And HasS, 108, IIf(cStratification.Checked Or HasS, 91, 74)))
+            .Size = New Size(Graph.Width - .Location.X + 5, Graph.Height - .Location.Y - 14)
+        End With
+        With Graph.ChartLabels
+            .Item("ProjectV").Text = Project
+            .Item("Station").Visible = HasS
+            .Item("StationV").Visible = HasS
+            .Item("StationV").Text = Station
+            .Item("RegressionF").AttachMethodData.Y = IIf(HasS, 79, 62)
+            .Item("RegressionFV").Text = ""
+            .Item("RegressionFV").AttachMethodData.Y = IIf(HasS, 79, 62)
+            .Item("RegressionC").AttachMethodData.Y = IIf(HasS, 96, 79)
+            .Item("RegressionC2").AttachMethodData.Y = IIf(HasS, 93, 76)
+            .Item("RegressionCV").Text = ""
+            .Item("RegressionCV").AttachMethodData.Y = IIf(HasS, 96, 79)
+            .Item("Stratification").AttachMethodData.Y = IIf(HasS, 113, 96)
+            .Item("Stratification").Visible = cStratification.Checked
+            .Item("StratificationV").Text = {"Epilimnion", "Metalimnion", "Hypolimnion", "Isothermal"}(lsStratification.SelectedIndex)
+            .Item("StratificationV").AttachMethodData.Y = IIf(HasS, 113, 96)
+            .Item("StratificationV").Visible = cStratification.Checked
+            .Item("Y").Text = Parameter & " (" & Unit & ")"
+        End With
+        If Not IsNothing(Graph.ChartGroups(0).ChartData.TrendsList(0).RegressionStatistics) Then
+            With Graph.ChartGroups(0).ChartData.TrendsList(0).RegressionStatistics
+                Graph.ChartLabels("RegressionFV").Text = "y = " & Math.Round(.Coeffs(1), 4) & "x " & IIf(.Coeffs(0) < 0, "", "+ ") & Math.Round(.Coeffs(0), 4)
+                Graph.ChartLabels("RegressionCV").Text = IIf(Double.IsNaN(.Rsq), "-", Math.Round(.Rsq, 4))
+            End With
+        End If
+        ViewTime(Graph, DT, lsTimeU, lsTimeI, True, 10)
+        ViewRange(Graph, cRangeV, tValue1, tValue2)
+
+        Graph.Visible = True
+        bExport.Enabled = True
+        bSaveGraph.Enabled = True
+        bChangeColor.Enabled = True
+        bSaveColor.Enabled = True
+    End Sub
+
+    Public Sub Enable(ByVal Flag As Boolean)
+        cGroup.Enabled = Flag
+        lsGroup.Enabled = Flag
+        TV.Enabled = Flag
+        pFilter.Enabled = Flag
+        bView.Enabled = Flag
+        bExport.Enabled = Flag
+        bSaveGraph.Enabled = Flag
+        bChangeColor.Enabled = Flag
+        bSaveColor.Enabled = Flag
+        bClose.Enabled = Flag
+    End Sub
+
+    ''' <summary>
+    ''' A Data sheet (period, value, and the regression line and R²) and an XY chart sheet, as
+    ''' fGraphD.Export writes them.
+    ''' </summary>
+    Public Sub Export()
+        On Error GoTo L1
+        Dim hd As System.Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim APP As Object = New Microsoft.Office.Interop.Excel.Application, WB, WS, CH As Object, R As Integer = 3
+
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+        WB = APP.Workbooks.Add
+        CH = WB.Charts.Add(, WB.Worksheets(2))
+        CH.Name = "Graph"
+        CH.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterLines
+        CH.HasLegend = False
+        For I = WB.Worksheets.Count To 2 Step -1
+            WB.Worksheets(I).Delete()
+        Next
+        WS = WB.Worksheets(1)
+        SetWorksheet(WS, "Data")
+        WS.Range("A1:A2").Interior.Color = RGB(149, 179, 215)
+        WS.Range("B1:B2").Interior.Color = RGB(194, 214, 154)
+        WS.Columns("A:B").ColumnWidth = 12
+        WS.Cells(1, 1) = lsTimeU.Text
+        WS.Cells(1, 2) = Parameter
+        WS.Cells(2, 2) = Unit
+        WS.Cells(1, 4) = "Regression Line"
+        WS.Cells(1, 5) = Graph.ChartLabels("RegressionFV").Text
+        WS.Cells(2, 4) = "R²"
+        WS.Cells(2, 5) = Graph.ChartLabels("RegressionCV").Text
+        For I = 0 To RC
+            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I)), "M-d-yyyy")
+            If Not IsDBNull(DT.Rows(I).Item(Parameter)) Then WS.Cells(R, 2) = Replace(Math.Round(DT.Rows(I).Item(Parameter), 4), ",", ".")
+            My.Application.DoEvents()
+            If Cancel Then GoTo L0
+            fMain.rProgress.Value = (I + 1) / (RC + 1) * fMain.rProgress.Maximum
+            R += 1
+        Next
+        If RC >= 0 Then
+            If IU > 0 Then WS.Range("A3:A" & R - 1).NumberFormat = IIf(IU = 1, "MMM yyyy", "yyyy")
+            CH.SeriesCollection.NewSeries()
+            CH.SeriesCollection(1).MarkerStyle = Microsoft.Office.Interop.Excel.XlMarkerStyle.xlMarkerStyleCircle
+            CH.SeriesCollection(1).XValues = "=Data!A3:A" & R - 1
+            CH.SeriesCollection(1).Values = "=Data!B3:B" & R - 1
+        End If
+        CH.SetElement(2)
+        CH.ChartTitle.Text = Graph.Header.Text
+        CH.SetElement(301)
+        CH.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlCategory).AxisTitle.Text = lsTimeU.Text
+        CH.SetElement(309)
+        CH.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlValue).AxisTitle.Text = Graph.ChartLabels("Y").Text
+L0:
+        fMain.rProgress.Value = 0
+        If Cancel Then WB.Close(False) Else WB.Close(True, FileName)
+        APP.Quit()
+        Threading.Thread.CurrentThread.CurrentCulture = hd
+        If Not Cancel Then MsgBox("Exporting graph finished.", MsgBoxStyle.Information)
+        Exit Sub
+L1:
+        MsgBox(Err.Description)
+        Cancel = True
+        GoTo L0
+    End Sub
+
+#Region "Events"
+    Private Sub bView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bView.Click
+        ViewGraph(True)
+    End Sub
+
+    Private Sub bExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bExport.Click
+        If MainProgress(True) Then Exit Sub
+        If Not ExportToExcel(Graph.Header.Text, "Graph") Then Exit Sub
+        Enable(False)
+        mProcedure.Enable(False, "Exporting Trend Graph")
+        Export()
+        Enable(True)
+        mProcedure.Enable(True, "")
+    End Sub
+
+    Private Sub bSaveGraph_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSaveGraph.Click
+        SaveGraph(Graph)
+    End Sub
+
+    Private Sub bChangeColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bChangeColor.Click
+        ChangeColor(Graph, ParameterC, 0)
+    End Sub
+
+    Private Sub bSaveColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSaveColor.Click
+        SaveColor(CategoryID, Parameter, ParameterC)
+    End Sub
+
+    Private Sub bClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bClose.Click
+        fMain.Text = "Surface Water Manager"
+        Close()
+    End Sub
+
+    Private Sub cGroup_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cGroup.CheckedChanged
+        ViewTree(TV, cGroup, lsGroup)
+        If cGroup.Checked Then ViewGraph(False)
+    End Sub
+
+    Private Sub lsGroup_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsGroup.Change
+        If Not cGroup.Checked Then Exit Sub
+        ViewTree(TV, cGroup, lsGroup)
+        ViewGraph(False)
+    End Sub
+
+    Private Sub tvP_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvP.AfterSelect
+        ' Stratification applies to station categories with depths ("SDp" + ID).
+        cStratification.Enabled = e.Node.Level > 0 AndAlso e.Node.Parent.Name Like "SDp*"
+        lsStratification.Enabled = cStratification.Enabled
+        If Not cStratification.Enabled Then cStratification.Checked = False
+        ViewGraph(False)
+    End Sub
+
+    Private Sub cRangeD_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cRangeD.CheckedChanged, cStratification.CheckedChanged, lsTimeU.Change
+        ViewGraph(False)
+    End Sub
+
+    Private Sub lsDate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsDate1.Validated, lsDate2.Validated
+        If cRangeD.Checked Then ViewGraph(False)
+    End Sub
+
+    Private Sub lsStratification_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsStratification.Change
+        If cStratification.Checked Then ViewGraph(False)
+    End Sub
+
+    Private Sub cRangeV_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cRangeV.CheckedChanged, tValue1.ValueChanged, tValue2.ValueChanged
+        ViewRange(Graph, cRangeV, tValue1, tValue2)
+    End Sub
+
+    Private Sub tValue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tValue1.KeyPress, tValue2.KeyPress
+        If e.KeyChar = ChrW(13) Then sender.ValidateText()
+    End Sub
+
+    Private Sub lsTimeI_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsTimeI.Change
+        If RC >= 0 Then ViewTime(Graph, DT, lsTimeU, lsTimeI, True, 10)
+    End Sub
+
+    Private Sub lsLine_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsLine.Change
+        Graph.ChartGroups(0).ChartData(0).FitType = CType(lsLine.SelectedIndex, FitTypeEnum)
+    End Sub
+
+    Private Sub cViewP_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cViewP.CheckedChanged
+        Graph.ChartGroups(0).ChartData(0).SymbolStyle.Shape = IIf(cViewP.Checked, SymbolShapeEnum.Box, SymbolShapeEnum.None)
+    End Sub
+
+    Private Sub cViewL_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cViewL.CheckedChanged
+        Graph.ChartGroups(0).ChartData(0).LineStyle.Pattern = IIf(cViewL.Checked, LinePatternEnum.Solid, LinePatternEnum.None)
+    End Sub
+
+    Private Sub fGraphT_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        DT.Dispose()
+        Me.Dispose()
+    End Sub
+
+    Private Sub fGraphT_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+        If e.KeyChar = ChrW(Keys.Escape) Then Cancel = True
+    End Sub
+#End Region
+
 End Class
