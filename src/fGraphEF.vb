@@ -25,16 +25,17 @@ Public Class fGraphEF
         Table = " [" & Tag & "]"
         GetData(DT, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = """ & Tag & """ AND CategoryID = " & CategoryID), True)
         Unit = DT.Rows(0).Item("Unit") & ""
-        AddLabel("Y", Tag & " (" & Unit & ")", 5, 200).Style.Rotation = RotationEnum.Rotate270
+        AddLabel("Y", Tag & " (" & Unit & ")", 12, 150).Style.Rotation = RotationEnum.Rotate270
+        Graph.ChartLabels("Y").Compass = CompassEnum.South
         DT.Reset()
-        AddLabel("X", "", 300, 480)
+        AddLabel("X", "", 150, 487)
         AddLabel("Project", "Project :", 10, 45)
-        AddLabel("ProjectV", "", 75, 45)
+        AddLabel("ProjectV", "", 100, 45)
         AddLabel("Station", "Station :", 10, 62).Visible = HasS
-        AddLabel("StationV", "", 75, 62).Visible = HasS
+        AddLabel("StationV", "", 100, 62).Visible = HasS
         Graph.Header.Text = Tag
         Graph.Legend.Visible = False
-        Graph.ChartArea.Location = New Point(15, IIf(HasS, 91, 74))
+        Graph.ChartArea.Location = New Point(0, IIf(HasS, 74, 57))
 
         If HasS Then
             AddGroup(lsGroup)

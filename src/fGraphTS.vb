@@ -18,24 +18,25 @@ Public Class fGraphTS
     End Sub
 
     Private Sub fGraphTS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AddLabel("Y", "", 5, 200).Style.Rotation = RotationEnum.Rotate270
-        AddLabel("X", "", 300, 480)
+        AddLabel("Y", "", 12, 150).Style.Rotation = RotationEnum.Rotate270
+        Graph.ChartLabels("Y").Compass = CompassEnum.South
+        AddLabel("X", "", 150, 487)
         AddLabel("Project", "Project :", 10, 45)
-        AddLabel("ProjectV", "", 115, 45)
+        AddLabel("ProjectV", "", 100, 45)
         AddLabel("Station", "Station :", 10, 62)
-        AddLabel("StationV", "", 115, 62)
-        AddLabel("RegressionF", "Regression Line :", 10, 62)
+        AddLabel("StationV", "", 100, 62)
+        AddLabel("RegressionF", "Regression Function :", 10, 62)
         For I = 0 To 10
-            AddLabel("RegressionFV" & I, "", 115, 62)
-            If I > 1 Then AddLabel("RegressionFVX" & I, I, 115, 60).Visible = False
+            AddLabel("RegressionFV" & I, "", 165, 62)
+            If I > 1 Then AddLabel("RegressionFVX" & I, I, 0, 60).Visible = False
         Next
-        AddLabel("RegressionC", "R", 10, 79)
-        AddLabel("RegressionC2", "2", 18, 76)
-        AddLabel("RegressionCV", "", 115, 79)
+        AddLabel("RegressionC", "Coefficient of Determination :", 10, 79)
+        AddLabel("RegressionC2", "", 0, 76)
+        AddLabel("RegressionCV", "", 215, 79)
         AddLabel("Stratification", "Stratification :", 10, 96)
-        AddLabel("StratificationV", "", 115, 96)
+        AddLabel("StratificationV", "", 100, 96)
         Graph.Legend.Visible = False
-        Graph.ChartArea.Location = New Point(15, 74)
+        Graph.ChartArea.Location = New Point(0, 74)
 
         AddGroup(lsGroup)
         ViewTree(TV, cGroup, lsGroup)
