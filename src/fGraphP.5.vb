@@ -92,7 +92,7 @@ Partial Public Class fGraphP
     End Sub
 
     Private Sub lsParameter_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsParameter.Change, lsParameter2.Change, lsParameter3.Change
-        If Graph.Visible Then ViewGraph(False)
+        If TN IsNot Nothing Then ViewGraph(False)
     End Sub
 
     Private Sub bView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bView.Click
@@ -101,15 +101,16 @@ Partial Public Class fGraphP
 
     Private Sub cRangeV_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cRangeV.CheckedChanged, cRangeV2.CheckedChanged, cRangeV3.CheckedChanged, _
         tValue1.ValueChanged, tValue2.ValueChanged, tValue21.ValueChanged, tValue22.ValueChanged, tValue31.ValueChanged, tValue32.ValueChanged
-        ViewRange()
+        ' TN is the date drawn; the designer's settings raise these events before any graph.
+        If TN IsNot Nothing Then ViewRange()
     End Sub
 
     Private Sub cRangeD_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cRangeD.CheckedChanged, tValueD1.ValueChanged, tValueD2.ValueChanged
-        ViewRangeD()
+        If TN IsNot Nothing Then ViewRangeD()
     End Sub
 
     Private Sub cViewS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cViewS.CheckedChanged, tDepth1.ValueChanged, tDepth2.ValueChanged
-        If Graph.Visible Then ViewStratification()
+        If TN IsNot Nothing Then ViewStratification()
     End Sub
 
     Private Sub tValue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tValue1.KeyPress, tValue2.KeyPress, tValue21.KeyPress, tValue22.KeyPress, _

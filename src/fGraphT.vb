@@ -47,7 +47,7 @@ Public Class fGraphT
 
     Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
         AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
-        AddLabel.Name = Name : AddLabel.Text = Text
+        AddLabel.Name = Name : AddLabel.Text = Text : AddLabel.Compass = CompassEnum.East
         AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
     End Function
 

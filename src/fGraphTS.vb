@@ -28,7 +28,11 @@ Public Class fGraphTS
         AddLabel("RegressionF", "Regression Function :", 10, 62)
         For I = 0 To 10
             AddLabel("RegressionFV" & I, "", 165, 62)
-            If I > 1 Then AddLabel("RegressionFVX" & I, I, 0, 60).Visible = False
+            If I > 1 Then
+                With AddLabel("RegressionFVX" & I, I, 0, 60)
+                    .Visible = False : .Style.Font = New Font(Graph.Font.FontFamily, 6)
+                End With
+            End If
         Next
         AddLabel("RegressionC", "Coefficient of Determination :", 10, 79)
         AddLabel("RegressionC2", "", 0, 76)
@@ -59,7 +63,7 @@ Public Class fGraphTS
 
     Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
         AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
-        AddLabel.Name = Name : AddLabel.Text = Text
+        AddLabel.Name = Name : AddLabel.Text = Text : AddLabel.Compass = CompassEnum.East
         AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
     End Function
 
