@@ -1,0 +1,224 @@
+Imports SurfaceWaterManager.My
+
+''' <summary>
+''' Graph > Profile (J19), Graph > Elevation and Flow (J20), Graph > Trend (J21) and Graph > Seasonal
+''' Trend (J22), each through its form's own controls.
+''' </summary>
+Public Class GraphTests1
+
+    ''' <summary>A new database with Lake A and its station S1.</summary>
+    Private Function LakeWithStation(Name As String) As fMain
+        Dim Main As fMain = NewDatabase(Name)
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Return Main
+    End Function
+
+    Private Sub AddField(ID As Integer, D As Date, DepthF As Double, DepthT As Double, Value As Double, Optional Below As Boolean = False)
+        Execute("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature, [Temperature<]) VALUES (" & ID & ", 1, " & DateToS(D) & ", " &
+                Str(DepthF) & ", " & Str(DepthT) & ", " & Str(Value) & ", " & If(Below, "True", "False") & ")")
+    End Sub
+
+    Private Function Points(S As C1.Win.C1Chart.ChartDataSeries) As PointF()
+        Return S.PointData.Cast(Of PointF).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ProfileDrawsTheDepthsOfADateAndSavesTheAdjustedStratification()
+        Dim Main = LakeWithStation("Profile")
+        ' 1 June: depth 2 twice (a sample from 1 to 3 m counts at its middle), a "<" value at 6 m.
+        AddField(1, #6/1/2021#, 0, 0, 24)
+        AddField(2, #6/1/2021#, 2, 2, 23)
+        AddField(3, #6/1/2021#, 1, 3, 21)
+        AddField(4, #6/1/2021#, 4, 4, 15)
+        AddField(5, #6/1/2021#, 6, 6, 8, True)
+        AddField(6, #7/1/2021#, 0, 0, 25)
+        AddField(7, #7/1/2021#, 5, 5, 10)
+        Execute("INSERT INTO Metalimnion VALUES (Null, 1, " & DateToS(#6/1/2021#) & ", 1, 5)")
+        Execute("INSERT INTO Metalimnion VALUES (Null, 1, " & DateToS(#7/1/2021#) & ", 0, 0)")
+        OpenGraph(Main, "Profile")
+        Dim F As fGraphP = MyProject.Forms.fGraphP
+        Watch()
+        F.bView.PerformClick()
+        Assert.Equal({"Please select project, station and date."}, Messages)
+
+        ' The dates come newest first under the station.
+        Dim June As TreeNode = F.TV.Nodes(0).Nodes(0).Nodes(1)
+        Assert.Equal(#6/1/2021#, CDate(June.Text))
+        F.TV.SelectedNode = June
+        F.lsParameter.SelectedIndex = 1
+        F.bView.PerformClick()
+        Assert.Equal({New PointF(24, 0), New PointF(22, 2), New PointF(15, 4), New PointF(4, 6)}, Points(F.Graph.ChartGroups(0).ChartData(0)))
+        Assert.Equal("Temperature (°C)", F.Graph.ChartLabels("X").Text)
+        Assert.Equal("Lake A, S1, " & June.Text, F.Graph.ChartLabels("ProjectV").Text)
+        ' The stored stratification of the date is shown, and the layers follow the depths typed.
+        Assert.Equal({1.0, 5.0}, {CDbl(F.tDepth1.Value), CDbl(F.tDepth2.Value)})
+        F.cViewS.Checked = True
+        F.tDepth1.Value = 4
+        F.tDepth2.Value = 2
+        Assert.Equal("Metalimnion (2 - 4 m)", F.Graph.ChartLabels("SC2V").Text)
+        Dim M = F.Graph.ChartArea.PlotArea.AlarmZones("M")
+        Assert.Equal({2.0, 4.0}, {M.UpperExtent, M.LowerExtent})
+
+        Watch()
+        F.bSaveStratification.PerformClick()
+        Assert.Equal({"Saving adjusted stratification finished."}, Messages)
+        Dim Rows = Query("SELECT StationID, [Date], DepthF, DepthT FROM Metalimnion ORDER BY [Date]").Rows.Cast(Of DataRow).
+            Select(Function(R) $"{R(0)} {CDate(R(1)):yyyy-MM-dd} {R(2)} {R(3)}").ToArray()
+        Assert.Equal({"1 2021-06-01 2 4", "1 2021-07-01 0 0"}, Rows)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Theory>
+    <InlineData("Elevation", "Elevation (ft)")>
+    <InlineData("Flow", "Flow (cfs)")>
+    Public Sub ElevationAndFlowDrawTheMonthlyMeans(Tag As String, YTitle As String)
+        Dim Main = LakeWithStation(Tag)
+        ' Elevation is kept per project, Flow per station.
+        Dim Owner = If(Tag = "Elevation", "ProjectID", "StationID")
+        Dim Values = {(#1/5/2021#, 100.0), (#1/20/2021#, 102.0), (#2/10/2021#, 99.0), (#4/1/2021#, 97.5)}
+        For I = 0 To Values.Length - 1
+            Execute($"INSERT INTO [{Tag}] (ID, {Owner}, [Date], [{Tag}]) VALUES ({I + 1}, 1, {DateToS(Values(I).Item1)}, {Str(Values(I).Item2)})")
+        Next
+        OpenGraph(Main, Tag)
+        Dim F As fGraphEF = Main.MdiChildren.OfType(Of fGraphEF).Single(Function(G) CStr(G.Tag) = Tag)
+        Assert.Equal("Graph (" & Tag & ")", F.Text)
+        Assert.Equal("Lake A", F.TV.Nodes(0).Text)
+        Assert.Equal(If(Tag = "Flow", 1, 0), F.TV.Nodes(0).Nodes.Count)
+        Watch()
+        F.bView.PerformClick()
+        Assert.Equal({"Please select project or station."}, Messages)
+
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        ' Months (the default unit) at their days from January: the two January values averaged.
+        Assert.Equal({New PointF(0, 101), New PointF(31, 99), New PointF(90, 97.5)}, Points(F.Graph.ChartGroups(0).ChartData(0)))
+        Assert.Equal(YTitle, F.Graph.ChartLabels("Y").Text)
+        Assert.Equal(Tag, F.Graph.Header.Text)
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>The least-squares coefficients (intercept first) of a polynomial of the given degree.</summary>
+    Private Function Fit(P As PointF(), Degree As Integer) As Double()
+        Dim N = Degree + 1, A(N - 1, N) As Double
+        For Each Q In P
+            For R = 0 To N - 1
+                For C = 0 To N - 1
+                    A(R, C) += Math.Pow(Q.X, R + C)
+                Next
+                A(R, N) += Q.Y * Math.Pow(Q.X, R)
+            Next
+        Next
+        ' Gauss-Jordan elimination with partial pivoting.
+        For C = 0 To N - 1
+            Dim Pivot = Enumerable.Range(C, N - C).OrderByDescending(Function(R) Math.Abs(A(R, C))).First()
+            For K = 0 To N
+                Dim T = A(C, K) : A(C, K) = A(Pivot, K) : A(Pivot, K) = T
+            Next
+            For R = 0 To N - 1
+                If R = C Then Continue For
+                Dim F = A(R, C) / A(C, C)
+                For K = C To N
+                    A(R, K) -= F * A(C, K)
+                Next
+            Next
+        Next
+        Return Enumerable.Range(0, N).Select(Function(R) A(R, N) / A(R, R)).ToArray()
+    End Function
+
+    Private Function Rsq(P As PointF(), Coeffs As Double()) As Double
+        Dim Mean = P.Average(Function(Q) CDbl(Q.Y))
+        Dim SSRes = P.Sum(Function(Q) (Q.Y - Coeffs.Select(Function(C, I) C * Math.Pow(Q.X, I)).Sum()) ^ 2)
+        Dim SSTot = P.Sum(Function(Q) (Q.Y - Mean) ^ 2)
+        Return 1 - SSRes / SSTot
+    End Function
+
+    <Fact>
+    Public Sub TrendShowsTheLeastSquaresLineOverTheDays()
+        Dim Main = LakeWithStation("Trend")
+        Dim First = #1/15/2019#, Noise = {0.8, -0.5, 0.3, -0.9, 0.4}
+        For I = 0 To 35
+            Dim D = DateAdd("m", I, First)
+            AddField(I + 1, D, 0, 1, Math.Round(10 + 0.02 * DateDiff("d", First, D) + Noise(I Mod 5), 2))
+        Next
+        OpenGraph(Main, "Trend")
+        Dim F As fGraphT = MyProject.Forms.fGraphT
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.TV.Nodes(0).Nodes(0).Checked = True
+        F.lsTimeU.SelectedIndex = 0
+        F.bView.PerformClick()
+
+        ' x is the number of days since the first date.
+        Dim P = Points(F.Graph.ChartGroups(0).ChartData(0))
+        Assert.Equal(36, P.Length)
+        Assert.Equal(Enumerable.Range(0, 36).Select(Function(I) CSng(DateDiff("d", First, DateAdd("m", I, First)))), P.Select(Function(Q) Q.X))
+        Dim B = Fit(P, 1)
+        Assert.Equal("y = " & Math.Round(B(1), 4) & "x " & If(B(0) < 0, "", "+ ") & Math.Round(B(0), 4), F.Graph.ChartLabels("RegressionFV").Text)
+        Assert.Equal(CStr(Math.Round(Rsq(P, B), 4)), F.Graph.ChartLabels("RegressionCV").Text)
+        Assert.Equal("Temperature Trend", F.Graph.Header.Text)
+        Assert.Equal(MiscColor(0), F.Graph.ChartGroups(0).ChartData.TrendsList(0).LineStyle.Color)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SeasonalTrendFitsThePolynomialOfTheChosenDegree()
+        Dim Main = LakeWithStation("Seasonal")
+        ' Two years of a quadratic in the day of year (a 29-day February: 10 March is day 69).
+        Dim ID = 0
+        For Y = 2019 To 2020
+            For M = 1 To 12
+                Dim X = {0, 31, 60, 91, 121, 152, 182, 213, 244, 274, 305, 335}(M - 1) + 9
+                ID += 1
+                AddField(ID, DateSerial(Y, M, 10), 0, 1, 0.001 * X * X - 0.2 * X + 15)
+            Next
+        Next
+        OpenGraph(Main, "Seasonal Trend")
+        Dim F As fGraphTS = MyProject.Forms.fGraphTS
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        Dim P = Points(F.Graph.ChartGroups(0).ChartData(0))
+        Assert.Equal(24, P.Length)
+        ' Ordered by month and day: the two Januaries, the two Februaries, then 10 March.
+        Assert.Equal({9.0F, 9.0F, 40.0F, 40.0F, 69.0F}, P.Take(5).Select(Function(Q) Q.X))
+
+        ' The default degree 2 fits exactly; degree 1 does not; degree 3 adds no cubic term.
+        Dim Trend = F.Graph.ChartGroups(0).ChartData.TrendsList(0)
+        Assert.Equal(3, Trend.RegressionOptions.NumTerms)
+        Assert.Equal({"y = 0.001x", " - 0.2x", " + 15"}, {F.Graph.ChartLabels("RegressionFV2").Text, F.Graph.ChartLabels("RegressionFV1").Text, F.Graph.ChartLabels("RegressionFV0").Text})
+        Assert.True(F.Graph.ChartLabels("RegressionFVX2").Visible)
+        Assert.Equal("1", F.Graph.ChartLabels("RegressionCV").Text)
+
+        F.lsDegree.SelectedIndex = 0
+        Assert.Equal(2, Trend.RegressionOptions.NumTerms)
+        Dim B = Fit(P, 1)
+        Assert.Equal({B(0), B(1)}, Trend.RegressionStatistics.Coeffs.Take(2).ToArray(), New Tolerance(0.0001))
+        Assert.Equal(CStr(Math.Round(Rsq(P, B), 4)), F.Graph.ChartLabels("RegressionCV").Text)
+        Assert.Equal("", F.Graph.ChartLabels("RegressionFV2").Text)
+
+        F.lsDegree.SelectedIndex = 2
+        Assert.Equal(4, Trend.RegressionOptions.NumTerms)
+        Assert.Equal("", F.Graph.ChartLabels("RegressionFV3").Text)
+        Assert.Equal("y = 0.001x", F.Graph.ChartLabels("RegressionFV2").Text)
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Compares doubles within a relative tolerance.</summary>
+    Private Class Tolerance
+        Implements IEqualityComparer(Of Double)
+        Private ReadOnly Eps As Double
+        Sub New(Eps As Double)
+            Me.Eps = Eps
+        End Sub
+        Public Overloads Function Equals(A As Double, B As Double) As Boolean Implements IEqualityComparer(Of Double).Equals
+            Return Math.Abs(A - B) <= Eps * Math.Max(1, Math.Abs(A))
+        End Function
+        Public Overloads Function GetHashCode(A As Double) As Integer Implements IEqualityComparer(Of Double).GetHashCode
+            Return 0
+        End Function
+    End Class
+
+    Private Sub OpenGraph(Main As fMain, Menu As String)
+        GraphTests2.OpenGraph(Main, Menu)
+    End Sub
+End Class
