@@ -19,7 +19,7 @@ Partial Public Class fGraphPZ
                 ID = "[" & lsParameter.CheckedItems(I) & "]"
                 ' Parameter keeps its leading ", " because it is appended straight after the date
                 ' columns from DateF1.
-                Parameter &= ", Round(Avg(" & IIfQ("[" & lsParameter.CheckedItems(I) & "] <> 0", ID & " / 2", ID, "") & "), 4) AS " & ID
+                Parameter &= ", Round(Avg(" & IIfQ("[" & lsParameter.CheckedItems(I) & "<] <> 0", ID & " / 2", ID, "") & "), 4) AS " & ID
                 ParameterP &= ", Sum(" & ID & ") AS" & ID
                 ParameterT &= " +" & IIfQ(ID & " IS Null", 0, ID, "")
             Next
