@@ -111,7 +111,8 @@ Public Class GraphTests1
         Next
         ' Gauss-Jordan elimination with partial pivoting.
         For C = 0 To N - 1
-            Dim Pivot = Enumerable.Range(C, N - C).OrderByDescending(Function(R) Math.Abs(A(R, C))).First()
+            Dim Col = C
+            Dim Pivot = Enumerable.Range(C, N - C).OrderByDescending(Function(R) Math.Abs(A(R, Col))).First()
             For K = 0 To N
                 Dim T = A(C, K) : A(C, K) = A(Pivot, K) : A(Pivot, K) = T
             Next
