@@ -1,0 +1,432 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fAnalysisM
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ShapeContainer1 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.sTV = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.sGraph = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.sTV2 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.sData = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.Graph = New C1.Win.C1Chart.C1Chart()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.TV2 = New System.Windows.Forms.TreeView()
+        Me.gData = New C1.Win.C1TrueDBGrid.C1TrueDBGrid()
+        Me.TV = New System.Windows.Forms.TreeView()
+        Me.pFilter = New System.Windows.Forms.Panel()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.tvP = New System.Windows.Forms.TreeView()
+        Me.cRangeD = New System.Windows.Forms.CheckBox()
+        Me.lsDate1 = New C1.Win.C1Input.C1DateEdit()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lsDate2 = New C1.Win.C1Input.C1DateEdit()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lsTimeU = New C1.Win.C1List.C1Combo()
+        Me.ShapeContainer2 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
+        Me.RectangleShape1 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+        Me.bView = New C1.Win.C1Input.C1Button()
+        Me.bExport = New C1.Win.C1Input.C1Button()
+        Me.bSaveGraph = New C1.Win.C1Input.C1Button()
+        Me.bClose = New C1.Win.C1Input.C1Button()
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gData, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pFilter.SuspendLayout()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'ShapeContainer1
+        '
+        Me.ShapeContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer1.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer1.Name = "ShapeContainer1"
+        Me.ShapeContainer1.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.sTV, Me.sTV2, Me.sData, Me.sGraph})
+        Me.ShapeContainer1.Size = New System.Drawing.Size(1020, 555)
+        Me.ShapeContainer1.TabIndex = 0
+        Me.ShapeContainer1.TabStop = False
+        '
+        'sTV
+        '
+        Me.sTV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sTV.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sTV.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sTV.Enabled = False
+        Me.sTV.Location = New System.Drawing.Point(15, 30)
+        Me.sTV.Name = "sTV"
+        Me.sTV.Size = New System.Drawing.Size(224, 90)
+        '
+        'sTV2
+        '
+        Me.sTV2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sTV2.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sTV2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sTV2.Enabled = False
+        Me.sTV2.Location = New System.Drawing.Point(15, 145)
+        Me.sTV2.Name = "sTV2"
+        Me.sTV2.Size = New System.Drawing.Size(224, 78)
+        '
+        'sData
+        '
+        Me.sData.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sData.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sData.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sData.Enabled = False
+        Me.sData.Location = New System.Drawing.Point(252, 10)
+        Me.sData.Name = "sData"
+        Me.sData.Size = New System.Drawing.Size(753, 150)
+        '
+        'sGraph
+        '
+        Me.sGraph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.sGraph.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.sGraph.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.sGraph.Enabled = False
+        Me.sGraph.Location = New System.Drawing.Point(252, 170)
+        Me.sGraph.Name = "sGraph"
+        Me.sGraph.Size = New System.Drawing.Size(753, 345)
+        '
+        'Graph
+        '
+        Me.Graph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.Graph.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold)
+        Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.Graph.Location = New System.Drawing.Point(252, 170)
+        Me.Graph.Name = "Graph"
+        Me.Graph.PropBag = "<Chart><Header Text=""Mass Balance"" /><Group Type=""Bar"" />" & _
+            "<Label Name=""X"" Text="""" X=""150"" Y=""327"" /><Label Name=""Y"" Text=""Load (kg/day)"" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /></Chart>"
+        Me.Graph.Size = New System.Drawing.Size(754, 346)
+        Me.Graph.TabIndex = 11
+        '
+        'Label7
+        '
+        Me.Label7.AutoSize = True
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.Location = New System.Drawing.Point(12, 13)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(60, 13)
+        Me.Label7.TabIndex = 0
+        Me.Label7.Text = "Inflow :"
+        '
+        'TV
+        '
+        Me.TV.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.TV.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV.CheckBoxes = True
+        Me.TV.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.TV.HideSelection = False
+        Me.TV.HotTracking = True
+        Me.TV.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.TV.Location = New System.Drawing.Point(16, 32)
+        Me.TV.Name = "TV"
+        Me.TV.Size = New System.Drawing.Size(223, 87)
+        Me.TV.TabIndex = 2
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.Location = New System.Drawing.Point(12, 128)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(60, 13)
+        Me.Label8.TabIndex = 8
+        Me.Label8.Text = "Outflow :"
+        '
+        'TV2
+        '
+        Me.TV2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.TV2.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV2.CheckBoxes = True
+        Me.TV2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.TV2.HideSelection = False
+        Me.TV2.HotTracking = True
+        Me.TV2.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.TV2.Location = New System.Drawing.Point(16, 147)
+        Me.TV2.Name = "TV2"
+        Me.TV2.Size = New System.Drawing.Size(223, 75)
+        Me.TV2.TabIndex = 9
+        '
+        'gData
+        '
+        Me.gData.AllowColMove = False
+        Me.gData.AllowColSelect = False
+        Me.gData.AllowRowSizing = C1.Win.C1TrueDBGrid.RowSizingEnum.None
+        Me.gData.AllowUpdate = False
+        Me.gData.BackColor = System.Drawing.Color.FromArgb(CType(CType(202, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(242, Byte), Integer))
+        Me.gData.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.gData.CaptionHeight = 17
+        Me.gData.Location = New System.Drawing.Point(253, 11)
+        Me.gData.Name = "gData"
+        Me.gData.PropBag = "<Layout><Column Caption=""Period"" DataField=""Period"" Width=""120"" Align=""Center"" />" & _
+            "<Column Caption=""Inflow (kg/day)"" DataField=""Inflow"" Width=""150"" Align=""Center"" /><Column Caption=""Outflow (kg/day)"" DataField=""Outflow"" Width=""150"" Align=""Center"" />" & _
+            "<Column Caption=""Retained (kg/day)"" DataField=""Retained"" Width=""150"" Align=""Center"" /></Layout>"
+        Me.gData.RecordSelectors = False
+        Me.gData.RowDivider.Color = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.gData.RowDivider.Style = C1.Win.C1TrueDBGrid.LineStyleEnum.Single
+        Me.gData.RowHeight = 17
+        Me.gData.Size = New System.Drawing.Size(752, 149)
+        Me.gData.TabIndex = 10
+        Me.gData.VisualStyle = C1.Win.C1TrueDBGrid.VisualStyle.Office2007Blue
+        '
+        'pFilter
+        '
+        Me.pFilter.Controls.Add(Me.Label6)
+        Me.pFilter.Controls.Add(Me.tvP)
+        Me.pFilter.Controls.Add(Me.cRangeD)
+        Me.pFilter.Controls.Add(Me.lsDate1)
+        Me.pFilter.Controls.Add(Me.Label1)
+        Me.pFilter.Controls.Add(Me.lsDate2)
+        Me.pFilter.Controls.Add(Me.Label2)
+        Me.pFilter.Controls.Add(Me.lsTimeU)
+        Me.pFilter.Controls.Add(Me.ShapeContainer2)
+        Me.pFilter.Location = New System.Drawing.Point(15, 233)
+        Me.pFilter.Name = "pFilter"
+        Me.pFilter.Size = New System.Drawing.Size(225, 257)
+        Me.pFilter.TabIndex = 3
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(-3, -3)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(74, 13)
+        Me.Label6.TabIndex = 0
+        Me.Label6.Text = "Parameter :"
+        '
+        'tvP
+        '
+        Me.tvP.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.tvP.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.tvP.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.tvP.HideSelection = False
+        Me.tvP.HotTracking = True
+        Me.tvP.LineColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.tvP.Location = New System.Drawing.Point(1, 15)
+        Me.tvP.Name = "tvP"
+        Me.tvP.Size = New System.Drawing.Size(223, 167)
+        Me.tvP.TabIndex = 1
+        '
+        'cRangeD
+        '
+        Me.cRangeD.AutoSize = True
+        Me.cRangeD.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cRangeD.Location = New System.Drawing.Point(0, 188)
+        Me.cRangeD.Name = "cRangeD"
+        Me.cRangeD.Size = New System.Drawing.Size(98, 17)
+        Me.cRangeD.TabIndex = 2
+        Me.cRangeD.Text = "Date Range :"
+        Me.cRangeD.UseVisualStyleBackColor = True
+        '
+        'lsDate1
+        '
+        Me.lsDate1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate1.DisplayFormat.FormatType = C1.Win.C1Input.FormatTypeEnum.ShortDate
+        Me.lsDate1.EditFormat.FormatType = C1.Win.C1Input.FormatTypeEnum.ShortDate
+        Me.lsDate1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate1.Location = New System.Drawing.Point(0, 207)
+        Me.lsDate1.Name = "lsDate1"
+        Me.lsDate1.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate1.TabIndex = 3
+        Me.lsDate1.Tag = Nothing
+        Me.lsDate1.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(105, 211)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(17, 13)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "to"
+        '
+        'lsDate2
+        '
+        Me.lsDate2.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsDate2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.lsDate2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lsDate2.DisplayFormat.FormatType = C1.Win.C1Input.FormatTypeEnum.ShortDate
+        Me.lsDate2.EditFormat.FormatType = C1.Win.C1Input.FormatTypeEnum.ShortDate
+        Me.lsDate2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsDate2.Location = New System.Drawing.Point(125, 207)
+        Me.lsDate2.Name = "lsDate2"
+        Me.lsDate2.Size = New System.Drawing.Size(100, 22)
+        Me.lsDate2.TabIndex = 5
+        Me.lsDate2.Tag = Nothing
+        Me.lsDate2.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(-3, 238)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(78, 13)
+        Me.Label2.TabIndex = 6
+        Me.Label2.Text = "Balance By :"
+        '
+        'lsTimeU
+        '
+        Me.lsTimeU.ColumnHeaders = False
+        Me.lsTimeU.ComboStyle = C1.Win.C1List.ComboStyleEnum.DropdownList
+        Me.lsTimeU.DataMode = C1.Win.C1List.DataModeEnum.AddItem
+        Me.lsTimeU.EditorBackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lsTimeU.EditorFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lsTimeU.EditorForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.lsTimeU.Location = New System.Drawing.Point(125, 234)
+        Me.lsTimeU.Name = "lsTimeU"
+        Me.lsTimeU.Size = New System.Drawing.Size(100, 22)
+        Me.lsTimeU.TabIndex = 7
+        Me.lsTimeU.VisualStyle = C1.Win.C1List.VisualStyle.Office2007Blue
+        '
+        'ShapeContainer2
+        '
+        Me.ShapeContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.ShapeContainer2.Margin = New System.Windows.Forms.Padding(0)
+        Me.ShapeContainer2.Name = "ShapeContainer2"
+        Me.ShapeContainer2.Shapes.AddRange(New Microsoft.VisualBasic.PowerPacks.Shape() {Me.RectangleShape1})
+        Me.ShapeContainer2.Size = New System.Drawing.Size(225, 257)
+        Me.ShapeContainer2.TabIndex = 8
+        Me.ShapeContainer2.TabStop = False
+        '
+        'RectangleShape1
+        '
+        Me.RectangleShape1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.RectangleShape1.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
+        Me.RectangleShape1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.RectangleShape1.Enabled = False
+        Me.RectangleShape1.Location = New System.Drawing.Point(0, 13)
+        Me.RectangleShape1.Name = "RectangleShape1"
+        Me.RectangleShape1.Size = New System.Drawing.Size(224, 170)
+        '
+        'bView
+        '
+        Me.bView.Location = New System.Drawing.Point(15, 525)
+        Me.bView.Name = "bView"
+        Me.bView.Size = New System.Drawing.Size(225, 25)
+        Me.bView.TabIndex = 4
+        Me.bView.Text = "View Graph"
+        Me.bView.UseVisualStyleBackColor = True
+        Me.bView.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'bExport
+        '
+        Me.bExport.Enabled = False
+        Me.bExport.Location = New System.Drawing.Point(252, 525)
+        Me.bExport.Name = "bExport"
+        Me.bExport.Size = New System.Drawing.Size(100, 25)
+        Me.bExport.TabIndex = 5
+        Me.bExport.Text = "Export"
+        Me.bExport.UseVisualStyleBackColor = True
+        Me.bExport.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'bSaveGraph
+        '
+        Me.bSaveGraph.Enabled = False
+        Me.bSaveGraph.Location = New System.Drawing.Point(358, 525)
+        Me.bSaveGraph.Name = "bSaveGraph"
+        Me.bSaveGraph.Size = New System.Drawing.Size(100, 25)
+        Me.bSaveGraph.TabIndex = 6
+        Me.bSaveGraph.Text = "Save As Image"
+        Me.bSaveGraph.UseVisualStyleBackColor = True
+        Me.bSaveGraph.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'bClose
+        '
+        Me.bClose.Location = New System.Drawing.Point(906, 525)
+        Me.bClose.Name = "bClose"
+        Me.bClose.Size = New System.Drawing.Size(100, 25)
+        Me.bClose.TabIndex = 7
+        Me.bClose.Text = "Close"
+        Me.bClose.UseVisualStyleBackColor = True
+        Me.bClose.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
+        '
+        'fAnalysisM
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(222, Byte), Integer), CType(CType(235, Byte), Integer), CType(CType(250, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(1020, 555)
+        Me.Controls.Add(Me.Graph)
+        Me.Controls.Add(Me.bClose)
+        Me.Controls.Add(Me.bSaveGraph)
+        Me.Controls.Add(Me.bExport)
+        Me.Controls.Add(Me.bView)
+        Me.Controls.Add(Me.pFilter)
+        Me.Controls.Add(Me.gData)
+        Me.Controls.Add(Me.TV2)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.TV)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.ShapeContainer1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.KeyPreview = True
+        Me.Name = "fAnalysisM"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Mass Balance"
+        CType(Me.Graph, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gData, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pFilter.ResumeLayout(False)
+        Me.pFilter.PerformLayout()
+        CType(Me.lsDate1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsDate2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lsTimeU, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents sTV As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents sGraph As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents Graph As C1.Win.C1Chart.C1Chart
+    Friend WithEvents sTV2 As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents sData As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TV2 As System.Windows.Forms.TreeView
+    Friend WithEvents gData As C1.Win.C1TrueDBGrid.C1TrueDBGrid
+    Friend WithEvents TV As System.Windows.Forms.TreeView
+    Friend WithEvents pFilter As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents tvP As System.Windows.Forms.TreeView
+    Friend WithEvents cRangeD As System.Windows.Forms.CheckBox
+    Friend WithEvents lsDate1 As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lsDate2 As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lsTimeU As C1.Win.C1List.C1Combo
+    Friend WithEvents ShapeContainer2 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents RectangleShape1 As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents bView As C1.Win.C1Input.C1Button
+    Friend WithEvents bExport As C1.Win.C1Input.C1Button
+    Friend WithEvents bSaveGraph As C1.Win.C1Input.C1Button
+    Friend WithEvents bClose As C1.Win.C1Input.C1Button
+End Class
