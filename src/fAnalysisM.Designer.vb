@@ -102,20 +102,20 @@ Partial Class fAnalysisM
         Me.sGraph.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
         Me.sGraph.BorderColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(175, Byte), Integer), CType(CType(205, Byte), Integer))
         Me.sGraph.Enabled = False
-        Me.sGraph.Location = New System.Drawing.Point(252, 170)
+        Me.sGraph.Location = New System.Drawing.Point(252, 10)
         Me.sGraph.Name = "sGraph"
-        Me.sGraph.Size = New System.Drawing.Size(753, 345)
+        Me.sGraph.Size = New System.Drawing.Size(753, 505)
         '
         'Graph
         '
         Me.Graph.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(253, Byte), Integer))
         Me.Graph.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold)
         Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
-        Me.Graph.Location = New System.Drawing.Point(252, 170)
+        Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
         Me.Graph.PropBag = "<Chart><Header Text=""Mass Balance"" /><Group Type=""Bar"" />" & _
-            "<Label Name=""X"" Text="""" X=""150"" Y=""327"" /><Label Name=""Y"" Text=""Load (kg/day)"" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /></Chart>"
-        Me.Graph.Size = New System.Drawing.Size(754, 346)
+            "<Label Name=""X"" Text="""" X=""150"" Y=""487"" /><Label Name=""Y"" Text=""Load (kg/day)"" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /></Chart>"
+        Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 11
         '
         'Label7

@@ -209,6 +209,12 @@ PrErr:
         For I = 0 To DT.Rows.Count - 1
             Graph.ChartArea.AxisX.ValueLabels.Add(I + 1, DT.Rows(I)("Period"))
         Next
+        ' The axis titles centred on the plot, as ViewTime places them.
+        Graph.GetImage()
+        With Graph.ChartArea.PlotArea
+            Graph.ChartLabels("Y").AttachMethodData.Y = .Location.Y + (.Size.Height - Graph.ChartLabels("Y").Size.Width) / 2
+            Graph.ChartLabels("X").AttachMethodData.X = .Location.X + (.Size.Width - Graph.ChartLabels("X").Size.Width) / 2
+        End With
         bExport.Enabled = DT.Rows.Count > 0
         bSaveGraph.Enabled = DT.Rows.Count > 0
         If DT.Rows.Count = 0 And Message Then MsgBox("There is no concentration and flow on the same date for selected station / date range.", MsgBoxStyle.Information)
