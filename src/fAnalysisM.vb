@@ -142,7 +142,7 @@ PrErr:
     ''' of its daily loads on the dates of the period where concentration and flow were both
     ''' measured, summed over the stations. Keys are "yyyy-MM" (month) or "yyyy" (year).
     ''' </summary>
-    Private Function Load(ByVal T As TreeView, ByRef Station As String, ByVal Message As Boolean) As Dictionary(Of String, Double)
+    Private Function Loads(ByVal T As TreeView, ByRef Station As String, ByVal Message As Boolean) As Dictionary(Of String, Double)
         Dim CF, QF As Double, K As String, UnitQ As String, I As Integer
         Dim Sum As New Dictionary(Of String, Double), N As New Dictionary(Of String, Integer), R As New Dictionary(Of String, Double)
         If Not HasID(T, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, Nothing, Nothing, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Return Nothing
@@ -174,9 +174,9 @@ PrErr:
     Public Sub ViewBalance(Optional ByVal Message As Boolean = False)
         Dim LI, LO As Dictionary(Of String, Double), Keys As New List(Of String), I As Integer, S As ChartDataSeries, Row As DataRow
         IU = lsTimeU.SelectedIndex
-        LI = Load(TV, StationI, Message)
+        LI = Loads(TV, StationI, Message)
         If LI Is Nothing Then Exit Sub
-        LO = Load(TV2, StationO, Message)
+        LO = Loads(TV2, StationO, Message)
         If LO Is Nothing Then Exit Sub
         Keys.AddRange(LI.Keys.Union(LO.Keys).OrderBy(Function(X) X))
         ' Retained = inflow - outflow, for the periods that have both; a side with no load in a
