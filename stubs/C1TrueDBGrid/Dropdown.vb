@@ -112,6 +112,19 @@ Namespace C1.Win.C1TrueDBGrid
             Return l
         End Function
 
+        ' The list shown for picking: each row's value, and its visible columns' texts side by side
+        ' (the display member alone when no column is set to show).
+        Friend Function ListRows() As List(Of KeyValuePair(Of Object, String))
+            Dim l = Items()
+            Dim shown = Columns.Where(Function(c) c.Display.Visible AndAlso Has(c.DataField)).ToList()
+            If shown.Count = 0 OrElse Not _translate Then Return l
+            For i = 0 To l.Count - 1
+                Dim r = RowAt(i)
+                l(i) = New KeyValuePair(Of Object, String)(l(i).Key, String.Join("   ", shown.Select(Function(c) Text(r(c.DataField)))))
+            Next
+            Return l
+        End Function
+
         Friend Function IndexOfValue(v As Object) As Integer
             If Not Has(_value) Then Return -1
             For i = 0 To RowCountInView - 1

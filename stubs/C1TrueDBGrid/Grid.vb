@@ -332,6 +332,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Function ParsePending(col As C1DataColumn) As Object
             Dim dc = FieldOf(col)
+            If _picked IsNot Nothing AndAlso _pendingText = col.FormatValue(_picked) Then Return ToStore(_picked, If(dc Is Nothing, GetType(Object), dc.DataType))
             Return ToStore(col.ParseText(_pendingText), If(dc Is Nothing, GetType(String), dc.DataType))
         End Function
 
@@ -802,7 +803,7 @@ Namespace C1.Win.C1TrueDBGrid
             Dim col = Columns(colIndex)
             Dim old = GetValue(row, col)
             Dim oldText = If(TypeOf Dgv.Columns(colIndex) Is DataGridViewCheckBoxColumn, CStr(Not IsDBNull(old) AndAlso CBool(old)), col.FormatValue(old))
-            If text = oldText Then Return
+            If If(_picked IsNot Nothing, ValueItems.SameValue(_picked, old), text = oldText) Then Return
             _pendingOld = old
             _pendingText = text
             _pendingCancel = False
@@ -848,6 +849,8 @@ Namespace C1.Win.C1TrueDBGrid
         Private WithEvents _list As ListBox
         Private _listRow As Integer = -1
         Private _listCol As Integer = -1
+        Private ReadOnly _listValues As New List(Of Object)
+        Private _picked As Object                 ' the value picked in the list, stored as it is
 
         Private Sub OpenList(row As Integer, colIndex As Integer)
             Dim col = Columns(colIndex)
@@ -857,16 +860,19 @@ Namespace C1.Win.C1TrueDBGrid
                 Controls.Add(_list)
             End If
             _list.Items.Clear()
-            For Each kv In col.DropDown.Items()
+            _listValues.Clear()
+            Dim cur = GetValue(row, col)
+            For Each kv In col.DropDown.ListRows()
                 _list.Items.Add(kv.Value)
+                _listValues.Add(kv.Key)
+                If ValueItems.SameValue(kv.Key, cur) Then _list.SelectedIndex = _list.Items.Count - 1
             Next
-            Dim cur = col.FormatValue(GetValue(row, col))
-            _list.SelectedIndex = _list.Items.IndexOf(cur)
             Dim rc = Dgv.GetCellDisplayRectangle(colIndex, row, False)
             Dim top = Dgv.Top + rc.Bottom
             Dim h = Math.Min(_list.ItemHeight * Math.Min(Math.Max(_list.Items.Count, 1), 8) + 4, Math.Max(Height - top, 40))
             If top + h > Height AndAlso Dgv.Top + rc.Top - h >= 0 Then top = Dgv.Top + rc.Top - h
-            _list.SetBounds(rc.Left, top, Math.Max(rc.Width, 175), h)
+            Dim w = col.DropDown.Columns.Where(Function(c) c.Display.Visible).Sum(Function(c) c.Display.Width) + 24
+            _list.SetBounds(rc.Left, top, Math.Max(Math.Max(rc.Width, w), 175), h)
             _listRow = row : _listCol = colIndex
             _list.Visible = True
             _list.BringToFront()
@@ -875,12 +881,17 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub CloseList(pick As Boolean)
             If _list Is Nothing OrElse Not _list.Visible Then Return
-            Dim text = If(pick AndAlso _list.SelectedIndex >= 0, CStr(_list.SelectedItem), Nothing)
+            Dim i = If(pick, _list.SelectedIndex, -1)
             _list.Visible = False
             Dgv.Focus()
-            If text IsNot Nothing AndAlso _listRow >= 0 AndAlso _listRow < Dgv.RowCount Then
-                BeginCommit(_listRow, _listCol, text)
-                FinishCommit(_listRow, _listCol)
+            If i >= 0 AndAlso _listRow >= 0 AndAlso _listRow < Dgv.RowCount Then
+                _picked = _listValues(i)
+                Try
+                    BeginCommit(_listRow, _listCol, Columns(_listCol).FormatValue(_picked))
+                    FinishCommit(_listRow, _listCol)
+                Finally
+                    _picked = Nothing
+                End Try
             End If
             _listRow = -1 : _listCol = -1
         End Sub
