@@ -44,7 +44,8 @@ Namespace C1.Win.C1Chart
             For Each G In ChartGroups.Groups
                 G.Chart = Me
             Next
-            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            ' Painted through its own bitmap (GetImage), so no double buffer of the toolkit is needed.
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw Or ControlStyles.Opaque, True)
             BackColor = Color.White
         End Sub
 
@@ -88,9 +89,10 @@ Namespace C1.Win.C1Chart
             End Sub
         End Class
 
+        ' Written through a managed stream, so the path is mapped as every other file the program opens.
         Public Sub SaveImage(fileName As String, format As Imaging.ImageFormat)
-            Using B As Image = GetImage()
-                B.Save(fileName, format)
+            Using B As Image = GetImage(), S As New IO.FileStream(fileName, IO.FileMode.Create, IO.FileAccess.Write)
+                B.Save(S, format)
             End Using
         End Sub
 
@@ -106,7 +108,12 @@ Namespace C1.Win.C1Chart
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Render(e.Graphics)
+            Dim B As New Bitmap(Math.Max(1, Width), Math.Max(1, Height), Imaging.PixelFormat.Format24bppRgb)
+            Using G As Graphics = Graphics.FromImage(B)
+                Render(G)
+            End Using
+            e.Graphics.DrawImageUnscaled(B, 0, 0)
+            B.Dispose()
             MyBase.OnPaint(e)
         End Sub
 
