@@ -9,7 +9,7 @@
 '     <Legend Visible="True" Text="" X="" Y="" />
 '     <Area X="" Y="" Width="" Height="" Margins="left,top,right,bottom" />
 '     <AxisX Min="" Max="" Reversed="False" Grid="False" Text="" />   (AxisY alike)
-'     <Group Type="XYPlot|Bar|Area|Pie" Stacked="False" Series="0" Trends="0" NumTerms="2" TrendColor="" />
+'     <Group Type="XYPlot|Bar|Area|Pie" Stacked="False" Percent="False" Series="0" Trends="0" NumTerms="2" TrendColor="" />
 '     <Label Name="" Text="" X="" Y="" Width="" Height="" Compass="East|West|North|South|Center"
 '            Rotation="Rotate0|Rotate270|Rotate90" ForeColor="" BackColor="" Border="" Bold="False" Size="" Visible="True" />
 '     <Series Label="" Color="" Pattern="Solid" Shape="Box" Thickness="1" />   (one per designer series)
@@ -150,6 +150,7 @@ Namespace C1.Win.C1Chart
                         Dim G As ChartGroup = ChartGroups(0)
                         If E.HasAttribute("Type") Then G.ChartType = CType([Enum].Parse(GetType(Chart2DTypeEnum), E.GetAttribute("Type")), Chart2DTypeEnum)
                         If E.HasAttribute("Stacked") Then G.Stacked = CBool(E.GetAttribute("Stacked"))
+                        If E.HasAttribute("Percent") Then G.Percent = CBool(E.GetAttribute("Percent"))
                         If Num(E, "Series") > 0 Then NSeries = Num(E, "Series") : Dim S0 = G.ChartData.SeriesList(NSeries - 1)
                         For I As Integer = 1 To Num(E, "Trends")
                             Dim T = G.ChartData.TrendsList(NTrends) : NTrends += 1
@@ -413,6 +414,13 @@ Namespace C1.Win.C1Chart
                 R.Add(Top)
                 Prev = Top
             Next
+            ' A 100 % stack shows each top as its share of the whole stack at that X.
+            If Group.Percent AndAlso R.Count > 0 Then
+                Dim Whole = R(R.Count - 1)
+                For K As Integer = 0 To R.Count - 1
+                    R(K) = R(K).Select(Function(P) New PointF(P.X, If(Interp(Whole, P.X) = 0, 0, P.Y / Interp(Whole, P.X) * 100))).ToArray()
+                Next
+            End If
             Return R
         End Function
 

@@ -282,6 +282,7 @@ Namespace C1.Win.C1Chart
         Friend Chart As C1Chart
         Private mChartType As Chart2DTypeEnum = Chart2DTypeEnum.XYPlot
         Public Property Stacked As Boolean
+        Friend Percent As Boolean
         Public ReadOnly Property ChartData As New ChartData
 
         Public Sub New()
