@@ -9,7 +9,7 @@
 '     <Legend Visible="True" Text="" X="" Y="" />
 '     <Area X="" Y="" Width="" Height="" Margins="left,top,right,bottom" />
 '     <AxisX Min="" Max="" Reversed="False" Grid="False" Text="" />   (AxisY alike)
-'     <Group Type="XYPlot|Bar|Area|Pie" Stacked="False" Series="0" Trends="0" NumTerms="2" TrendColor="" />
+'     <Group Type="XYPlot|Bar|Area|Pie" Stacked="False" Percent="False" Series="0" Trends="0" NumTerms="2" TrendColor="" />
 '     <Label Name="" Text="" X="" Y="" Width="" Height="" Compass="East|West|North|South|Center"
 '            Rotation="Rotate0|Rotate270|Rotate90" ForeColor="" BackColor="" Border="" Bold="False" Size="" Visible="True" />
 '     <Series Label="" Color="" Pattern="Solid" Shape="Box" Thickness="1" />   (one per designer series)
@@ -44,7 +44,8 @@ Namespace C1.Win.C1Chart
             For Each G In ChartGroups.Groups
                 G.Chart = Me
             Next
-            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            ' Painted through its own bitmap (GetImage), so no double buffer of the toolkit is needed.
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw Or ControlStyles.Opaque, True)
             BackColor = Color.White
         End Sub
 
@@ -88,9 +89,10 @@ Namespace C1.Win.C1Chart
             End Sub
         End Class
 
+        ' Written through a managed stream, so the path is mapped as every other file the program opens.
         Public Sub SaveImage(fileName As String, format As Imaging.ImageFormat)
-            Using B As Image = GetImage()
-                B.Save(fileName, format)
+            Using B As Image = GetImage(), S As New IO.FileStream(fileName, IO.FileMode.Create, IO.FileAccess.Write)
+                B.Save(S, format)
             End Using
         End Sub
 
@@ -106,7 +108,12 @@ Namespace C1.Win.C1Chart
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Render(e.Graphics)
+            Dim B As New Bitmap(Math.Max(1, Width), Math.Max(1, Height), Imaging.PixelFormat.Format24bppRgb)
+            Using G As Graphics = Graphics.FromImage(B)
+                Render(G)
+            End Using
+            e.Graphics.DrawImageUnscaled(B, 0, 0)
+            B.Dispose()
             MyBase.OnPaint(e)
         End Sub
 
@@ -143,6 +150,7 @@ Namespace C1.Win.C1Chart
                         Dim G As ChartGroup = ChartGroups(0)
                         If E.HasAttribute("Type") Then G.ChartType = CType([Enum].Parse(GetType(Chart2DTypeEnum), E.GetAttribute("Type")), Chart2DTypeEnum)
                         If E.HasAttribute("Stacked") Then G.Stacked = CBool(E.GetAttribute("Stacked"))
+                        If E.HasAttribute("Percent") Then G.Percent = CBool(E.GetAttribute("Percent"))
                         If Num(E, "Series") > 0 Then NSeries = Num(E, "Series") : Dim S0 = G.ChartData.SeriesList(NSeries - 1)
                         For I As Integer = 1 To Num(E, "Trends")
                             Dim T = G.ChartData.TrendsList(NTrends) : NTrends += 1
@@ -406,6 +414,13 @@ Namespace C1.Win.C1Chart
                 R.Add(Top)
                 Prev = Top
             Next
+            ' A 100 % stack shows each top as its share of the whole stack at that X.
+            If Group.Percent AndAlso R.Count > 0 Then
+                Dim Whole = R(R.Count - 1)
+                For K As Integer = 0 To R.Count - 1
+                    R(K) = R(K).Select(Function(P) New PointF(P.X, If(Interp(Whole, P.X) = 0, 0, P.Y / Interp(Whole, P.X) * 100))).ToArray()
+                Next
+            End If
             Return R
         End Function
 
