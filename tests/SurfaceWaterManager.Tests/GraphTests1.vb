@@ -36,7 +36,7 @@ Public Class GraphTests1
         AddField(7, #7/1/2021#, 5, 5, 10)
         Execute("INSERT INTO Metalimnion VALUES (Null, 1, " & DateToS(#6/1/2021#) & ", 1, 5)")
         Execute("INSERT INTO Metalimnion VALUES (Null, 1, " & DateToS(#7/1/2021#) & ", 0, 0)")
-        OpenGraph(Main, "Profile")
+        GraphTests2.OpenGraph(Main, "Profile")
         Dim F As fGraphP = MyProject.Forms.fGraphP
         Watch()
         F.bView.PerformClick()
@@ -80,7 +80,7 @@ Public Class GraphTests1
         For I = 0 To Values.Length - 1
             Execute($"INSERT INTO [{Tag}] (ID, {Owner}, [Date], [{Tag}]) VALUES ({I + 1}, 1, {DateToS(Values(I).Item1)}, {Str(Values(I).Item2)})")
         Next
-        OpenGraph(Main, Tag)
+        GraphTests2.OpenGraph(Main, Tag)
         Dim F As fGraphEF = Main.MdiChildren.OfType(Of fGraphEF).Single(Function(G) CStr(G.Tag) = Tag)
         Assert.Equal("Graph (" & Tag & ")", F.Text)
         Assert.Equal("Lake A", F.TV.Nodes(0).Text)
@@ -142,7 +142,7 @@ Public Class GraphTests1
             Dim D = DateAdd("m", I, First)
             AddField(I + 1, D, 0, 1, Math.Round(10 + 0.02 * DateDiff("d", First, D) + Noise(I Mod 5), 2))
         Next
-        OpenGraph(Main, "Trend")
+        GraphTests2.OpenGraph(Main, "Trend")
         Dim F As fGraphT = MyProject.Forms.fGraphT
         F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
         F.TV.Nodes(0).Nodes(0).Checked = True
@@ -173,7 +173,7 @@ Public Class GraphTests1
                 AddField(ID, DateSerial(Y, M, 10), 0, 1, 0.001 * X * X - 0.2 * X + 15)
             Next
         Next
-        OpenGraph(Main, "Seasonal Trend")
+        GraphTests2.OpenGraph(Main, "Seasonal Trend")
         Dim F As fGraphTS = MyProject.Forms.fGraphTS
         F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
         F.TV.Nodes(0).Checked = True
@@ -218,8 +218,4 @@ Public Class GraphTests1
             Return 0
         End Function
     End Class
-
-    Private Sub OpenGraph(Main As fMain, Menu As String)
-        GraphTests2.OpenGraph(Main, Menu)
-    End Sub
 End Class
