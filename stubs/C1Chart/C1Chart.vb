@@ -49,10 +49,15 @@ Namespace C1.Win.C1Chart
             BackColor = Color.White
         End Sub
 
+        ' Between BeginInit and EndInit the designer builds the chart (see the collections' Item).
+        Friend Initializing As Boolean
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            Initializing = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            Initializing = False
         End Sub
 
         ' The designer state of the chart (see the top of this file).
@@ -120,6 +125,16 @@ Namespace C1.Win.C1Chart
         '------------------------------------------------------------ PropBag
         ' Parts that handlers running earlier in InitializeComponent already made are taken over in place.
         Private Sub LoadPropBag(Xml As String)
+            Dim Was As Boolean = Initializing
+            Initializing = True
+            Try
+                LoadPropBagParts(Xml)
+            Finally
+                Initializing = Was
+            End Try
+        End Sub
+
+        Private Sub LoadPropBagParts(Xml As String)
             Dim D As New System.Xml.XmlDocument
             D.LoadXml(Xml)
             Dim NSeries As Integer = 0, NTrends As Integer = 0

@@ -203,10 +203,12 @@ Namespace C1.Win.C1Chart
             Return S
         End Function
 
-        ' Series the chart's designer state holds are made when first asked for.
+        ' While the designer builds the chart, series its state holds are made when first asked for.
+        Friend Growing As Func(Of Boolean) = Function() True
+
         Default Public Overloads ReadOnly Property Item(index As Integer) As ChartDataSeries
             Get
-                While index >= Count AndAlso index < 1000
+                While index >= Count AndAlso index < 1000 AndAlso Growing()
                     AddNewSeries()
                 End While
                 Return MyBase.Item(index)
@@ -252,10 +254,12 @@ Namespace C1.Win.C1Chart
             Return T
         End Function
 
-        ' Trends the designer state holds are made when first asked for.
+        ' While the designer builds the chart, trends its state holds are made when first asked for.
+        Friend Growing As Func(Of Boolean) = Function() True
+
         Default Public Overloads ReadOnly Property Item(index As Integer) As TrendLine
             Get
-                While index >= Count AndAlso index < 100
+                While index >= Count AndAlso index < 100 AndAlso Growing()
                     AddNewTrendLine()
                 End While
                 Return MyBase.Item(index)
@@ -289,6 +293,8 @@ Namespace C1.Win.C1Chart
             ChartData.SeriesList.Notify = Sub()
                                               If Chart IsNot Nothing Then Chart.Invalidate()
                                           End Sub
+            ChartData.SeriesList.Growing = Function() Chart Is Nothing OrElse Chart.Initializing
+            ChartData.TrendsList.Growing = ChartData.SeriesList.Growing
         End Sub
 
         Public Property ChartType As Chart2DTypeEnum
@@ -424,10 +430,12 @@ Namespace C1.Win.C1Chart
     Public Class AlarmZonesCollection
         Inherits System.Collections.ObjectModel.Collection(Of AlarmZone)
 
-        ' Zones the designer state holds are made when first asked for.
+        ' While the designer builds the chart, zones its state holds are made when first asked for.
+        Friend Growing As Func(Of Boolean) = Function() True
+
         Default Public Overloads ReadOnly Property Item(index As Integer) As AlarmZone
             Get
-                While index >= Count AndAlso index < 100
+                While index >= Count AndAlso index < 100 AndAlso Growing()
                     Add(New AlarmZone With {.Name = "Zone" & Count})
                 End While
                 Return MyBase.Item(index)
@@ -439,6 +447,7 @@ Namespace C1.Win.C1Chart
                 For Each Z In Me
                     If String.Equals(Z.Name, name, StringComparison.OrdinalIgnoreCase) Then Return Z
                 Next
+                If Not Growing() Then Return Nothing
                 Dim N As New AlarmZone With {.Name = name}
                 Add(N)
                 Return N
@@ -481,6 +490,7 @@ Namespace C1.Win.C1Chart
             AxisY = New Axis With {.Chart = C, .IsX = False}
             AxisX.GridMajor.Visible = False
             PlotArea.Chart = C
+            PlotArea.AlarmZones.Growing = Function() C.Initializing
         End Sub
 
         Public Property Location As Point
