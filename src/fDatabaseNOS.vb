@@ -107,16 +107,17 @@ Public Class fDatabaseNOS
             "INSERT INTO Unit VALUES (7, '#/L', 'organisms per liter', 3)",
             "INSERT INTO Unit VALUES (8, 'cells/mL', 'cells per milliliter', 3)",
             "INSERT INTO Unit VALUES (9, 'mg/m³', 'milligrams per cubic meter', 3)"}
-        ' The categories the program names, each locked with its locked parameter and its data table.
-        For Each C As String() In {({"1", "Field", "B", "C", "D", "E", "Temperature", "0", "°C", "F"}),
-                                   ({"2", "Elevation", "", "B", "", "", "Elevation", "1", "", "C"}),
-                                   ({"3", "Flow", "B", "C", "", "", "Flow", "3", "", "D"}),
-                                   ({"10", "Zooplankton Concentration", "B", "C", "D", "E", "Total", "7", "", "F"}),
-                                   ({"11", "Zooplankton Biomass", "B", "C", "D", "E", "Total", "6", "", "F"}),
-                                   ({"12", "Phytoplankton Concentration", "B", "C", "D", "E", "Total", "8", "", "F"}),
-                                   ({"13", "Phytoplankton Biomass", "B", "C", "D", "E", "Total", "9", "", "F"})}
+        ' The categories the program names, locked, with their parameters (the plankton's Total unlocked, as
+        ' fDatabasePr expects) and their data tables.
+        For Each C As String() In {({"1", "Field", "B", "C", "D", "E", "Temperature", "0", "°C", "F", "1"}),
+                                   ({"2", "Elevation", "", "B", "", "", "Elevation", "1", "", "C", "1"}),
+                                   ({"3", "Flow", "B", "C", "", "", "Flow", "3", "", "D", "1"}),
+                                   ({"10", "Zooplankton Concentration", "B", "C", "D", "E", "Total", "7", "", "F", "0"}),
+                                   ({"11", "Zooplankton Biomass", "B", "C", "D", "E", "Total", "6", "", "F", "0"}),
+                                   ({"12", "Phytoplankton Concentration", "B", "C", "D", "E", "Total", "8", "", "F", "0"}),
+                                   ({"13", "Phytoplankton Biomass", "B", "C", "D", "E", "Total", "9", "", "F", "0"})}
             S.Add("INSERT INTO Category VALUES (" & C(0) & ", 1, '" & C(1) & "', '" & C(2) & "', '" & C(3) & "', '" & C(4) & "', '" & C(5) & "')")
-            S.Add("INSERT INTO CategoryD VALUES (" & C(0) & ", 1, '" & C(6) & "', " & C(7) & ", '" & C(8) & "', 0, 0, 0, '" & C(9) & "', Null)")
+            S.Add("INSERT INTO CategoryD VALUES (" & C(0) & ", " & C(10) & ", '" & C(6) & "', " & C(7) & ", '" & C(8) & "', 0, 0, 0, '" & C(9) & "', Null)")
             S.Add("CREATE TABLE [" & C(1) & "] (ID " & L & " PRIMARY KEY, ProjectID " & B & ", StationID " & N & ", [Date] date, DepthF real, DepthT real, [" & C(6) & "] float, [" & C(6) & "<] " & Y & ")")
         Next
         Return S.Select(Function(Q) QSQL2(Q)).ToList()
