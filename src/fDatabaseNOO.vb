@@ -46,6 +46,7 @@ Public Class fDatabaseNOO
                     ExecuteQuery(S)
                 Next
                 ConnectionClose()
+                Directory.CreateDirectory(DesktopPath) ' a desktop folder may be missing outside Windows
                 File.Copy(ApPath & "Template.XLSX", DesktopPath & tSource.Text & " Template File.XLSX", True)
             Catch ex As Exception
                 DBAO.SelectCommand.Connection.Close()

@@ -48,6 +48,7 @@ Public Class fDatabaseNOS
                     ExecuteQuery(S)
                 Next
                 ConnectionClose()
+                Directory.CreateDirectory(DesktopPath) ' a desktop folder may be missing outside Windows
                 File.Copy(ApPath & "Template.XLSX", DesktopPath & tDatabase.Text & " Template File.XLSX", True)
             End If
         Catch ex As Exception
