@@ -59,8 +59,11 @@ Public Class fDatabaseNOO
         DBFile = tUser.Text & "@" & tSource.Text
         DBName = tSource.Text
         fMain.SetStatus()
-        Me.Close()
+        ' Hidden first and closed (and disposed) after: under Mono a modal form disposed before the next
+        ' ShowDialog (the wizard's Step 1) makes that one return at once.
+        Me.Hide()
         If Wizard Then fDatabaseP.ShowDialog() Else fMain.GetData()
+        Me.Close()
     End Sub
 
     Private Sub fDatabaseNOO_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

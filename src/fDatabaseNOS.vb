@@ -61,8 +61,11 @@ Public Class fDatabaseNOS
         DBFile = tDatabase.Text & " (" & tServer.Text & ")"
         DBName = tDatabase.Text
         fMain.SetStatus()
-        Me.Close()
+        ' Hidden first and closed (and disposed) after: under Mono a modal form disposed before the next
+        ' ShowDialog (the wizard's Step 1) makes that one return at once.
+        Me.Hide()
         If Wizard Then fDatabaseP.ShowDialog() Else fMain.GetData()
+        Me.Close()
     End Sub
 
     Private Sub cWindows_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cWindows.CheckedChanged

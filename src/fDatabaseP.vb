@@ -26,8 +26,9 @@ Public Class fDatabaseP
             Exit Sub
         End If
         Save()
-        Me.Close()
+        Me.Hide()
         fDatabaseS.ShowDialog()
+        Me.Close()
     End Sub
     '========== CODING FORM ==========
     Private Sub fDatabaseP_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

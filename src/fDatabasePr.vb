@@ -44,8 +44,9 @@ Partial Public Class fDatabasePr
   End Sub
   Private Sub bSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bSave.Click
     Save()
-    Me.Close()
+    Me.Hide()
     fDatabaseF.ShowDialog()
+    Me.Close()
   End Sub
   Private Sub fDatabasePr_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
     fMain.GetData()

@@ -29,8 +29,9 @@ Public Class fDatabaseS
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         Save()
 
-        Me.Close()
+        Me.Hide()
         fDatabasePr.ShowDialog()
+        Me.Close()
     End Sub
 
     Private Sub fDatabaseS_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
