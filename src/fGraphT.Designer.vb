@@ -131,6 +131,7 @@ Partial Class fGraphT
         Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
         Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
+        Me.Graph.PropBag = "<Chart><Group Series=""1"" Trends=""1"" /></Chart>"
         Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 51
         Me.Graph.Visible = False
