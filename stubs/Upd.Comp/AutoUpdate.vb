@@ -4,7 +4,8 @@
 '   program's config, else the folder "Update" beside the program.
 ' That folder holds Update.ini (lines Key=Value) and the offered update file:
 '   Title=Surface Water Manager
-'   Version=1.1.0.0                          compared with the entry assembly's version
+'   Version=1.1.0.0                          compared with the version of the program asking
+'                                            (the assembly that calls SetAction)
 '   Size=123456                              bytes (optional: the file's length)
 '   Description=http://... or a file path     opened by the Description button
 '   File=SurfaceWaterManager.cab             name in that folder, or a full path
@@ -16,6 +17,7 @@ Imports System.ComponentModel
 Imports System.Configuration
 Imports System.IO
 Imports System.Reflection
+Imports System.Runtime.CompilerServices
 
 Namespace Upd.Comp
 
@@ -170,21 +172,22 @@ Namespace Upd.Comp
             Return F
         End Function
 
+        <MethodImpl(MethodImplOptions.NoInlining)>
         Public Sub SetAction(ByVal action As TAction)
             Select Case action
-                Case TAction.acnCheck : Check()
+                Case TAction.acnCheck : Check(Assembly.GetCallingAssembly())
                 Case TAction.acnDownload : StartDownload()
                 Case TAction.acnCancel : StopDownload(False)
             End Select
         End Sub
 
         ''' <summary>Reads Update.ini and compares its version with the program's own.</summary>
-        Private Sub Check()
+        Private Sub Check(ByVal program As Assembly)
             If Not ReadOffer() Then
                 RaiseEvent OnDownloadFail(Me, New ErrorEventArgs)
                 Return
             End If
-            Dim Own As Version = If(Assembly.GetEntryAssembly()?.GetName().Version, New Version(0, 0))
+            Dim Own As Version = program.GetName().Version
             Dim Offered As Version = Nothing
             If Not Version.TryParse(Status.VersionStr, Offered) OrElse Offered <= Own Then
                 RaiseEvent OnUpToDate(Me, New UpdaterEventArgs(Status))
