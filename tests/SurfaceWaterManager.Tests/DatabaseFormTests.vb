@@ -1,0 +1,243 @@
+Imports System.Reflection
+
+''' <summary>
+''' The database wizard up to its last step (J02), the MS SQL dialog (J03, J06) and the Oracle dialog on the
+''' Oracle stand-in (J04, J07) with the Oracle dialect its jobs rest on.
+''' </summary>
+Public Class DatabaseFormTests
+    Private Shared ReadOnly Categories As String() = {"Stratification", "Field", "Elevation", "Flow", "Zooplankton Concentration",
+        "Zooplankton Biomass", "Phytoplankton Concentration", "Phytoplankton Biomass"}
+    ''' <summary>The first error a dialog callback met; it is thrown again by Run.</summary>
+    Private Failure As Exception
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("SWM_ORACLE_DATA", Path.Combine(Path.GetTempPath(), "swm-oracle-" & Guid.NewGuid().ToString("N")))
+    End Sub
+
+    ''' <summary>A Watch callback: each form of type T goes to Act, and is closed after it if still shown.</summary>
+    Private Function On_(Of T As Form)(Act As Action(Of T), Optional Other As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
+        Return Function(F)
+                   If Not TypeOf F Is T Then Return Other IsNot Nothing AndAlso Other(F)
+                   Try
+                       Act(F)
+                   Catch ex As Exception
+                       If Failure Is Nothing Then Failure = ex
+                   End Try
+                   If Not F.IsDisposed AndAlso F.Visible Then F.Close()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Clicks the menu item with Watch(Dialog) and rethrows what a callback met.</summary>
+    Private Sub Run(Dialog As Func(Of Form, Boolean), Item As Object, ParamArray Path() As Integer)
+        Failure = Nothing
+        Watch(Dialog)
+        Click(Item, Path)
+        If Failure IsNot Nothing Then Throw New Exception("In a dialog: " & Failure.Message, Failure)
+    End Sub
+
+    Private Shared Function DataMenu(Main As fMain) As String()
+        Return Main.rData.Items.Cast(Of Object).Select(Function(I) CStr(I.Text)).ToArray()
+    End Function
+
+    Private Shared Sub Pump()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Add(DT As DataTable, ParamArray Values() As Object)
+        DT.Rows.Add(Values)
+    End Sub
+
+    <Fact>
+    Public Sub WizardReachesStep4WithWhatItMade()
+        Dim Main As fMain = MainWindow()
+        Dim DB As String = Path.Combine(Path.GetTempPath(), "Wizard-" & Guid.NewGuid().ToString("N") & ".MDB")
+        Dim Rows As String() = Nothing, Params As String() = Nothing, Template As String = Nothing, Caption As String = Nothing
+
+        Dim Step4 = On_(Of fDatabaseF)(
+            Sub(F)
+                Caption = F.Text
+                Rows = CType(F.gDataP.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0) & "/" & R(1))).ToArray()
+                Params = CType(F.gDataC.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0) & "/" & R(1))).ToArray()
+                Template = F.lTemplate.Text
+                F.bClose.PerformClick()
+            End Sub, ChooseFile(Main.dFileS, DB))
+        Dim Step3 = On_(Of fDatabasePr)(
+            Sub(F)
+                Dim DT As DataTable = F.gData.DataSource
+                Add(DT, 14, False, 0, "Nutrients")
+                F.gData.Row = DT.Rows.Count - 1 : Pump()
+                Dim DTD As DataTable = F.gDataD.DataSource
+                Add(DTD, 1, False, "TP", 5, "", 0, 0, 0)
+                Add(DTD, 2, False, "TN", 5, "", 0, 0, 0)
+                F.bSave.PerformClick()
+            End Sub, Step4)
+        Dim Station = Sub(F As fDatabaseS, ID As Integer, Name As String)
+                          Dim DT As DataTable = F.gData.DataSource
+                          Dim R = DT.NewRow()
+                          R("ID") = ID : R("Name") = Name
+                          DT.Rows.Add(R)
+                      End Sub
+        Dim Step2 = On_(Of fDatabaseS)(
+            Sub(F)
+                F.gDataP.Row = 1 : Pump()
+                F.gDataP.Row = 0 : Pump()
+                Station(F, 1, "S1") : Station(F, 2, "S2")
+                F.Save()
+                F.gDataP.Row = 1 : Pump()
+                Station(F, 3, "S3")
+                F.bSave.PerformClick()
+            End Sub, Step3)
+        Dim Step1 = On_(Of fDatabaseP)(
+            Sub(F)
+                Dim DT As DataTable = F.gData.DataSource
+                Add(DT, 1, "P1") : Add(DT, 2, "P2")
+                F.bSave.PerformClick()
+            End Sub, Step2)
+
+        Run(Step1, Main.rDatabaseN, 1, 0)
+
+        Assert.Equal("New Database By Wizard: Step 4", Caption)
+        Assert.Equal({"P1/S1", "P1/S2", "P2/S3"}, Rows)
+        Assert.Contains("Nutrients/TN", Params)
+        Assert.Contains("Nutrients/TP", Params)
+        Assert.True(File.Exists(Template), Template)
+        Assert.Contains("Nutrients", DataMenu(Main))
+        Dim Data = Query("SELECT * FROM Nutrients")
+        Assert.Empty(Data.Rows)
+        Assert.Equal({"TN", "TN<", "TP", "TP<"}, Data.Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName).Where(Function(N) N.StartsWith("T")).OrderBy(Function(N) N).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub MsSqlMenuPathsOpenTheDialogInTheirMode()
+        Dim Main As fMain = NewDatabase("MsSqlPaths")
+        Dim Captions As New List(Of String)
+        Dim Shown = On_(Of fDatabaseNOS)(Sub(F)
+                                              Captions.Add(F.Text)
+                                              F.bCancel.PerformClick()
+                                          End Sub)
+        Run(Shown, Main.rDatabaseN, 0, 1)
+        Run(Shown, Main.rDatabaseN, 1, 1)
+        Run(Shown, Main.rDatabaseO, 1)
+        Assert.Equal({"New MS SQL Database", "New Database By Wizard: MS SQL", "Open MS SQL Database"}, Captions)
+    End Sub
+
+    <Fact>
+    Public Sub MsSqlWithoutServerKeepsTheActiveDatabase()
+        Dim Main As fMain = NewDatabase("MsSql")
+        Dim First As String = DBFile
+        Dim Empty As New List(Of String), Failed As New List(Of String), StillShown As Boolean
+        Run(On_(Of fDatabaseNOS)(
+            Sub(F)
+                F.tServer.Text = ""
+                F.bOK.PerformClick()
+                Empty.AddRange(Messages) : Messages.Clear()
+                F.tServer.Text = "localhost" : F.tDatabase.Text = "Lake"
+                F.cWindows.Checked = False : F.tUser.Text = "sa"
+                F.bOK.PerformClick()
+                Failed.AddRange(Messages)
+                StillShown = F.Visible
+                F.bCancel.PerformClick()
+            End Sub), Main.rDatabaseO, 1)
+        Assert.Equal({"Please define server name."}, Empty)
+        Assert.Single(Failed)
+        Assert.True(StillShown)
+        Assert.Equal(SvrType.MSAccess, DBType)
+        Assert.Equal(First, DBFile)
+    End Sub
+
+    ''' <summary>A callback that fills the Oracle dialog and presses OK, then Cancel if it is still shown.</summary>
+    Private Function Oracle(Source As String, User As String, Optional Other As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
+        Return On_(Of fDatabaseNOO)(Sub(F)
+                                         F.tSource.Text = Source : F.tUser.Text = User
+                                         F.bOK.PerformClick()
+                                         If F.Visible Then F.bCancel.PerformClick()
+                                     End Sub, Other)
+    End Function
+
+    Private Shared Function UniqueName(Name As String) As String
+        Return Name & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    <Fact>
+    Public Sub OracleNewDatabaseListsTheTemplateCategories()
+        Dim Main As fMain = MainWindow()
+        Dim Name As String = UniqueName("lake")
+        Run(Oracle(Name, "scott"), Main.rDatabaseN, 0, 2)
+        Assert.Empty(Messages)
+        Assert.Equal(SvrType.MSOracle, DBType)
+        Assert.Equal("scott@" & Name, DBFile)
+        Assert.Contains(DBFile, Main.lStatus.Text)
+        Assert.Equal(Categories, DataMenu(Main))
+
+        Run(Oracle(Name, "scott"), Main.rDatabaseN, 0, 2)
+        Assert.Equal({"Database already exists."}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub OracleOpenShowsRowsWrittenBefore()
+        Dim Main As fMain = MainWindow()
+        Dim Name As String = UniqueName("open")
+        Run(Oracle(Name, "scott"), Main.rDatabaseN, 0, 2)
+        Execute("INSERT INTO Project VALUES (1, 'Lake One', 'Lake', '')")
+        NewDatabase("OracleOpen")
+        Dim Access As String = DBFile
+
+        Run(Oracle(UniqueName("none"), "scott"), Main.rDatabaseO, 2)
+        Assert.Single(Messages)
+        Assert.Equal(Access, DBFile)
+        Assert.Equal(SvrType.MSAccess, DBType)
+
+        Run(Oracle(Name, "scott"), Main.rDatabaseO, 2)
+        Assert.Empty(Messages)
+        Assert.Equal("scott@" & Name, DBFile)
+        Assert.Equal("Lake One", Query("SELECT Name FROM Project").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub OracleWizardAsksForAUserAndReachesStep1()
+        Dim Main As fMain = MainWindow()
+        Dim Asked As New List(Of String), Caption As String = Nothing
+        Dim Step1 = On_(Of fDatabaseP)(Sub(F) Caption = F.Text)
+        Run(On_(Of fDatabaseNOO)(
+            Sub(F)
+                F.tSource.Text = UniqueName("wizard")
+                F.bOK.PerformClick()
+                Asked.AddRange(Messages)
+                F.tUser.Text = "scott"
+                F.bOK.PerformClick()
+            End Sub, Step1), Main.rDatabaseN, 1, 2)
+        Assert.Equal({"Please define user name."}, Asked)
+        Assert.Equal("New Database By Wizard: Step 1", Caption)
+        Assert.Equal(SvrType.MSOracle, DBType)
+    End Sub
+
+    <Fact>
+    Public Sub OracleDialect()
+        Dim Main As fMain = MainWindow()
+        Run(Oracle(UniqueName("dialect"), "scott"), Main.rDatabaseN, 0, 2)
+        Assert.Equal(SvrType.MSOracle, DBType)
+        For Each Row In {({1, #3/5/2020#, 8}), ({2, #12/20/2020#, 20}), ({3, #1/7/2021#, 30})}
+            Execute(QSQL2("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature) VALUES (" & Row(0) & ", 1, " & DateToS(Row(1)) & ", 0, 1, " & Row(2) & ")"))
+        Next
+
+        ' A date range through to_date comes back as dates.
+        Dim DT = Query(QSQL2("SELECT [Date], Temperature FROM Field WHERE" & DateRange(#3/1/2020#, #12/31/2020#) & " ORDER BY [Date]"))
+        Assert.Equal({8.0, 20.0}, DT.Rows.Cast(Of DataRow).Select(Function(R) CDbl(R("Temperature"))).ToArray())
+        Assert.Equal(#12/20/2020#, DT.Rows(1)("Date"))
+
+        ' A year grouping through Extract.
+        DT = Query(QSQL2("SELECT Extract(Year FROM [Date]) AS Y, Count(*) AS N FROM Field GROUP BY Extract(Year FROM [Date]) ORDER BY 1"))
+        Assert.Equal({"2020:2", "2021:1"}, DT.Rows.Cast(Of DataRow).Select(Function(R) CInt(R("Y")) & ":" & CInt(R("N"))).ToArray())
+
+        ' A parameter column added (with its "<" flag) and renamed, as fDatabasePr and fProjectPr write them.
+        Execute("ALTER TABLE" & QSign("Field") & " ADD (" & QSign("pH") & " float, ""pH<"" number(1) DEFAULT 0 NOT Null)")
+        Execute(QSQL2("UPDATE Field SET pH = 7 WHERE ID = 1"))
+        Execute("ALTER TABLE" & QSign("Field") & " RENAME COLUMN" & QSign("pH") & " TO" & QSign("Acidity"))
+        Execute("ALTER TABLE" & QSign("Field") & " RENAME COLUMN""pH<"" TO ""Acidity<""")
+        DT = Query(QSQL2("SELECT Acidity, [Acidity<] FROM Field WHERE ID = 1"))
+        Assert.Equal(7.0, CDbl(DT.Rows(0)(0)))
+        Assert.Equal(0, CInt(DT.Rows(0)(1)))
+        Assert.False(Query("SELECT * FROM Field").Columns.Contains("pH"))
+    End Sub
+End Class
