@@ -329,6 +329,10 @@ Namespace C1.Win.C1TrueDBGrid
                 If s = "" Then Return DBNull.Value
                 If t Is GetType(Boolean) Then Return CBool(s)
                 If t Is GetType(Date) Then Return CDate(s)
+                ' Numbers are typed with a comma or a point for the decimals (the program's forms
+                ' read "0,5" as 0.5 throughout).
+                Dim d As Double
+                If Double.TryParse(s.Replace(",", "."), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Return Convert.ChangeType(d, t)
                 If IsNumeric(s) Then Return Convert.ChangeType(CDbl(s), t)
                 Return Convert.ChangeType(s, t)
             End If
