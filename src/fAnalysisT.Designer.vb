@@ -95,7 +95,8 @@ Partial Class fAnalysisT
         Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
         Me.Graph.PropBag = "<Chart><Header Text=""Trophic State Index"" />" & _
-            "<Label Name=""X"" Text="""" X=""150"" Y=""487"" /><Label Name=""Y"" Text=""Trophic State Index"" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /></Chart>"
+            "<Label Name=""X"" Text="""" X=""150"" Y=""487"" /><Label Name=""Y"" Text=""Trophic State Index"" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" />" & _
+            "<Zone Name=""O"" Visible=""False"" /><Zone Name=""M"" Visible=""False"" /><Zone Name=""E"" Visible=""False"" /><Zone Name=""H"" Visible=""False"" /></Chart>"
         Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 11
         '

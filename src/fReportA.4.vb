@@ -32,14 +32,14 @@ Partial Public Class fReportA
                     If Date1 <> DT.Rows(I).Item("Date") Then
                         Date1 = DT.Rows(I).Item("Date")
                         AddSeries(Date1)
-                        ' I2 must index the series that AddSeries has just added.
-                        GraphD.ChartGroups(0).ChartData.SeriesList(I2).Label = Date1
+                        ' Series indexes the series that AddSeries has just added.
+                        GraphD.ChartGroups(0).ChartData.SeriesList(Series).Label = Date1
                     End If
                     ' A station is marked even when its parameter value is null, as long as it has
                     ' a distance.
                     If Not IsDBNull(DT.Rows(I).Item("Distance")) Then CheckStation(DT.Rows(I).Item("StationN"), DT.Rows(I).Item("Distance"))
 
-                    If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(I2).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
+                    If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(Series).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
                 Next
             Case 1
                 For I = 0 To RC
@@ -52,11 +52,11 @@ Partial Public Class fReportA
                             Month1 = DT.Rows(I).Item("Month")
                             Year1 = DT.Rows(I).Item("Year")
                             AddSeries(MonthName(Month1, True) & " " & Year1)
-                            GraphD.ChartGroups(0).ChartData.SeriesList(I2).Label = MonthName(Month1, True) & " " & Year1
+                            GraphD.ChartGroups(0).ChartData.SeriesList(Series).Label = MonthName(Month1, True) & " " & Year1
                         End If
                         If Not IsDBNull(DT.Rows(I).Item("Distance")) Then CheckStation(DT.Rows(I).Item("StationN"), DT.Rows(I).Item("Distance"))
 
-                        If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(I2).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
+                        If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(Series).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
                     End If
                 Next
             Case 2
@@ -64,11 +64,11 @@ Partial Public Class fReportA
                     If Year1 <> DT.Rows(I).Item("Year") Then
                         Year1 = DT.Rows(I).Item("Year")
                         AddSeries(Year1)
-                        GraphD.ChartGroups(0).ChartData.SeriesList(I2).Label = Year1
+                        GraphD.ChartGroups(0).ChartData.SeriesList(Series).Label = Year1
                     End If
                     If Not IsDBNull(DT.Rows(I).Item("Distance")) Then CheckStation(DT.Rows(I).Item("StationN"), DT.Rows(I).Item("Distance"))
 
-                    If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(I2).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
+                    If Not (IsDBNull(DT.Rows(I).Item("Distance")) Or IsDBNull(DT.Rows(I).Item(Parameter))) Then GraphD.ChartGroups(0).ChartData.SeriesList(Series).PointData.Add(New System.Drawing.PointF(DT.Rows(I).Item("Distance"), DT.Rows(I).Item(Parameter)))
                 Next
         End Select
 

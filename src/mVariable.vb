@@ -1,7 +1,5 @@
 Option Compare Text
 
-Imports System.IO
-
 ''' <summary>
 ''' The program's global state: the active database, its adapters, the working folders, the
 ''' colours and the flags the forms share.
@@ -19,11 +17,11 @@ Public Module mVariable
     Public Cancel As Boolean
 
     ' Folders: the program's own (set at start), the scratch folder for report files, the default
-    ' database folder and the desktop, where the template workbooks go. Each ends with "\".
+    ' database folder and the desktop, where the template workbooks go. Each ends with the separator.
     Public ApPath As String
-    Public ADPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\SurfaceWaterManager\"
-    Public DBPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SurfaceWaterManager\"
-    Public DesktopPath As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & "\"
+    Public ADPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "SurfaceWaterManager") & IO.Path.DirectorySeparatorChar
+    Public DBPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "SurfaceWaterManager") & IO.Path.DirectorySeparatorChar
+    Public DesktopPath As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & IO.Path.DirectorySeparatorChar
     ' The station page that the reports and the map show.
     Public HTMLS As String = ADPath & "Satellite.HTML"
 
