@@ -15,7 +15,7 @@ Public Class DatabaseFormTests
     End Sub
 
     ''' <summary>A Watch callback: each form of type T goes to Act, and is closed after it if still shown.</summary>
-    Private Function On_(Of T As Form)(Act As Action(Of T), Optional Other As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
+    Private Function Drive(Of T As Form)(Act As Action(Of T), Optional Other As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
         Return Function(F)
                    If Not TypeOf F Is T Then Return Other IsNot Nothing AndAlso Other(F)
                    Try
@@ -54,7 +54,7 @@ Public Class DatabaseFormTests
         Dim DB As String = Path.Combine(Path.GetTempPath(), "Wizard-" & Guid.NewGuid().ToString("N") & ".MDB")
         Dim Rows As String() = Nothing, Params As String() = Nothing, Template As String = Nothing, Caption As String = Nothing
 
-        Dim Step4 = On_(Of fDatabaseF)(
+        Dim Step4 = Drive(Of fDatabaseF)(
             Sub(F)
                 Caption = F.Text
                 Rows = CType(F.gDataP.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0) & "/" & R(1))).ToArray()
@@ -62,7 +62,7 @@ Public Class DatabaseFormTests
                 Template = F.lTemplate.Text
                 F.bClose.PerformClick()
             End Sub, ChooseFile(Main.dFileS, DB))
-        Dim Step3 = On_(Of fDatabasePr)(
+        Dim Step3 = Drive(Of fDatabasePr)(
             Sub(F)
                 Dim DT As DataTable = F.gData.DataSource
                 Add(DT, 14, False, 0, "Nutrients")
@@ -78,7 +78,7 @@ Public Class DatabaseFormTests
                           R("ID") = ID : R("Name") = Name
                           DT.Rows.Add(R)
                       End Sub
-        Dim Step2 = On_(Of fDatabaseS)(
+        Dim Step2 = Drive(Of fDatabaseS)(
             Sub(F)
                 F.gDataP.Row = 1 : Pump()
                 F.gDataP.Row = 0 : Pump()
@@ -88,7 +88,7 @@ Public Class DatabaseFormTests
                 Station(F, 3, "S3")
                 F.bSave.PerformClick()
             End Sub, Step3)
-        Dim Step1 = On_(Of fDatabaseP)(
+        Dim Step1 = Drive(Of fDatabaseP)(
             Sub(F)
                 Dim DT As DataTable = F.gData.DataSource
                 Add(DT, 1, "P1") : Add(DT, 2, "P2")
@@ -112,7 +112,7 @@ Public Class DatabaseFormTests
     Public Sub MsSqlMenuPathsOpenTheDialogInTheirMode()
         Dim Main As fMain = NewDatabase("MsSqlPaths")
         Dim Captions As New List(Of String)
-        Dim Shown = On_(Of fDatabaseNOS)(Sub(F)
+        Dim Shown = Drive(Of fDatabaseNOS)(Sub(F)
                                               Captions.Add(F.Text)
                                               F.bCancel.PerformClick()
                                           End Sub)
@@ -127,7 +127,7 @@ Public Class DatabaseFormTests
         Dim Main As fMain = NewDatabase("MsSql")
         Dim First As String = DBFile
         Dim Empty As New List(Of String), Failed As New List(Of String), StillShown As Boolean
-        Run(On_(Of fDatabaseNOS)(
+        Run(Drive(Of fDatabaseNOS)(
             Sub(F)
                 F.tServer.Text = ""
                 F.bOK.PerformClick()
@@ -148,7 +148,7 @@ Public Class DatabaseFormTests
 
     ''' <summary>A callback that fills the Oracle dialog and presses OK, then Cancel if it is still shown.</summary>
     Private Function Oracle(Source As String, User As String, Optional Other As Func(Of Form, Boolean) = Nothing) As Func(Of Form, Boolean)
-        Return On_(Of fDatabaseNOO)(Sub(F)
+        Return Drive(Of fDatabaseNOO)(Sub(F)
                                          F.tSource.Text = Source : F.tUser.Text = User
                                          F.bOK.PerformClick()
                                          If F.Visible Then F.bCancel.PerformClick()
@@ -198,8 +198,8 @@ Public Class DatabaseFormTests
     Public Sub OracleWizardAsksForAUserAndReachesStep1()
         Dim Main As fMain = MainWindow()
         Dim Asked As New List(Of String), Caption As String = Nothing
-        Dim Step1 = On_(Of fDatabaseP)(Sub(F) Caption = F.Text)
-        Run(On_(Of fDatabaseNOO)(
+        Dim Step1 = Drive(Of fDatabaseP)(Sub(F) Caption = F.Text)
+        Run(Drive(Of fDatabaseNOO)(
             Sub(F)
                 F.tSource.Text = UniqueName("wizard")
                 F.bOK.PerformClick()
