@@ -15,7 +15,7 @@ Partial Public Class fDataI1
             Exit Sub
         End If
 
-        For I = 0 To gData.SelectedRows.Count - 1
+        For I = gData.SelectedRows.Count - 1 To 0 Step -1
             gData.Delete(gData.SelectedRows(I))
         Next
         ' Selections are cleared so a later delete does not act on row indexes that no longer
