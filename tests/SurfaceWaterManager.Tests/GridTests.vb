@@ -30,7 +30,7 @@ Public Class GridTests
     End Sub
 
 
-    ''' <summary>Picks the line starting with Text from the drop-down list of a cell (row, column index).</summary>
+    ''' <summary>Picks the line holding Text from the drop-down list of a cell (row, column index).</summary>
     Private Shared Sub Pick(G As C1TrueDBGrid, Row As Integer, Col As Integer, Text As String)
         Dim D = View(G)
         D.Focus()
@@ -39,7 +39,7 @@ Public Class GridTests
         D.BeginEdit(True)
         Application.DoEvents()
         Dim L = G.Controls.OfType(Of ListBox)().First(Function(X) X.Visible)
-        L.SelectedIndex = L.Items.Cast(Of Object).ToList().FindIndex(Function(I) CStr(I).StartsWith(Text))
+        L.SelectedIndex = L.Items.Cast(Of Object).ToList().FindIndex(Function(I) CStr(I).Contains(Text))
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(L, {New KeyEventArgs(Keys.Enter)})
         Application.DoEvents()
     End Sub
@@ -51,6 +51,45 @@ Public Class GridTests
         B.PerformClick()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>Clicks the heading of a column (by index) of the grid.</summary>
+    Private Shared Sub ClickHeading(G As C1TrueDBGrid, Col As Integer)
+        Dim E As New DataGridViewCellMouseEventArgs(Col, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(View(G), {E})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The texts a column (by data field) of the grid shows, row by row.</summary>
+    Private Shared Function Shown(G As C1TrueDBGrid, Field As String) As String()
+        Dim D = View(G)
+        Dim C = G.Columns.ToList().FindIndex(Function(X) X.DataField = Field)
+        Return Enumerable.Range(0, D.RowCount - If(G.AllowAddNew, 1, 0)).Select(Function(R) CStr(D(C, R).FormattedValue)).ToArray()
+    End Function
+
+    ''' <summary>A new database with project 1 "Lake A" and its stations 1 "S1" and 2 "S2", (with Rows rows of station 1 in Field), and Data > Field open on them.</summary>
+    Private Shared Function OpenField(Name As String, Optional Rows As Integer = 0) As fData
+        Dim Main As fMain = NewDatabase(Name)
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 1, ""S2"")")
+        For I = 1 To Rows
+            Execute("INSERT INTO Field (ID, StationID, [Date], Temperature) VALUES (" & I & ", 1, " & DateToS(DateSerial(2020, 3, I)) & ", " & I & ")")
+        Next
+        Main.GetData()
+        Return ShowField()
+    End Function
+
+    ''' <summary>Data > Field, showing the rows of every project ticked in its tree.</summary>
+    Private Shared Function ShowField() As fData
+        Dim Main As fMain = MainWindow()
+        Click(Main.rData, 1)
+        Dim F As fData = Main.ActiveMdiChild
+        For Each N As TreeNode In F.TV.Nodes
+            N.Checked = True
+        Next
+        F.bView.PerformClick()
+        Return F
+    End Function
 
     <Fact>
     Public Sub ProjectsDuplicateNameIsRefused()
@@ -103,6 +142,44 @@ Public Class GridTests
         Dim R = Query("SELECT UnitID FROM CategoryD WHERE CategoryID = 11 AND Name = 'Daphnia'").Rows
         Assert.Equal(5, CInt(R(0)(0)))
         Assert.Contains("Daphnia", Query("SELECT * FROM [Zooplankton Biomass]").Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName))
+        F.bClose.PerformClick()
+    End Sub
+    <Fact>
+    Public Sub DataRowsWithABelowLimitValueAreSavedAndSorted()
+        Dim F As fData = OpenField("Data")
+        Pick(F.gData, 0, 2, "S1")
+        TypeIn(F.gData, 0, "Date", "2020-03-05")
+        TypeIn(F.gData, 0, "Temperature", "8")
+        Pick(F.gData, 1, 2, "S2")
+        TypeIn(F.gData, 1, "Date", "2020-03-05")
+        TypeIn(F.gData, 1, "Temperature", "<0,50")
+        Watch()
+        Press(F.bSave)
+        Dim R = Query("SELECT StationID, Temperature, [Temperature<] FROM Field ORDER BY StationID").Rows
+        Assert.Equal({"1", "8", "False", "2", "0.5", "True"}, R.Cast(Of DataRow).SelectMany(Function(X) X.ItemArray).Select(Function(V) CStr(V)).ToArray())
+        F.bClose.PerformClick()
+        F = ShowField()
+        Assert.Equal({"8", "<0.5"}, Shown(F.gData, "Temperature"))
+        ClickHeading(F.gData, 6)
+        Assert.Equal({"<0.5", "8"}, Shown(F.gData, "Temperature"))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SetStationChangesTheSelectedRows()
+        Dim F = OpenField("SetStation", 3)
+        Dim D = View(F.gData)
+        D.Rows(0).Selected = True
+        D.Rows(2).Selected = True
+        Watch(Function(Dialog)
+                  Dim S As fSet = Dialog
+                  S.TV.SelectedNode = S.TV.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = "S2")
+                  S.bOk.PerformClick()
+                  Return True
+              End Function)
+        F.bSetPS.PerformClick()
+        Press(F.bSave)
+        Assert.Equal({2, 1, 2}, Query("SELECT StationID FROM Field ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(R) CInt(R(0))).ToArray())
         F.bClose.PerformClick()
     End Sub
 End Class
