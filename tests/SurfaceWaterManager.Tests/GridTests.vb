@@ -182,4 +182,28 @@ Public Class GridTests
         Assert.Equal({2, 1, 2}, Query("SELECT StationID FROM Field ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(R) CInt(R(0))).ToArray())
         F.bClose.PerformClick()
     End Sub
+    <Fact>
+    Public Sub StationColourPickedIsSaved()
+        Dim Main As fMain = NewDatabase("Colours")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 2, ""S1"")")
+        Click(Main.rGraphCP)
+        Dim F As fGraphCP = MyProject.Forms.fGraphCP
+        Leave(F.gDataSP, 1)
+        ' The colour cell of the station is clicked, and red is chosen in the colour dialog.
+        Dim D = View(F.gDataS)
+        D.CurrentCell = D(1, 0)
+        Application.DoEvents()
+        Watch(Function(Dialog)
+                  F.dColor.Color = Color.Red
+                  Dialog.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                  Return True
+              End Function)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Application.DoEvents()
+        Press(F.bSave)
+        Assert.Equal(Color.Red.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 1").Rows(0)(0)))
+        F.bClose.PerformClick()
+    End Sub
 End Class
