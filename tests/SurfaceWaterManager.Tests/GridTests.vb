@@ -206,4 +206,52 @@ Public Class GridTests
         Assert.Equal(Color.Red.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 1").Rows(0)(0)))
         F.bClose.PerformClick()
     End Sub
+    <Fact>
+    Public Sub StratificationRowTakesTheStationPickedAndADepth()
+        Dim Main As fMain = NewDatabase("Stratification")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""S2"")")
+        Execute("INSERT INTO Metalimnion VALUES (1, 1, " & DateToS(#3/5/2020#) & ", 1, 2)")
+        Main.GetData()
+        Click(Main.rData, 0)
+        Dim F As fDataS = MyProject.Forms.fDataS
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        Pick(F.gData, 0, 1, "S2")
+        TypeIn(F.gData, 0, "DepthT", "2,5")
+        Watch()
+        Press(F.bSave)
+        Assert.Equal({"2", "1", "2.5"}, Query("SELECT StationID, DepthF, DepthT FROM Metalimnion").Rows(0).ItemArray.Select(Function(V) CStr(V)).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+    ''' <summary>The grid rules the forms rest on, each through a form that uses it.</summary>
+    <Fact>
+    Public Sub GridRules()
+        ' A value item shows its text: Data > Field names the row's project.
+        Dim D As fData = OpenField("Rules", 1)
+        Assert.Equal({"Lake A"}, Shown(D.gData, "ProjectID"))
+        D.bClose.PerformClick()
+
+        ' Cancel in BeforeColUpdate keeps the old value: a station renamed to a name in use stays.
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (3, 1, ""S3"")")
+        Click(MainWindow().rProjectS)
+        Dim F As fProjectS = MyProject.Forms.fProjectS
+        Leave(F.gDataP, 1)
+        Leave(F.gDataP, 0)
+        Watch()
+        TypeIn(F.gData, 1, "Name", "S1")
+        Assert.Equal({"Category already exists."}, Messages)
+        Assert.Equal({"S1", "S2", "S3"}, Shown(F.gData, "Name"))
+
+        ' SelectedRows after a multi-select: Delete Rows removes the rows picked with the record selectors.
+        View(F.gData).Rows(0).Selected = True
+        View(F.gData).Rows(2).Selected = True
+        Press(F.bDelete)
+        Press(F.bSave)
+        Assert.Equal({"S2"}, Query("SELECT Name FROM Station").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
 End Class
