@@ -29,7 +29,6 @@ Public Class GridTests
         Application.DoEvents()
     End Sub
 
-
     ''' <summary>Picks the line holding Text from the drop-down list of a cell (row, column index).</summary>
     Private Shared Sub Pick(G As C1TrueDBGrid, Row As Integer, Col As Integer, Text As String)
         Dim D = View(G)
@@ -49,6 +48,15 @@ Public Class GridTests
         B.Focus()
         Application.DoEvents()
         B.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a cell (row, column index) of the grid with the mouse.</summary>
+    Private Shared Sub ClickCell(G As C1TrueDBGrid, Row As Integer, Col As Integer)
+        Dim D = View(G)
+        D.CurrentCell = D(Col, Row)
+        Application.DoEvents()
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
         Application.DoEvents()
     End Sub
 
@@ -91,6 +99,7 @@ Public Class GridTests
         Return F
     End Function
 
+    ''' <summary>Project > Projects (J08): a name already in use is refused as it is typed.</summary>
     <Fact>
     Public Sub ProjectsDuplicateNameIsRefused()
         Dim Main As fMain = NewDatabase("ProjectsDup")
@@ -100,13 +109,16 @@ Public Class GridTests
         Watch()
         TypeIn(F.gData, 0, "Name", "Lake A")
         Leave(F.gData, 1)
+        ' The same name in another case, on the new row: the code's message, and the row is not added.
         TypeIn(F.gData, 1, "Name", "lake a")
         Assert.Equal({"Category already exists."}, Messages)
         Assert.Equal({"Lake A"}, DT.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("Name"))).ToArray())
-        F.bSave.PerformClick()
+        Press(F.bSave)
         Assert.Equal({"Lake A"}, Query("SELECT Name FROM Project").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
         F.bClose.PerformClick()
     End Sub
+
+    ''' <summary>Project > Stations (J09): a station typed in goes to the project picked on the left.</summary>
     <Fact>
     Public Sub StationIsAddedToTheProjectPicked()
         Dim Main As fMain = NewDatabase("Stations")
@@ -126,6 +138,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Project > Parameters (J10): a parameter with a unit from the list, and its column in the category's table.</summary>
     <Fact>
     Public Sub ParameterWithAUnitFromTheListAddsItsColumn()
         Dim Main As fMain = NewDatabase("Parameters")
@@ -144,6 +157,8 @@ Public Class GridTests
         Assert.Contains("Daphnia", Query("SELECT * FROM [Zooplankton Biomass]").Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName))
         F.bClose.PerformClick()
     End Sub
+
+    ''' <summary>Data > Field (J14): rows added with a station from the list, a "&lt;" value saved as below-limit, a heading click sorts.</summary>
     <Fact>
     Public Sub DataRowsWithABelowLimitValueAreSavedAndSorted()
         Dim F As fData = OpenField("Data")
@@ -165,6 +180,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Data > Field (J14): Set Station gives the selected rows the station picked in fSet.</summary>
     <Fact>
     Public Sub SetStationChangesTheSelectedRows()
         Dim F = OpenField("SetStation", 3)
@@ -182,6 +198,8 @@ Public Class GridTests
         Assert.Equal({2, 1, 2}, Query("SELECT StationID FROM Field ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(R) CInt(R(0))).ToArray())
         F.bClose.PerformClick()
     End Sub
+
+    ''' <summary>Graph > Color Profile (J28): a station colour picked is saved.</summary>
     <Fact>
     Public Sub StationColourPickedIsSaved()
         Dim Main As fMain = NewDatabase("Colours")
@@ -191,21 +209,19 @@ Public Class GridTests
         Click(Main.rGraphCP)
         Dim F As fGraphCP = MyProject.Forms.fGraphCP
         Leave(F.gDataSP, 1)
-        ' The colour cell of the station is clicked, and red is chosen in the colour dialog.
-        Dim D = View(F.gDataS)
-        D.CurrentCell = D(1, 0)
-        Application.DoEvents()
+        ' The station's colour cell is clicked, and red is chosen in the colour dialog.
         Watch(Function(Dialog)
                   F.dColor.Color = Color.Red
                   Dialog.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
                   Return True
               End Function)
-        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-        Application.DoEvents()
+        ClickCell(F.gDataS, 0, 1)
         Press(F.bSave)
         Assert.Equal(Color.Red.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 1").Rows(0)(0)))
         F.bClose.PerformClick()
     End Sub
+
+    ''' <summary>Data > Stratification (J15): a row's station from the list and a depth with a decimal comma are saved.</summary>
     <Fact>
     Public Sub StratificationRowTakesTheStationPickedAndADepth()
         Dim Main As fMain = NewDatabase("Stratification")
@@ -226,6 +242,7 @@ Public Class GridTests
         Assert.Equal({"2", "1", "2.5"}, Query("SELECT StationID, DepthF, DepthT FROM Metalimnion").Rows(0).ItemArray.Select(Function(V) CStr(V)).ToArray())
         F.bClose.PerformClick()
     End Sub
+
     ''' <summary>The grid rules the forms rest on, each through a form that uses it.</summary>
     <Fact>
     Public Sub GridRules()
