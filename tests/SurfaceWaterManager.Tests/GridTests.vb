@@ -1,0 +1,274 @@
+Imports System.Reflection
+Imports C1.Win.C1TrueDBGrid
+Imports SurfaceWaterManager.My
+
+''' <summary>The grid jobs (issue 5) driven through the forms' own grids: cells typed and ended as a user does.</summary>
+Public Class GridTests
+
+    ''' <summary>The DataGridView the grid shows its rows in.</summary>
+    Private Shared Function View(G As C1TrueDBGrid) As DataGridView
+        Return G.Controls.OfType(Of DataGridView)().First()
+    End Function
+
+    ''' <summary>Moves to a cell (row, column by name) of the grid, types Text into it and ends the edit.</summary>
+    Private Shared Sub TypeIn(G As C1TrueDBGrid, Row As Integer, Col As String, Text As String)
+        Dim D = View(G)
+        D.Focus()
+        D.CurrentCell = D(G.Columns.ToList().IndexOf(G.Columns(Col)), Row)
+        Application.DoEvents()
+        D.BeginEdit(True)
+        D.EditingControl.Text = Text
+        D.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Moves to another row, so the grid stores the row being left.</summary>
+    Private Shared Sub Leave(G As C1TrueDBGrid, Row As Integer)
+        Dim D = View(G)
+        D.CurrentCell = D(D.CurrentCellAddress.X, Row)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Picks the line holding Text from the drop-down list of a cell (row, column index).</summary>
+    Private Shared Sub Pick(G As C1TrueDBGrid, Row As Integer, Col As Integer, Text As String)
+        Dim D = View(G)
+        D.Focus()
+        D.CurrentCell = D(Col, Row)
+        Application.DoEvents()
+        D.BeginEdit(True)
+        Application.DoEvents()
+        Dim L = G.Controls.OfType(Of ListBox)().First(Function(X) X.Visible)
+        L.SelectedIndex = L.Items.Cast(Of Object).ToList().FindIndex(Function(I) CStr(I).Contains(Text))
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(L, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a button the way the mouse does: the grid loses the focus first (storing its row).</summary>
+    Private Shared Sub Press(B As Button)
+        B.Focus()
+        Application.DoEvents()
+        B.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a cell (row, column index) of the grid with the mouse.</summary>
+    Private Shared Sub ClickCell(G As C1TrueDBGrid, Row As Integer, Col As Integer)
+        Dim D = View(G)
+        D.CurrentCell = D(Col, Row)
+        Application.DoEvents()
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks the heading of a column (by index) of the grid.</summary>
+    Private Shared Sub ClickHeading(G As C1TrueDBGrid, Col As Integer)
+        Dim E As New DataGridViewCellMouseEventArgs(Col, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(View(G), {E})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The texts a column (by data field) of the grid shows, row by row.</summary>
+    Private Shared Function Shown(G As C1TrueDBGrid, Field As String) As String()
+        Dim D = View(G)
+        Dim C = G.Columns.ToList().FindIndex(Function(X) X.DataField = Field)
+        Return Enumerable.Range(0, D.RowCount - If(G.AllowAddNew, 1, 0)).Select(Function(R) CStr(D(C, R).FormattedValue)).ToArray()
+    End Function
+
+    ''' <summary>A new database with project 1 "Lake A" and its stations 1 "S1" and 2 "S2", (with Rows rows of station 1 in Field), and Data > Field open on them.</summary>
+    Private Shared Function OpenField(Name As String, Optional Rows As Integer = 0) As fData
+        Dim Main As fMain = NewDatabase(Name)
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 1, ""S2"")")
+        For I = 1 To Rows
+            Execute("INSERT INTO Field (ID, StationID, [Date], Temperature) VALUES (" & I & ", 1, " & DateToS(DateSerial(2020, 3, I)) & ", " & I & ")")
+        Next
+        Main.GetData()
+        Return ShowField()
+    End Function
+
+    ''' <summary>Data > Field, showing the rows of every project ticked in its tree.</summary>
+    Private Shared Function ShowField() As fData
+        Dim Main As fMain = MainWindow()
+        Click(Main.rData, 1)
+        Dim F As fData = Main.ActiveMdiChild
+        For Each N As TreeNode In F.TV.Nodes
+            N.Checked = True
+        Next
+        F.bView.PerformClick()
+        Return F
+    End Function
+
+    ''' <summary>Project > Projects (J08): a name already in use is refused as it is typed.</summary>
+    <Fact>
+    Public Sub ProjectsDuplicateNameIsRefused()
+        Dim Main As fMain = NewDatabase("ProjectsDup")
+        Click(Main.rProjectP)
+        Dim F As fProjectP = MyProject.Forms.fProjectP
+        Dim DT As DataTable = F.gData.DataSource
+        Watch()
+        TypeIn(F.gData, 0, "Name", "Lake A")
+        Leave(F.gData, 1)
+        ' The same name in another case, on the new row: the code's message, and the row is not added.
+        TypeIn(F.gData, 1, "Name", "lake a")
+        Assert.Equal({"Category already exists."}, Messages)
+        Assert.Equal({"Lake A"}, DT.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("Name"))).ToArray())
+        Press(F.bSave)
+        Assert.Equal({"Lake A"}, Query("SELECT Name FROM Project").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Project > Stations (J09): a station typed in goes to the project picked on the left.</summary>
+    <Fact>
+    Public Sub StationIsAddedToTheProjectPicked()
+        Dim Main As fMain = NewDatabase("Stations")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Click(Main.rProjectS)
+        Dim F As fProjectS = MyProject.Forms.fProjectS
+        Leave(F.gDataP, 1)
+        TypeIn(F.gData, 0, "Name", "North Bay")
+        TypeIn(F.gData, 0, "X", "-12.5")
+        TypeIn(F.gData, 0, "Distance", "3")
+        Watch()
+        Press(F.bSave)
+        Dim R = Query("SELECT ProjectID, Name, X, Distance FROM Station").Rows
+        Assert.Equal(1, R.Count)
+        Assert.Equal({"2", "North Bay", "-12.5", "3"}, R(0).ItemArray.Select(Function(V) CStr(V)).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Project > Parameters (J10): a parameter with a unit from the list, and its column in the category's table.</summary>
+    <Fact>
+    Public Sub ParameterWithAUnitFromTheListAddsItsColumn()
+        Dim Main As fMain = NewDatabase("Parameters")
+        Click(Main.rProjectPr)
+        Dim F As fProjectPr = MyProject.Forms.fProjectPr
+        Dim Categories As DataTable = F.gData.DataSource
+        Leave(F.gData, Categories.Rows.IndexOf(Categories.Select("Name = 'Zooplankton Biomass'")(0)))
+        Dim Parameters As DataTable = F.gDataD.DataSource
+        Dim Row = Parameters.Rows.Count
+        TypeIn(F.gDataD, Row, "Name", "Daphnia")
+        Pick(F.gDataD, Row, 5, "mg/L")
+        Watch()
+        Press(F.bSaveD)
+        Dim R = Query("SELECT UnitID FROM CategoryD WHERE CategoryID = 11 AND Name = 'Daphnia'").Rows
+        Assert.Equal(5, CInt(R(0)(0)))
+        Assert.Contains("Daphnia", Query("SELECT * FROM [Zooplankton Biomass]").Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Data > Field (J14): rows added with a station from the list, a "&lt;" value saved as below-limit, a heading click sorts.</summary>
+    <Fact>
+    Public Sub DataRowsWithABelowLimitValueAreSavedAndSorted()
+        Dim F As fData = OpenField("Data")
+        Pick(F.gData, 0, 2, "S1")
+        TypeIn(F.gData, 0, "Date", "2020-03-05")
+        TypeIn(F.gData, 0, "Temperature", "8")
+        Pick(F.gData, 1, 2, "S2")
+        TypeIn(F.gData, 1, "Date", "2020-03-05")
+        TypeIn(F.gData, 1, "Temperature", "<0,50")
+        Watch()
+        Press(F.bSave)
+        Dim R = Query("SELECT StationID, Temperature, [Temperature<] FROM Field ORDER BY StationID").Rows
+        Assert.Equal({"1", "8", "False", "2", "0.5", "True"}, R.Cast(Of DataRow).SelectMany(Function(X) X.ItemArray).Select(Function(V) CStr(V)).ToArray())
+        F.bClose.PerformClick()
+        F = ShowField()
+        Assert.Equal({"8", "<0.5"}, Shown(F.gData, "Temperature"))
+        ClickHeading(F.gData, 6)
+        Assert.Equal({"<0.5", "8"}, Shown(F.gData, "Temperature"))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Data > Field (J14): Set Station gives the selected rows the station picked in fSet.</summary>
+    <Fact>
+    Public Sub SetStationChangesTheSelectedRows()
+        Dim F = OpenField("SetStation", 3)
+        Dim D = View(F.gData)
+        D.Rows(0).Selected = True
+        D.Rows(2).Selected = True
+        Watch(Function(Dialog)
+                  Dim S As fSet = Dialog
+                  S.TV.SelectedNode = S.TV.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = "S2")
+                  S.bOk.PerformClick()
+                  Return True
+              End Function)
+        F.bSetPS.PerformClick()
+        Press(F.bSave)
+        Assert.Equal({2, 1, 2}, Query("SELECT StationID FROM Field ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(R) CInt(R(0))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Graph > Color Profile (J28): a station colour picked is saved.</summary>
+    <Fact>
+    Public Sub StationColourPickedIsSaved()
+        Dim Main As fMain = NewDatabase("Colours")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 2, ""S1"")")
+        Click(Main.rGraphCP)
+        Dim F As fGraphCP = MyProject.Forms.fGraphCP
+        Leave(F.gDataSP, 1)
+        ' The station's colour cell is clicked, and red is chosen in the colour dialog.
+        Watch(Function(Dialog)
+                  F.dColor.Color = Color.Red
+                  Dialog.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                  Return True
+              End Function)
+        ClickCell(F.gDataS, 0, 1)
+        Press(F.bSave)
+        Assert.Equal(Color.Red.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 1").Rows(0)(0)))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Data > Stratification (J15): a row's station from the list and a depth with a decimal comma are saved.</summary>
+    <Fact>
+    Public Sub StratificationRowTakesTheStationPickedAndADepth()
+        Dim Main As fMain = NewDatabase("Stratification")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""S2"")")
+        Execute("INSERT INTO Metalimnion VALUES (1, 1, " & DateToS(#3/5/2020#) & ", 1, 2)")
+        Main.GetData()
+        Click(Main.rData, 0)
+        Dim F As fDataS = MyProject.Forms.fDataS
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        Pick(F.gData, 0, 1, "S2")
+        TypeIn(F.gData, 0, "DepthT", "2,5")
+        Watch()
+        Press(F.bSave)
+        Assert.Equal({"2", "1", "2.5"}, Query("SELECT StationID, DepthF, DepthT FROM Metalimnion").Rows(0).ItemArray.Select(Function(V) CStr(V)).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>The grid rules the forms rest on, each through a form that uses it.</summary>
+    <Fact>
+    Public Sub GridRules()
+        ' A value item shows its text: Data > Field names the row's project.
+        Dim D As fData = OpenField("Rules", 1)
+        Assert.Equal({"Lake A"}, Shown(D.gData, "ProjectID"))
+        D.bClose.PerformClick()
+
+        ' Cancel in BeforeColUpdate keeps the old value: a station renamed to a name in use stays.
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (3, 1, ""S3"")")
+        Click(MainWindow().rProjectS)
+        Dim F As fProjectS = MyProject.Forms.fProjectS
+        Leave(F.gDataP, 1)
+        Leave(F.gDataP, 0)
+        Watch()
+        TypeIn(F.gData, 1, "Name", "S1")
+        Assert.Equal({"Category already exists."}, Messages)
+        Assert.Equal({"S1", "S2", "S3"}, Shown(F.gData, "Name"))
+
+        ' SelectedRows after a multi-select: Delete Rows removes the rows picked with the record selectors.
+        View(F.gData).Rows(0).Selected = True
+        View(F.gData).Rows(2).Selected = True
+        Press(F.bDelete)
+        Press(F.bSave)
+        Assert.Equal({"S2"}, Query("SELECT Name FROM Station").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+End Class
