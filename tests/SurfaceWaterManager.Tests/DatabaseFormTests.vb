@@ -61,7 +61,7 @@ Public Class DatabaseFormTests
                 Params = CType(F.gDataC.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0) & "/" & R(1))).ToArray()
                 Template = F.lTemplate.Text
                 F.bClose.PerformClick()
-            End Sub, ChooseFile(Main.dFileS, DB))
+            End Sub, ChooseFile(DB))
         Dim Step3 = Drive(Of fDatabasePr)(
             Sub(F)
                 Dim DT As DataTable = F.gData.DataSource

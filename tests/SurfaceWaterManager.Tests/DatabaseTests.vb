@@ -17,7 +17,7 @@ Public Class DatabaseTests
         Dim First As String = DBFile
         Execute("INSERT INTO Project VALUES (1, ""Lake One"", ""Lake"", """")")
         Dim Main As fMain = NewDatabase("Other")
-        Watch(ChooseFile(Main.dFile, First))
+        Watch(ChooseFile(First))
         Click(Main.rDatabaseO, 0)
         Assert.Equal(First, DBFile)
         Assert.Contains(First, Main.lStatus.Text)

@@ -196,20 +196,3 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 End Class
-
-''' <summary>What a person does in the program's file dialogs.</summary>
-Public Module FileDialogs
-    ''' <summary>Types the path into a file dialog's name box and presses its Open / Save button; other forms are left alone.</summary>
-    Public Function Choose(D As Form, FilePath As String) As Boolean
-        If D.AcceptButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
-        ' Mono lists the folder on a thread of its own that calls back into the dialog: the dialog is closed only after it ends.
-        Dim View = D.Controls.Cast(Of Control).First(Function(C) C.GetType().Name = "MWFFileView")
-        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim Vfs = View.GetType().GetField("vfs", Flags).GetValue(View)
-        Dim Worker = CType(Vfs.GetType().GetField("worker", Flags).GetValue(Vfs), Threading.Thread)
-        If Worker IsNot Nothing Then Worker.Join(10000)
-        D.Controls.OfType(Of ComboBox).First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = FilePath
-        D.AcceptButton.PerformClick()
-        Return True
-    End Function
-End Module

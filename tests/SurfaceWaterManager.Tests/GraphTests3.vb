@@ -90,7 +90,7 @@ Public Class GraphTests3
                   Dim S = TryCast(Owner(D), SaveFileDialog)
                   If S Is Nothing Then Return False
                   Offered = S.FileName
-                  Return ChooseFile(S, File)(D)
+                  Return Choose(D, File)
               End Function)
         F.bSaveGraph.PerformClick()
         Assert.Equal("Temperature Distance Plot", Offered)

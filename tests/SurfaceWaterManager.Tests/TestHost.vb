@@ -51,14 +51,23 @@ Public Module TestHost
         Return F
     End Function
 
-    ''' <summary>A callback for Watch that answers the file dialog D with the file FileName.</summary>
-    Public Function ChooseFile(D As FileDialog, FileName As String) As Func(Of Form, Boolean)
-        Return Function(F)
-                   Dim Field = Function(Name As String) GetType(FileDialog).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
-                   Field("fileNameComboBox").Text = FileName
-                   Field("openSaveButton").PerformClick()
-                   Return True
-               End Function
+    ''' <summary>A callback for Watch that answers the file dialogs with the file FileName.</summary>
+    Public Function ChooseFile(FileName As String) As Func(Of Form, Boolean)
+        Return Function(F) Choose(F, FileName)
+    End Function
+
+    ''' <summary>Types the path into a file dialog's name box and presses its Open / Save button; other forms are left alone.</summary>
+    Public Function Choose(D As Form, FilePath As String) As Boolean
+        If D.AcceptButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+        ' Mono lists the folder on a thread of its own that calls back into the dialog: the dialog is closed only after it ends.
+        Dim View = D.Controls.Cast(Of Control).First(Function(C) C.GetType().Name = "MWFFileView")
+        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Vfs = View.GetType().GetField("vfs", Flags).GetValue(View)
+        Dim Worker = CType(Vfs.GetType().GetField("worker", Flags).GetValue(Vfs), Threading.Thread)
+        If Worker IsNot Nothing Then Worker.Join(10000)
+        D.Controls.OfType(Of ComboBox).First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = FilePath
+        D.AcceptButton.PerformClick()
+        Return True
     End Function
 
     ''' <summary>Clicks a ribbon item, or an item of its menus given by their positions.</summary>
@@ -72,7 +81,7 @@ Public Module TestHost
     Public Function NewDatabase(Name As String) As fMain
         Dim F As fMain = MainWindow()
         Dim DB As String = Path.Combine(Path.GetTempPath(), Name & "-" & Guid.NewGuid().ToString("N") & ".MDB")
-        Watch(ChooseFile(F.dFileS, DB))
+        Watch(ChooseFile(DB))
         Click(F.rDatabaseN, 0, 0)
         Return F
     End Function
