@@ -109,6 +109,37 @@ Public Class DatabaseFormTests
     End Sub
 
     <Fact>
+    Public Sub WizardFinishedLaterInStep2LeavesAUsableDatabase()
+        Dim Main As fMain = MainWindow()
+        Dim DB As String = Path.Combine(Path.GetTempPath(), "WizardLater-" & Guid.NewGuid().ToString("N") & ".MDB")
+        Dim Step3Shown As Boolean
+        Dim Step2 = Drive(Of fDatabaseS)(
+            Sub(F)
+                F.gDataP.Row = 1 : Pump()
+                F.gDataP.Row = 0 : Pump()
+                Dim R = CType(F.gData.DataSource, DataTable).NewRow()
+                R("ID") = 1 : R("Name") = "S1"
+                CType(F.gData.DataSource, DataTable).Rows.Add(R)
+                F.bClose.PerformClick()
+            End Sub, Drive(Of fDatabasePr)(Sub(F) Step3Shown = True, ChooseFile(DB)))
+        Dim Step1 = Drive(Of fDatabaseP)(
+            Sub(F)
+                Add(F.gData.DataSource, 1, "P1") : Add(F.gData.DataSource, 2, "P2")
+                F.bSave.PerformClick()
+            End Sub, Step2)
+
+        Run(Step1, Main.rDatabaseN, 1, 0)
+
+        Assert.False(Step3Shown)
+        Assert.Equal(DB, DBFile)
+        Assert.Equal(Categories, DataMenu(Main))
+        Dim Rows = Query("SELECT Project.Name, Station.Name FROM Project INNER JOIN Station ON Project.ID = Station.ProjectID")
+        Assert.Equal({"P1/S1"}, Rows.Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0) & "/" & R(1))).ToArray())
+        Execute("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature) VALUES (1, 1, " & DateToS(#6/1/2021#) & ", 0, 1, 20)")
+        Assert.Single(Query("SELECT * FROM Field").Rows)
+    End Sub
+
+    <Fact>
     Public Sub MsSqlMenuPathsOpenTheDialogInTheirMode()
         Dim Main As fMain = NewDatabase("MsSqlPaths")
         Dim Captions As New List(Of String)
@@ -239,5 +270,48 @@ Public Class DatabaseFormTests
         Assert.Equal(7.0, CDbl(DT.Rows(0)(0)))
         Assert.Equal(0, CInt(DT.Rows(0)(1)))
         Assert.False(Query("SELECT * FROM Field").Columns.Contains("pH"))
+    End Sub
+
+    <Fact>
+    Public Sub OracleDataShowsInATrendGraphAndAYearlyReport()
+        Dim Main As fMain = MainWindow()
+        Run(Oracle(UniqueName("report"), "scott"), Main.rDatabaseN, 0, 2)
+        Assert.Equal(SvrType.MSOracle, DBType)
+        ADPath = Path.GetTempPath() & "SurfaceWaterManager-Reports/"
+        Directory.CreateDirectory(ADPath)
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Execute("INSERT INTO Station VALUES (1, 1, 'St1', 10, 20, '', 0, Null)")
+        Dim Dates = {#5/1/2019#, #6/1/2019#, #7/1/2019#, #5/1/2020#, #6/1/2020#, #7/1/2020#}
+        For I = 0 To 5
+            Execute(QSQL2("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature) VALUES (" & I + 1 & ", 1, " & DateToS(Dates(I)) & ", 0, 1, " & 10 + I & ")"))
+        Next
+        Main.GetData()
+
+        GraphTests2.OpenGraph(Main, "Trend")
+        Dim G As fGraphT = SurfaceWaterManager.My.MyProject.Forms.fGraphT
+        G.tvP.SelectedNode = G.tvP.Nodes(0).Nodes(0)
+        G.TV.Nodes(0).Nodes(0).Checked = True
+        G.lsTimeU.SelectedIndex = 0
+        Watch()
+        G.bView.PerformClick()
+        Assert.Empty(Messages)
+        Dim P = G.Graph.ChartGroups(0).ChartData(0).PointData.Cast(Of PointF).ToArray()
+        Assert.Equal(Enumerable.Range(10, 6).Select(Function(V) CSng(V)), P.Select(Function(Q) Q.Y))
+        G.bClose.PerformClick()
+
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Trend").View, ToolStripItem).PerformClick()
+        Dim F As fReportT = Main.MdiChildren.OfType(Of fReportT).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        File.Delete(ADPath & "ReportYT.PDF")
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Dim Read = ReportTests.Pdf(ADPath & "ReportYT.PDF")
+        Assert.Equal(2, Read.Pages)
+        For Each Line In {"Temperature Trend Yearly Report", "Lake A", "1. St1 (10, 20)", #5/1/2019# & " to " & #7/1/2020#}
+            Assert.Contains(Line, Read.Text)
+        Next
+        F.bClose.PerformClick()
     End Sub
 End Class

@@ -34,7 +34,7 @@ Public Class ReportTests
     End Function
 
     ''' <summary>The page count and the text of a PDF, as poppler reads them.</summary>
-    Private Function Pdf(File As String) As (Pages As Integer, Text As String)
+    Friend Shared Function Pdf(File As String) As (Pages As Integer, Text As String)
         Dim Run = Function(Tool As String, Args As String)
                       Dim P = Process.Start(New ProcessStartInfo(Tool, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
                       Dim Output = P.StandardOutput.ReadToEnd()
