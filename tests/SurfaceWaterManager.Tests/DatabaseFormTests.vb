@@ -295,8 +295,9 @@ Public Class DatabaseFormTests
         Watch()
         G.bView.PerformClick()
         Assert.Empty(Messages)
+        ' x is the number of days since the first date, as on MS Access.
         Dim P = G.Graph.ChartGroups(0).ChartData(0).PointData.Cast(Of PointF).ToArray()
-        Assert.Equal(Enumerable.Range(10, 6).Select(Function(V) CSng(V)), P.Select(Function(Q) Q.Y))
+        Assert.Equal({"0:10", "31:11", "61:12", "366:13", "397:14", "427:15"}, P.Select(Function(Q) Q.X & ":" & Q.Y))
         G.bClose.PerformClick()
 
         CType(Main.rReportY.Items.First(Function(I) I.Text = "Trend").View, ToolStripItem).PerformClick()
@@ -313,5 +314,7 @@ Public Class DatabaseFormTests
             Assert.Contains(Line, Read.Text)
         Next
         F.bClose.PerformClick()
+        ' As in ReportTests: the main window, whose progress bar the jobs painted, is closed before the run ends.
+        Main.Close()
     End Sub
 End Class
