@@ -14,11 +14,13 @@ Public Class fActivationA
     End Sub
 
     Private Sub fActivationA_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' As in fActivationD, the main form closes whenever the product is left unregistered.
+        ' As in fActivationD, the main form closes whenever the product is left unregistered; it
+        ' closes once this dialog's loop has ended, since Mono leaves a form that a modal dialog has
+        ' disabled open.
         Me.Dispose()
 
         If Not KeyA.IsRegistered() Then
-            fMain.Close()
+            fMain.BeginInvoke(New MethodInvoker(AddressOf fMain.Close))
         End If
     End Sub
 

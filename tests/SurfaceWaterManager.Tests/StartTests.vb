@@ -20,14 +20,15 @@ Public Class StartTests
         Main.Show()
         Dim Until As Date = Now.AddSeconds(20)
         ' The program's message loop raises Idle when it has nothing to do; the test runs that loop.
-        Do While Messages.Count = 0 AndAlso Now < Until
+        Do While Not Main.IsDisposed AndAlso Now < Until
             System.Windows.Forms.Application.DoEvents()
             System.Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
         Loop
         Assert.NotNull(Seen)
         Assert.False(Main.KeyA.IsRegistered)
         Assert.Contains(Main.KeyA.ErrStr, Messages)
-        Main.Close()
+        ' Left unregistered, the activation form closes the main window.
+        Assert.True(Main.IsDisposed)
     End Sub
 
     <Fact>
