@@ -16,9 +16,7 @@
 '     <Zone Name="" BackColor="" Visible="False" />
 '     <ValueLabel Value="" Text="" />   (annotations of the X axis)
 '   </Chart>
-Imports System.Drawing
 Imports System.Drawing.Drawing2D
-Imports System.Windows.Forms
 
 Namespace C1.Win.C1Chart
 

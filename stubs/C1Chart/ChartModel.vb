@@ -1,7 +1,6 @@
 ' Stand-in for the ComponentOne C1.Win.C1Chart library (the 2D chart control): the chart model.
 ' Written from the program's callers only: series, trends, axes, value labels, chart labels, legend,
 ' header and alarm zones, with the members the forms use. C1Chart.vb lays it out and draws it.
-Imports System.Drawing
 
 Namespace C1.Win.C1Chart
 

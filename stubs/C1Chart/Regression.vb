@@ -1,6 +1,5 @@
 ' Stand-in for the ComponentOne C1.Win.C1Chart library: the least-squares polynomial fit behind its
 ' trend lines (Coeffs(k) is the coefficient of x^k, Rsq the coefficient of determination).
-Imports System.Drawing
 
 Namespace C1.Win.C1Chart
 

@@ -1,7 +1,6 @@
 ' Part of the stand-in for C1.C1Pdf: the font source for PDFsharp. It finds the machine's TrueType
 ' file for a family and style (Tahoma in the reports) through fontconfig, the same matching that
 ' System.Drawing uses under Mono, and hands PDFsharp the file's bytes.
-Imports System.Diagnostics
 Imports System.IO
 Imports PdfSharp.Fonts
 
