@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     'The program starts with fMain as its main form and ends when fMain closes.
