@@ -366,12 +366,13 @@ Namespace C1.Win.C1TrueDBGrid
         End Property
     End Class
 
-    ' The selected rows, as row indexes in ascending order. They stay as selected until cleared or
-    ' the user selects again (deleting a row does not renumber them).
-    Public Class SelectedRowCollection
-        Implements IEnumerable(Of Integer)
+    ' The selected rows, as row indexes in ascending order, and the selected columns (a block of
+    ' cells selects its rows and its columns). They stay as selected until cleared or the user
+    ' selects again (deleting a row does not renumber them).
+    Public Class SelectionCollection(Of T)
+        Implements IEnumerable(Of T)
         Private ReadOnly _owner As C1TrueDBGrid
-        Friend ReadOnly List As New List(Of Integer)
+        Friend ReadOnly List As New List(Of T)
 
         Friend Sub New(owner As C1TrueDBGrid)
             _owner = owner
@@ -383,7 +384,7 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(index As Integer) As Integer
+        Default Public ReadOnly Property Item(index As Integer) As T
             Get
                 Return List(index)
             End Get
@@ -394,43 +395,7 @@ Namespace C1.Win.C1TrueDBGrid
             _owner.ShowSelection()
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator(Of Integer) Implements IEnumerable(Of Integer).GetEnumerator
-            Return List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
-        End Function
-    End Class
-
-    ' The selected columns (a block of cells selects its rows and its columns).
-    Public Class SelectedColumnCollection
-        Implements IEnumerable(Of C1DataColumn)
-        Private ReadOnly _owner As C1TrueDBGrid
-        Friend ReadOnly List As New List(Of C1DataColumn)
-
-        Friend Sub New(owner As C1TrueDBGrid)
-            _owner = owner
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As C1DataColumn
-            Get
-                Return List(index)
-            End Get
-        End Property
-
-        Public Sub Clear()
-            List.Clear()
-            _owner.ShowSelection()
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of C1DataColumn) Implements IEnumerable(Of C1DataColumn).GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
             Return List.GetEnumerator()
         End Function
 

@@ -38,8 +38,8 @@ Namespace C1.Win.C1TrueDBGrid
         Private _recordSelectors As Boolean = True
         Private _caption As String = ""
 
-        Public ReadOnly Property SelectedRows As SelectedRowCollection
-        Public ReadOnly Property SelectedCols As SelectedColumnCollection
+        Public ReadOnly Property SelectedRows As SelectionCollection(Of Integer)
+        Public ReadOnly Property SelectedCols As SelectionCollection(Of C1DataColumn)
 
         Public Event AfterColUpdate As EventHandler(Of ColEventArgs)
         Public Event AfterDelete As EventHandler
@@ -57,8 +57,8 @@ Namespace C1.Win.C1TrueDBGrid
         Public Event RowColChange As EventHandler(Of RowColChangeEventArgs)
 
         Public Sub New()
-            SelectedRows = New SelectedRowCollection(Me)
-            SelectedCols = New SelectedColumnCollection(Me)
+            SelectedRows = New SelectionCollection(Of Integer)(Me)
+            SelectedCols = New SelectionCollection(Of C1DataColumn)(Me)
             Dgv = New GridView(Me)
             With Dgv
                 .Dock = DockStyle.Fill
