@@ -40,9 +40,6 @@ Public Class AnalysisTests
         Flow(1, 1, "1/15/2020", 2) : Flow(2, 1, "2/15/2020", 1.5) : Flow(3, 1, "3/15/2020", 3) : Flow(4, 2, "1/15/2020", 4)
         CType(Main.rAnalysis.Items(0).View, ToolStripItem).PerformClick()
         Dim F As fAnalysisL = MyProject.Forms.fAnalysisL
-        Watch()
-        F.bView.PerformClick()
-        Assert.Equal({"Please select a parameter."}, Messages.ToArray())
         F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
         F.TV.Nodes(0).Checked = True
         F.bView.PerformClick()

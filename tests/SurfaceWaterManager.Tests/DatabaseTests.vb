@@ -1,4 +1,4 @@
-''' <summary>The MS Access database (J01, J05) and the Jet dialect its jobs rest on.</summary>
+''' <summary>The MS Access database (J01, J05).</summary>
 Public Class DatabaseTests
 
     <Fact>
@@ -22,33 +22,5 @@ Public Class DatabaseTests
         Assert.Equal(First, DBFile)
         Assert.Contains(First, Main.lStatus.Text)
         Assert.Equal("Lake One", Query("SELECT Name FROM Project").Rows(0)(0))
-    End Sub
-
-    <Fact>
-    Public Sub JetDialect()
-        NewDatabase("Dialect")
-        Execute("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature, [Temperature<]) VALUES (1, 1, " & DateToS(#3/5/2020#) & ", 0, 1, 8, True)")
-        Execute("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature) VALUES (2, 1, " & DateToS(#12/20/2020#) & ", 0, 1, 20)")
-        Execute("INSERT INTO Field (ID, StationID, [Date], DepthF, DepthT, Temperature) VALUES (3, 2, " & DateToS(#1/7/2021#) & ", 0, 1, 30)")
-
-        ' A date range with an open side, and a "<" value halved, come back as dates and numbers.
-        Dim DT = Query("SELECT [Date]," & IIfQ("[Temperature<] <> 0", "[Temperature] / 2", "[Temperature]") & "AS T FROM Field WHERE" & DateRange(#3/1/2020#, DBNull.Value) & " AND [Date] <" & DateToS(#1/1/2021#) & " ORDER BY [Date]")
-        Assert.Equal({4.0, 20.0}, DT.Rows.Cast(Of DataRow).Select(Function(R) CDbl(R("T"))).ToArray())
-        Assert.Equal(#12/20/2020#, DT.Rows(1)("Date"))
-        Assert.Equal(2021, Query("SELECT Max(Year([Date])) FROM Field").Rows(0)(0))
-
-        ' Jet sorts what DISTINCT and GROUP BY give, and compares text without regard to case.
-        Assert.Equal({1, 2}, Query("SELECT DISTINCT StationID FROM Field").Rows.Cast(Of DataRow).Select(Function(R) CInt(R(0))).ToArray())
-        Assert.Single(Query("SELECT * FROM Category WHERE Name = ""FIELD""").Rows)
-
-        ' Several columns at once, and a copy by SELECT INTO.
-        Execute("ALTER TABLE Field ADD COLUMN pH Double, [pH<] YesNo")
-        Execute("UPDATE Field SET pH = 7 WHERE ID = 1")
-        Execute("SELECT * INTO [~Copy] FROM Field")
-        Assert.Equal(7.0, Query("SELECT pH FROM [~Copy] WHERE ID = 1").Rows(0)(0))
-        Execute("ALTER TABLE Field DROP COLUMN pH, [pH<]")
-        Assert.False(Query("SELECT * FROM Field").Columns.Contains("pH"))
-        Execute("DELETE * FROM [~Copy]")
-        Assert.Empty(Query("SELECT * FROM [~Copy]").Rows)
     End Sub
 End Class

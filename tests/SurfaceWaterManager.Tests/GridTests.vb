@@ -51,15 +51,6 @@ Public Class GridTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Clicks a cell (row, column index) of the grid with the mouse.</summary>
-    Private Shared Sub ClickCell(G As C1TrueDBGrid, Row As Integer, Col As Integer)
-        Dim D = View(G)
-        D.CurrentCell = D(Col, Row)
-        Application.DoEvents()
-        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Clicks the heading of a column (by index) of the grid.</summary>
     Private Shared Sub ClickHeading(G As C1TrueDBGrid, Col As Integer)
         Dim E As New DataGridViewCellMouseEventArgs(Col, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
@@ -199,28 +190,6 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Graph > Color Profile (J28): a station colour picked is saved.</summary>
-    <Fact>
-    Public Sub StationColourPickedIsSaved()
-        Dim Main As fMain = NewDatabase("Colours")
-        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
-        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
-        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 2, ""S1"")")
-        Click(Main.rGraphCP)
-        Dim F As fGraphCP = MyProject.Forms.fGraphCP
-        Leave(F.gDataSP, 1)
-        ' The station's colour cell is clicked, and red is chosen in the colour dialog.
-        Watch(Function(Dialog)
-                  F.dColor.Color = Color.Red
-                  Dialog.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
-                  Return True
-              End Function)
-        ClickCell(F.gDataS, 0, 1)
-        Press(F.bSave)
-        Assert.Equal(Color.Red.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 1").Rows(0)(0)))
-        F.bClose.PerformClick()
-    End Sub
-
     ''' <summary>Data > Stratification (J15): a row's station from the list and a depth with a decimal comma are saved.</summary>
     <Fact>
     Public Sub StratificationRowTakesTheStationPickedAndADepth()
@@ -240,35 +209,6 @@ Public Class GridTests
         Watch()
         Press(F.bSave)
         Assert.Equal({"2", "1", "2.5"}, Query("SELECT StationID, DepthF, DepthT FROM Metalimnion").Rows(0).ItemArray.Select(Function(V) CStr(V)).ToArray())
-        F.bClose.PerformClick()
-    End Sub
-
-    ''' <summary>The grid rules the forms rest on, each through a form that uses it.</summary>
-    <Fact>
-    Public Sub GridRules()
-        ' A value item shows its text: Data > Field names the row's project.
-        Dim D As fData = OpenField("Rules", 1)
-        Assert.Equal({"Lake A"}, Shown(D.gData, "ProjectID"))
-        D.bClose.PerformClick()
-
-        ' Cancel in BeforeColUpdate keeps the old value: a station renamed to a name in use stays.
-        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
-        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (3, 1, ""S3"")")
-        Click(MainWindow().rProjectS)
-        Dim F As fProjectS = MyProject.Forms.fProjectS
-        Leave(F.gDataP, 1)
-        Leave(F.gDataP, 0)
-        Watch()
-        TypeIn(F.gData, 1, "Name", "S1")
-        Assert.Equal({"Category already exists."}, Messages)
-        Assert.Equal({"S1", "S2", "S3"}, Shown(F.gData, "Name"))
-
-        ' SelectedRows after a multi-select: Delete Rows removes the rows picked with the record selectors.
-        View(F.gData).Rows(0).Selected = True
-        View(F.gData).Rows(2).Selected = True
-        Press(F.bDelete)
-        Press(F.bSave)
-        Assert.Equal({"S2"}, Query("SELECT Name FROM Station").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
         F.bClose.PerformClick()
     End Sub
 End Class

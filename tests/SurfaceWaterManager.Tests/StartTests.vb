@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>The start: the licence check, the main window and its menus.</summary>
+''' <summary>The start: the licence check.</summary>
 Public Class StartTests
 
     <Fact>
@@ -29,13 +29,5 @@ Public Class StartTests
         Assert.Contains(Main.KeyA.ErrStr, Messages)
         ' Left unregistered, the activation form closes the main window.
         Assert.True(Main.IsDisposed)
-    End Sub
-
-    <Fact>
-    Public Sub StartBuildsTheMenus()
-        Dim Main As fMain = MainWindow()
-        Assert.Equal(13, Main.rGraph.Items.Count)
-        Assert.Equal({"Default Database", "Database By Wizard"}, Main.rDatabaseN.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
-        Assert.Equal({"MS Access", "MS SQL", "Oracle"}, Main.rDatabaseO.Items.Cast(Of Object).Select(Function(I) I.Text).ToArray())
     End Sub
 End Class

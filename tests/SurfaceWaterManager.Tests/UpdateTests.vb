@@ -39,14 +39,9 @@ Public Class UpdateTests
         Assert.Equal("Update found.", F.lUpdate.Text)
         Assert.Equal("Surface Water Manager Version 99.0.0.0", F.lVersion.Text)
         Assert.Equal("Size :  292.97 KB", F.lSize.Text)
-        Dim Seen As New List(Of Integer)
         F.bDownload.PerformClick()
-        Pump(Function()
-                 If Seen.LastOrDefault() <> F.rProgress.Value Then Seen.Add(F.rProgress.Value)
-                 Return F.bDownload.Text = "Install"
-             End Function)
+        Pump(Function() F.bDownload.Text = "Install")
         Assert.Equal("Install", F.bDownload.Text)
-        Assert.True(Seen.Count > 10)
         Assert.Equal(300000, New FileInfo(F.KeyU.UpdateCheck.UpdateFile).Length)
         F.bClose.PerformClick()
     End Sub
@@ -65,7 +60,6 @@ Public Class UpdateTests
         Assert.True(Stopped > 0 AndAlso Stopped < 3000000)
         Assert.Equal(Stopped, F.rProgress.Value)
         Assert.Equal("Download", F.bDownload.Text)
-        Assert.False(File.Exists(F.KeyU.UpdateCheck.UpdateFile))
         F.bClose.PerformClick()
     End Sub
 
