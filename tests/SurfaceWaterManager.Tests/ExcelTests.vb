@@ -89,6 +89,26 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
+    Public Sub ImportToScreenDeleteRowsRemovesTheSelectedRows()
+        Dim File As String = FilledTemplate("ImportDelete")
+        CType(MainWindow().rDataI.Items(0).View, ToolStripItem).PerformClick()
+        Dim F As fDataI1 = MyProject.Forms.fDataI1
+        Watch(Function(D) Choose(D, File))
+        F.bFile.PerformClick()
+        F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Field"), True)
+        F.bImport.PerformClick()
+        F.lsTab.SelectedItem = "Field"
+        ' The first and third rows picked with the record selectors.
+        Dim View = F.gData.Controls.OfType(Of DataGridView)().First()
+        View.Rows(0).Selected = True
+        View.Rows(2).Selected = True
+        F.bDelete.PerformClick()
+        Dim DT As DataTable = F.gData.DataSource
+        Assert.Equal({"<0.1", "19"}, DT.Rows.Cast(Of DataRow).Where(Function(R) R.RowState <> DataRowState.Deleted).Select(Function(R) CStr(R("Temperature"))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub DirectImportListsTheBadRowAndSavesTheOthers()
         Dim File As String = FilledTemplate("ImportDirect")
         Dim Errors As DataTable = Nothing

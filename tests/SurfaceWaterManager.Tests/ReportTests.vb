@@ -106,6 +106,31 @@ Public Class ReportTests
             Assert.Contains(Line, Read.Text)
         Next
         Assert.Equal(IO.File.ReadAllBytes(ADPath & "Report.PDF"), Save(AddressOf F.bSave.PerformClick, NewFile()))
+        ' The distance plot: a series per month, holding that month's point at St1 (0 km).
+        Dim Months = F.GraphD.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries)
+        Assert.Equal({"May 2019 0:10", "Jun 2019 0:11", "Jul 2019 0:12", "May 2020 0:13", "Jun 2020 0:14", "Jul 2020 0:15"},
+                     Months.Select(Function(S) S.Label & " " & String.Join(" ", S.PointData.Cast(Of PointF).Select(Function(P) P.X & ":" & P.Y))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Report > Daily > Profile (J37).</summary>
+    <Fact>
+    Public Sub DailyProfileReportDrawsAProfilePerDate()
+        Dim Main As fMain = Lake("DailyProfile")
+        CType(Main.rReportD.View, ToolStripDropDownItem).ShowDropDown()
+        Click(Main.rReportD, 0)
+        Dim F As fReportP = MyProject.Forms.fReportP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Dim Read = Pdf(ADPath & "ReportDP.PDF")
+        ' Page 1: title, project, station and date range; then two profiles a page for the six sampling dates.
+        Assert.Equal(4, Read.Pages)
+        For Each Line In {"Profile Daily Report", "Lake A", "St1", #5/1/2019# & " to " & #7/1/2020#}
+            Assert.Contains(Line, Read.Text)
+        Next
         F.bClose.PerformClick()
     End Sub
 End Class
