@@ -92,18 +92,18 @@ Partial Public Class fGraphP
 
     Sub ViewRangeD()
 
-        ' Both charts start from zero depth, and only Graph2 takes the user depth range.
+        ' Both charts start from zero depth, and both take the user depth range.
         Graph.ChartArea.AxisY.Min = 0
         Graph2.ChartArea.AxisY.Min = 0
 
         ' For Depth-Time
-        If cRangeV.Checked And Not IsDBNull(tValueD1.Value) Then
-            Graph2.ChartArea.AxisY.Min = tValueD1.Value
+        If cRangeD.Checked And Not IsDBNull(tValueD1.Value) Then
+            Graph.ChartArea.AxisY.Min = tValueD1.Value
             Graph2.ChartArea.AxisY.Min = tValueD1.Value
         End If
 
-        If cRangeV.Checked And Not IsDBNull(tValueD2.Value) Then
-            Graph2.ChartArea.AxisY.Max = tValueD2.Value
+        If cRangeD.Checked And Not IsDBNull(tValueD2.Value) Then
+            Graph.ChartArea.AxisY.Max = tValueD2.Value
             Graph2.ChartArea.AxisY.Max = tValueD2.Value
         End If
 
@@ -222,13 +222,13 @@ Partial Public Class fGraphP
             .Item("H").UpperExtent = Depth2
             .Item("H").LowerExtent = MaxValue
             .Item("H").BackColor = MiscColor(3)
-            .Item("H").Visible = cViewS.Checked
+            .Item("H").Visible = cViewS.Checked And Depth1 > 0
 
             ' Starts at 0 rather than MinValue.
             .Item("I").UpperExtent = 0
             .Item("I").LowerExtent = MaxValue
             .Item("I").BackColor = MiscColor(4)
-            .Item("I").Visible = cViewS.Checked
+            .Item("I").Visible = cViewS.Checked And Depth1 = 0
         End With
 
         ' Also View CHART Range.

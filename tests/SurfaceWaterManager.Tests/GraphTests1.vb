@@ -59,6 +59,8 @@ Public Class GraphTests1
         Assert.Equal("Metalimnion (2 - 4 m)", F.Graph.ChartLabels("SC2V").Text)
         Dim M = F.Graph.ChartArea.PlotArea.AlarmZones("M")
         Assert.Equal({2.0, 4.0}, {M.UpperExtent, M.LowerExtent})
+        ' A stratified date shows the three layers, not the isothermal zone.
+        Assert.Equal({True, True, True, False}, {"E", "M", "H", "I"}.Select(Function(Z) F.Graph.ChartArea.PlotArea.AlarmZones(Z).Visible).ToArray())
 
         Watch()
         F.bSaveStratification.PerformClick()
@@ -66,6 +68,24 @@ Public Class GraphTests1
         Dim Rows = Query("SELECT StationID, [Date], DepthF, DepthT FROM Metalimnion ORDER BY [Date]").Rows.Cast(Of DataRow).
             Select(Function(R) $"{R(0)} {CDate(R(1)):yyyy-MM-dd} {R(2)} {R(3)}").ToArray()
         Assert.Equal({"1 2021-06-01 2 4", "1 2021-07-01 0 0"}, Rows)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ProfileDepthRangeLimitsTheDepthAxis()
+        Dim Main = LakeWithStation("DepthRange")
+        For I = 0 To 6
+            AddField(I + 1, #6/1/2021#, I, I, 20 - I)
+        Next
+        GraphTests2.OpenGraph(Main, "Profile")
+        Dim F As fGraphP = MyProject.Forms.fGraphP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        F.bView.PerformClick()
+        F.cRangeD.Checked = True
+        F.tValueD1.Value = 1
+        F.tValueD2.Value = 5
+        Assert.Equal({1.0, 5.0}, {F.Graph.ChartArea.AxisY.Min, F.Graph.ChartArea.AxisY.Max})
         F.bClose.PerformClick()
     End Sub
 
