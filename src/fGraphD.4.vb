@@ -57,7 +57,7 @@ Partial Public Class fGraphD
       objSheetData.Cells(1, 3) = "Distance"
       objSheetData.Cells(2, 3) = "miles"
       objSheetData.Cells(1, 4) = Parameter
-      objSheetData.Cells(2, 4) = Mid(tvP.SelectedNode.Name, InStr(tvP.SelectedNode.Name, " ") + 1)
+      objSheetData.Cells(2, 4) = Mid(tvP.SelectedNode.Name, 4)
       I2 = 1
       ' RC is the last row index. Seeding from row 0 means the first row never counts as a change.
       ' When RC < 0 the loop is skipped and no series is added.

@@ -51,9 +51,7 @@ Partial Public Class fGraphD
         oSheet.Cells(1, 2) = "Distance"
         oSheet.Cells(2, 2) = "miles"
         oSheet.Cells(1, 3) = Parameter
-        ' Takes the text after the first space. With no space, InStr returns 0 and the whole name
-        ' is used.
-        oSheet.Cells(2, 3) = Mid(tvP.SelectedNode.Name, InStr(tvP.SelectedNode.Name, " ") + 1)
+        oSheet.Cells(2, 3) = Mid(tvP.SelectedNode.Name, 4)
         Dim i3 As Integer
         Dim rowd As DataRow
         i3 = 3

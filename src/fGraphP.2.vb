@@ -68,7 +68,7 @@ Partial Public Class fGraphP
         WST.Cells(2, 2) = Unit(lsParameter.SelectedIndex)
         If HasP2 Then
             WST.Cells(1, 3) = P(1)
-            WST.Cells(2, 3) = Unit(lsParameter2.SelectedIndex - 1)
+            WST.Cells(2, 3) = Unit(lsParameter2.SelectedIndex)
         End If
         If HasP3 Then
             WST.Cells(1, iR - 1) = "Depth"
@@ -145,7 +145,7 @@ Partial Public Class fGraphP
             CHT2.SetElement(2)
             CHT2.ChartTitle.Text = P(1) & Chr(13) & Title
             CHT2.SetElement(301)
-            CHT2.Axes(Excel.XlAxisType.xlCategory).AxisTitle.Text = P(1) & " (" & Unit(lsParameter2.SelectedIndex - 1) & ")"
+            CHT2.Axes(Excel.XlAxisType.xlCategory).AxisTitle.Text = P(1) & " (" & Unit(lsParameter2.SelectedIndex) & ")"
             CHT2.SetElement(309)
             CHT2.Axes(Excel.XlAxisType.xlValue).AxisTitle.Text = "Depth (m)"
         End If

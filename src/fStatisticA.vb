@@ -142,7 +142,7 @@ Public Class fStatisticA
         ' HasS and HasD that gives A..E then F, so SCell = 6. FirstRow leaves room for the two
         ' header rows, the DTI rows (5 or 3), a blank row and a caption row, so it is 10 or 8.
         Dim FirstRow As Integer = IIf(HasS, 10, 8), Cell As String = IIf(HasS, IIf(HasD, "F", "D"), IIf(HasD, "E", "C")), SCell As Integer = IIf(HasS, IIf(HasD, 6, 4), IIf(HasD, 5, 3))
-        Call GetData(DTC, QSQL2("SELECT Project.Name AS ProjectN," & IIf(HasS, " Station.Name AS StationN,", "") & Table & ".[Date]," & Table & ".DepthF," & Table & ".DepthT, " & ParameterQ & " AS [" & Parameter & "]" & FromQ & " AND [" & Parameter & "] IS NOT Null ORDER BY" & Table & ".[Date]" & IIf(HasD, "," & Table & ".DepthF," & Table & ".DepthT", "")), True)
+        Call GetData(DTC, QSQL2("SELECT Project.Name AS ProjectN," & IIf(HasS, " Station.Name AS StationN,", "") & Table & ".[Date]," & Table & ".DepthF," & Table & ".DepthT, " & ParameterQ & " AS [" & Parameter & "]" & IIf(HasS, Replace(Replace(FromQ, " FROM (", " FROM (("), "Station.ID)", "Station.ID) LEFT JOIN Project ON Station.ProjectID = Project.ID)"), FromQ) & " AND [" & Parameter & "] IS NOT Null ORDER BY" & Table & ".[Date]" & IIf(HasD, "," & Table & ".DepthF," & Table & ".DepthT", "")), True)
         ' Interop calls run under en-US. The caller's culture is kept in LC and restored at PrEnd,
         ' also after an error.
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
@@ -190,9 +190,7 @@ Public Class fStatisticA
             .Cells(1, 1) = "Project Name"
             .Cells(1, IIf(HasS, 3, 2)) = "Date"
             .Cells(1, SCell) = Parameter
-            ' Row 2 takes the part of the node Name after its first space. With no space, InStr
-            ' returns 0 and the whole Name is used.
-            .Cells(2, SCell) = Mid(tvP.SelectedNode.Name, InStr(tvP.SelectedNode.Name, " ") + 1)
+            .Cells(2, SCell) = Mid(tvP.SelectedNode.Name, 4)
             If HasS Then .Cells(1, 2) = "Station Name"
             If HasD Then
                 .Cells(1, SCell - 2) = "From Depth"

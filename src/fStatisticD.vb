@@ -261,9 +261,7 @@ Public Class fStatisticD
         ExcelSheet.Cells(1, 1) = "Project Name"
         ExcelSheet.Cells(1, IIf(HasS, 3, 2)) = "Date"
         ExcelSheet.Cells(1, StatsColumnA) = Parameter
-        ' The second header row takes the node name after its first space, so "ab cd" gives "cd".
-        ' A name without a space is written whole.
-        ExcelSheet.Cells(2, StatsColumnA) = Mid(tvP.SelectedNode.Name, InStr(tvP.SelectedNode.Name, " ") + 1)
+        ExcelSheet.Cells(2, StatsColumnA) = Mid(tvP.SelectedNode.Name, 4)
         'Tulis lokasi
         If HasS Then
             ExcelSheet.Cells(1, 2) = "Station Name"

@@ -191,7 +191,70 @@ Public Class ExcelTests
             Assert.Equal(Points, Enumerable.Range(3, Points.Length).Select(Function(R) S.Cells(R, 3).Text & " " & S.Cells(R, 4).Text).ToArray())
             Assert.Equal({"0 5", "1 3.5"}, Points)
             Assert.Equal(F.Graph.ChartGroups(0).ChartData(0).Label, S.Cells("A3").Text)
+            Assert.Equal("°C", S.Cells("D2").Text)
             Assert.Equal(1, CType(P.Workbook.Worksheets("Graph"), ExcelChartsheet).Chart.Series.Count)
+        End Using
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Statistic > Descriptive (J30) > Export: the parameter's unit under its name.</summary>
+    <Fact>
+    Public Sub DescriptiveStatisticsExportWritesTheUnit()
+        FiveValues("DescriptiveExport")
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Descriptive-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        CType(MainWindow().rStatistic.Items(0).View, ToolStripItem).PerformClick()
+        Dim F As fStatisticD = MyProject.Forms.fStatisticD
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.bView.PerformClick()
+        Watch(Function(D) Choose(D, File))
+        F.bExport.PerformClick()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets(1)
+            Assert.Equal({"Temperature", "°C"}, {S.Cells("F1").Text, S.Cells("F2").Text})
+        End Using
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Statistic > Average (J31) > Export of a station category: each row names its project.</summary>
+    <Fact>
+    Public Sub AverageExportOfAStationCategoryNamesTheProject()
+        FiveValues("AverageExport")
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Average-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        CType(MainWindow().rStatistic.Items(1).View, ToolStripItem).PerformClick()
+        Dim F As fStatisticA = MyProject.Forms.fStatisticA
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.bView.PerformClick()
+        Watch(Function(D) Choose(D, File))
+        F.bExport.PerformClick()
+        Assert.Equal({"Exporting statistic finished."}, Messages)
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Statistic")
+            Assert.Equal({"Lake A", "°C"}, {S.Cells("A3").Text, S.Cells("F2").Text})
+        End Using
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Graph > Profile (J19) > Export with a second parameter: each parameter's unit under its name.</summary>
+    <Fact>
+    Public Sub ProfileExportWritesTheUnitOfTheSecondParameter()
+        FiveValues("ProfileExport")
+        Execute("INSERT INTO CategoryD VALUES (1, 0, 'Oxygen', 0, 'mg/L', 0, 0, 0, 'G', Null)")
+        Execute("ALTER TABLE Field ADD COLUMN Oxygen Double, [Oxygen<] YesNo")
+        Execute("UPDATE Field SET Oxygen = 9")
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Profile-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        GraphTests2.OpenGraph(MainWindow(), "Profile")
+        Dim F As fGraphP = MyProject.Forms.fGraphP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        F.lsParameter2.SelectedIndex = 2
+        F.bView.PerformClick()
+        Watch(Function(D) Choose(D, File))
+        F.bExport.PerformClick()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Data")
+            Assert.Equal({"Temperature °C", "Oxygen mg/L"}, {S.Cells("B1").Text & " " & S.Cells("B2").Text, S.Cells("C1").Text & " " & S.Cells("C2").Text})
         End Using
         F.bClose.PerformClick()
     End Sub
