@@ -89,10 +89,10 @@ Public Class fGraphCS
         rProgress.Value = 0
         ' Disabling the controls also clears Cancel, so an earlier Escape does not stop this run.
         Enable(False)
-        For I = 1 To DT.Rows.Count - 1
-            ' A station/date group is written out when the station or date changes, or on reaching
-            ' the final row.
-            If iProject <> DT.Rows(I)("StationID") Or iDate <> DT.Rows(I)("Date") Or I = DT.Rows.Count - 1 Then
+        For I = 1 To DT.Rows.Count
+            ' A station/date group is written out when the station or date changes, or after the
+            ' final row.
+            If I = DT.Rows.Count OrElse iProject <> DT.Rows(I)("StationID") OrElse iDate <> DT.Rows(I)("Date") Then
                 ' A top found with no bottom yet takes the previous row's depth as bottom, kept at
                 ' least 1 below the top; e.g. top 4.5 and previous depth 5 give bottom 5.5.
                 If iDepthF > 0 And iDepthT = 0 Then
@@ -103,6 +103,7 @@ Public Class fGraphCS
                                 iProject & "," & DateToS(iDate) & ", " & _
                                 Replace(CStr(iDepthF), ",", ".") & ", " & _
                                 Replace(CStr(iDepthT), ",", ".") & ")")
+                If I = DT.Rows.Count Then Exit For
                 iProject = DT.Rows(I)("StationID")
                 iDate = DT.Rows(I)("Date")
                 iDepthF = 0

@@ -218,13 +218,16 @@ Public Class GraphTests3
         Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
         Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 1, ""S2"")")
         ' June: the temperature falls by more than 1 °C from 3 m and levels out (under 0.25 °C) after
-        ' 5 m. July: isothermal.
+        ' 5 m. July: isothermal. August, the last profile: the drop comes at its deepest sample.
         Dim ID = 0
         For Each T In {20, 20, 19.8, 18, 14, 10, 9.9, 9.8}
             AddField(ID + 1, 1, #6/1/2021#, ID, T) : ID += 1
         Next
         For Each T In {15, 15, 14.8, 14.9}
             AddField(ID + 1, 1, #7/1/2021#, ID - 8, T) : ID += 1
+        Next
+        For Each T In {19, 19, 19, 19, 17}
+            AddField(ID + 1, 1, #8/1/2021#, ID - 12, T) : ID += 1
         Next
         ' An adjusted row of S1 that the calculation replaces, and one of S2 (not selected) that stays.
         AddMetalimnion(1, #6/1/2021#, 1, 2)
@@ -242,6 +245,6 @@ Public Class GraphTests3
         Assert.Equal(2, Messages.Count)
         Assert.StartsWith("Warning!!!", Messages(0))
         Assert.Equal("Calculating stratification finished.", Messages(1))
-        Assert.Equal({"1 2021-06-01 3 5", "1 2021-07-01 0 0", "2 2021-06-01 2 4"}, Metalimnion())
+        Assert.Equal({"1 2021-06-01 3 5", "1 2021-07-01 0 0", "1 2021-08-01 4 5", "2 2021-06-01 2 4"}, Metalimnion())
     End Sub
 End Class
