@@ -61,6 +61,7 @@ Public Class fDataS
             Exit Sub
         End If
         Dim CT As String, TN As TreeNode
+        fSet.Text = "Station"
         For I = 0 To DTS.Rows.Count - 1
             With DTS.Rows(I)
                 ' DTS is ordered by project name then station name, so a new project node starts

@@ -86,9 +86,9 @@ Public Class fProjectT
 
     Private Sub gData_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles gData.BeforeColUpdate
         Dim S As String
-        If gData.Col <> 2 Then Exit Sub
-        S = Trim(UCase(gData.Columns("Name").Text))
-        gData.Columns("Name").Text = S
+        If gData.Col <> 3 Then Exit Sub
+        S = Trim(UCase(gData.Columns("Column").Text))
+        gData.Columns("Column").Text = S
         If S = "" Then Exit Sub
 
         If gDataC.Columns("ColumnS").Text = S Or gDataC.Columns("ColumnD").Text = S Or gDataC.Columns("ColumnDpF").Text = S Or gDataC.Columns("ColumnDpT").Text = S Then

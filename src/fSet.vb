@@ -20,7 +20,8 @@ Public Class fSet
             Exit Sub
         End If
 
-        Dim vID As Integer, vValue As String
+        ' Data > Stratification has no ID column, so its project and station sit one column left.
+        Dim vID As Integer, vValue As String, vCol As Integer = IIf(gSet.Columns(0).DataField = "ProjectID", 0, 1)
 
         If Me.Text = "Station" Then
             ' A station takes its ID from its parent node.
@@ -33,10 +34,10 @@ Public Class fSet
 
         For I = gSet.SelectedRows.Count - 1 To 0 Step -1
             gSet.Row = gSet.SelectedRows(I)
-            ' Parameter writes columns 6 and 7; the other modes write 1 and 2.
-            gSet.Columns(IIf(Me.Text = "Parameter", 6, 1)).Value = vID
+            ' Parameter writes columns 6 and 7; the other modes write vCol and the next.
+            gSet.Columns(IIf(Me.Text = "Parameter", 6, vCol)).Value = vID
             If Me.Text <> "Project" Then
-                gSet.Columns(IIf(Me.Text = "Parameter", 7, 2)).Value = vValue
+                gSet.Columns(IIf(Me.Text = "Parameter", 7, vCol + 1)).Value = vValue
             End If
         Next I
 

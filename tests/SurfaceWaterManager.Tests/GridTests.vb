@@ -199,6 +199,54 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Data > Stratification (J15): Set Station asks for a station and gives it to the selected rows.</summary>
+    <Fact>
+    Public Sub StratificationSetStationChangesTheSelectedRows()
+        Dim Main As fMain = NewDatabase("StratificationSet")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""River B"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (3, 2, ""S3"")")
+        For M = 3 To 5
+            Execute("INSERT INTO Metalimnion VALUES (1, 1, " & DateToS(DateSerial(2020, M, 5)) & ", 1, 2)")
+        Next
+        Main.GetData()
+        Click(Main.rData, 0)
+        Dim F As fDataS = MyProject.Forms.fDataS
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        View(F.gData).Rows(0).Selected = True
+        View(F.gData).Rows(2).Selected = True
+        Dim Title As String = Nothing
+        Watch(Function(Dialog)
+                  Dim S As fSet = Dialog
+                  Title = S.lTitle.Text
+                  S.TV.SelectedNode = S.TV.Nodes(1).Nodes(0)
+                  S.bOk.PerformClick()
+                  Return True
+              End Function)
+        F.bSet.PerformClick()
+        Press(F.bSave)
+        Assert.Equal("Please select station for selected data", Title)
+        Assert.Equal({"3 2020-03-05", "1 2020-04-05", "3 2020-05-05"}, Query("SELECT StationID, [Date] FROM Metalimnion ORDER BY [Date]").Rows.Cast(Of DataRow).
+            Select(Function(R) $"{R(0)} {CDate(R(1)):yyyy-MM-dd}").ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Project > Template (J11): a parameter's column letter already in use is refused.</summary>
+    <Fact>
+    Public Sub TemplateRefusesALetterInUse()
+        Dim Main As fMain = NewDatabase("Letters")
+        Execute("INSERT INTO CategoryD VALUES (1, 0, 'Oxygen', 0, 'mg/L', 0, 0, 0, 'G', Null)")
+        Click(Main.rProjectT)
+        Dim F As fProjectT = MyProject.Forms.fProjectT
+        Watch()
+        TypeIn(F.gData, 1, "Column", "f")
+        Assert.Equal({"Column 'F' is already used."}, Messages)
+        Assert.Equal("G", CType(F.gData.DataSource, DataTable).Rows(1)("Column"))
+        F.bClose.PerformClick()
+    End Sub
+
     ''' <summary>Graph > Color Profile (J28): a station colour picked is saved.</summary>
     <Fact>
     Public Sub StationColourPickedIsSaved()
