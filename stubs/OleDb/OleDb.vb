@@ -29,6 +29,7 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbCommand
         Public Property CommandText As String
         Public Property Connection As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New(CommandText As String, Connection As OleDbConnection)
             Me.CommandText = CommandText
@@ -37,8 +38,21 @@ Namespace Global.System.Data.OleDb
 
         Public Function ExecuteNonQuery() As Integer
             If Connection Is Nothing OrElse Connection.Db Is Nothing Then Throw New InvalidOperationException("ExecuteNonQuery requires an open and available Connection. The connection's current state is closed.")
-            Return SqliteStandIn.Store.Execute(Connection.Db, CommandText, Dialect.Jet)
+            Return SqliteStandIn.Store.Execute(Connection.Db, CommandText, Dialect.Jet, Parameters.Values)
         End Function
+    End Class
+
+    ''' <summary>The values of the command's ? placeholders, in order (Jet binds them by position, not by name).</summary>
+    Public Class OleDbParameterCollection
+        Friend ReadOnly Values As New List(Of Object)
+
+        Public Sub AddWithValue(ParameterName As String, Value As Object)
+            Values.Add(Value)
+        End Sub
+
+        Public Sub Clear()
+            Values.Clear()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
@@ -53,7 +67,7 @@ Namespace Global.System.Data.OleDb
             Dim C = SelectCommand.Connection, Opened = C.Db Is Nothing
             If Opened Then C.Open()
             Try
-                Return SqliteStandIn.Store.Fill(C.Db, SelectCommand.CommandText, Dialect.Jet, DataTable)
+                Return SqliteStandIn.Store.Fill(C.Db, SelectCommand.CommandText, Dialect.Jet, DataTable, SelectCommand.Parameters.Values)
             Finally
                 If Opened Then C.Close()
             End Try

@@ -203,6 +203,8 @@ Namespace Global.SqliteStandIn
                     R.Add(Group(Expr(Nx.Kids.GetRange(2, Nx.Kids.Count - 2)))) : I += 1
                 ElseIf Dl = Dialect.Oracle AndAlso T.IsWord("to_date") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "G"c AndAlso Nx.Kids.Count > 0 AndAlso Nx.Kids(0).Kind = "S"c Then
                     R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(ParseDate(Nx.Kids(0).Text.Replace("-", "/")))}) : I += 1
+                ElseIf Dl = Dialect.Oracle AndAlso T.IsP(":") AndAlso Nx IsNot Nothing AndAlso Nx.Kind = "W"c AndAlso Nx.Lead = "" Then
+                    R.Add(New Tok With {.Kind = "P"c, .Lead = T.Lead, .Text = "?"}) : I += 1 ' :name binds by position, as OracleCommand does by default
                 ElseIf Dl = Dialect.Oracle AndAlso T.IsWord("SysDate") Then
                     R.Add(New Tok With {.Kind = "W"c, .Lead = T.Lead, .Text = DateLiteral(Date.Now)})
                 ElseIf T.IsP("/") Then
@@ -436,16 +438,25 @@ Namespace Global.SqliteStandIn
             Return ""
         End Function
 
-        Function Execute(C As SqliteConnection, Sql As String, Dl As Dialect) As Integer
+        Function Execute(C As SqliteConnection, Sql As String, Dl As Dialect, Values As List(Of Object)) As Integer
             Dim Tr As New Translator(Dl), Target As String = Nothing, N As Integer
             Dim Src = Tr.SelectInto(Sql, Target)
             If Src IsNot Nothing Then Return SelectInto(C, Tr, Src, Target)
             For Each S In Tr.Statements(Sql)
-                Using Cmd As New SqliteCommand(S, C)
+                Using Cmd = Command(S, C, Values)
                     N += Math.Max(Cmd.ExecuteNonQuery(), 0)
                 End Using
             Next
             Return N
+        End Function
+
+        ''' <summary>A command with the values of its ? placeholders, bound by position; dates as the text they are kept as.</summary>
+        Private Function Command(S As String, C As SqliteConnection, Values As List(Of Object)) As SqliteCommand
+            Dim Cmd As New SqliteCommand(S, C)
+            For Each V In Values
+                Cmd.Parameters.Add(New SqliteParameter With {.Value = If(TypeOf V Is Date, CDate(V).ToString(DateFormat, CultureInfo.InvariantCulture), V)})
+            Next
+            Return Cmd
         End Function
 
         ''' <summary>Jet's make-table query: a new table with the columns and types of the result, no key.</summary>
@@ -527,13 +538,13 @@ Namespace Global.SqliteStandIn
         End Function
 
         ''' <summary>DbDataAdapter.Fill: rows of the query added to DT, columns added as needed.</summary>
-        Function Fill(C As SqliteConnection, Sql As String, Dl As Dialect, DT As DataTable) As Integer
+        Function Fill(C As SqliteConnection, Sql As String, Dl As Dialect, DT As DataTable, Values As List(Of Object)) As Integer
             Dim Tr As New Translator(Dl)
             Dim S = Tr.Statements(Sql)(0)
             Dim Items = Translator.SelectItems(Tokenize(Sql, Dl))
             Dim Rows As New List(Of Object())
             Dim Names As New List(Of String), Types As New List(Of Type)
-            Using Cmd As New SqliteCommand(S, C), Rd = Cmd.ExecuteReader()
+            Using Cmd = Command(S, C, Values), Rd = Cmd.ExecuteReader()
                 Dim N = Rd.FieldCount
                 For I = 0 To N - 1
                     Names.Add(Rd.GetName(I))

@@ -46,6 +46,7 @@ Namespace Global.Oracle.DataAccess.Client
     Public Class OracleCommand
         Public Property CommandText As String
         Public Property Connection As OracleConnection
+        Public ReadOnly Property Parameters As New OracleParameterCollection
 
         Public Sub New(CommandText As String, Connection As OracleConnection)
             Me.CommandText = CommandText
@@ -54,8 +55,21 @@ Namespace Global.Oracle.DataAccess.Client
 
         Public Function ExecuteNonQuery() As Integer
             If Connection Is Nothing OrElse Connection.Db Is Nothing Then Throw New InvalidOperationException("Connection must be open for this operation")
-            Return Store.Execute(Connection.Db, CommandText, Dialect.Oracle)
+            Return Store.Execute(Connection.Db, CommandText, Dialect.Oracle, Parameters.Values)
         End Function
+    End Class
+
+    ''' <summary>The values of the command's :name placeholders, in order (bound by position, as BindByName False does).</summary>
+    Public Class OracleParameterCollection
+        Friend ReadOnly Values As New List(Of Object)
+
+        Public Sub Add(ParameterName As String, Value As Object)
+            Values.Add(Value)
+        End Sub
+
+        Public Sub Clear()
+            Values.Clear()
+        End Sub
     End Class
 
     Public Class OracleDataAdapter
@@ -70,7 +84,7 @@ Namespace Global.Oracle.DataAccess.Client
             Dim C = SelectCommand.Connection, Opened = C.Db Is Nothing
             If Opened Then C.Open()
             Try
-                Return Store.Fill(C.Db, SelectCommand.CommandText, Dialect.Oracle, DataTable)
+                Return Store.Fill(C.Db, SelectCommand.CommandText, Dialect.Oracle, DataTable, SelectCommand.Parameters.Values)
             Finally
                 If Opened Then C.Close()
             End Try
