@@ -92,17 +92,26 @@ Module mFunction
         ' a new file.
         If IO.File.Exists(FileName) Then IO.File.Delete(FileName)
     End Function
-    Public Function GetData(ByVal DT As DataTable, ByVal CT As String, Optional ByVal Reset As Boolean = True) As Integer
+    Public Function GetData(ByVal DT As DataTable, ByVal CT As String, Optional ByVal Reset As Boolean = True, Optional ByVal P() As Object = Nothing) As Integer
         'Fill A DataTable
+        Dim I As Integer
         If Reset Then DT.Reset() Else DT.Clear()
+        If P Is Nothing Then P = {}
 
+        ' P holds the values of the ? placeholders of CT, in order.
         If DBType = 0 Then
             DBA.SelectCommand.CommandText = CT
+            DBA.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : DBA.SelectCommand.Parameters.AddWithValue("P" & I, P(I)) : Next
             DBA.Fill(DT)
         ElseIf DBType = 1 Then
+            DBAS.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : CT = Replace(CT, "?", "@P" & I, 1, 1) : DBAS.SelectCommand.Parameters.AddWithValue("@P" & I, P(I)) : Next
             DBAS.SelectCommand.CommandText = CT
             DBAS.Fill(DT)
         Else
+            DBAO.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : CT = Replace(CT, "?", ":P" & I, 1, 1) : DBAO.SelectCommand.Parameters.Add("P" & I, P(I)) : Next
             DBAO.SelectCommand.CommandText = CT
             DBAO.Fill(DT)
         End If

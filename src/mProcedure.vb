@@ -114,15 +114,22 @@ Module mProcedure
         End With
     End Sub
 
-    Public Sub ExecuteQuery(CT As String)
+    Public Sub ExecuteQuery(CT As String, ParamArray P() As Object)
+        Dim I As Integer
+
+        ' P holds the values of the ? placeholders of CT, in order.
         If DBType = 0 Then
             DBA.SelectCommand.CommandText = CT
+            DBA.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : DBA.SelectCommand.Parameters.AddWithValue("P" & I, P(I)) : Next
 
             DBA.SelectCommand.ExecuteNonQuery()
         ElseIf DBType = 1 Then
             CT = Replace(CT, "DELETE * FROM", "DELETE FROM")
             CT = Replace(CT, "= True", "= 1")
             CT = Replace(CT, "= False", "= 0")
+            DBAS.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : CT = Replace(CT, "?", "@P" & I, 1, 1) : DBAS.SelectCommand.Parameters.AddWithValue("@P" & I, P(I)) : Next
 
             DBAS.SelectCommand.CommandText = CT
 
@@ -131,6 +138,8 @@ Module mProcedure
             CT = Replace(CT, "DELETE * FROM", "DELETE FROM")
             CT = Replace(CT, "= True", "= 1")
             CT = Replace(CT, "= False", "= 0")
+            DBAO.SelectCommand.Parameters.Clear()
+            For I = 0 To UBound(P) : CT = Replace(CT, "?", ":P" & I, 1, 1) : DBAO.SelectCommand.Parameters.Add("P" & I, P(I)) : Next
 
             DBAO.SelectCommand.CommandText = CT
 
