@@ -128,7 +128,7 @@ PrErr:
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, Nothing, Nothing, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
         Unit = Mid(tvP.SelectedNode.Name, 4)
         ' The limit is the parameter's LimitH (in its own unit); 0 or none draws no limit line.
-        GetData(DTC, "SELECT Name, LimitH FROM CategoryD WHERE CategoryID = " & CategoryID, True)
+        GetData(DTC, "SELECT Name, LimitH FROM CategoryD WHERE CategoryID = ?", True, {CategoryID})
         For I = 0 To DTC.Rows.Count - 1
             If DTC.Rows(I)("Name") = Parameter Then Limit = Val(DTC.Rows(I)("LimitH") & "")
         Next

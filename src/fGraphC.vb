@@ -210,7 +210,7 @@ L1:
     Private Sub bSaveColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSaveColor.Click
         ConnectionOpen()
         For S As Integer = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
-            ExecuteQuery(QSQL("UPDATE Station SET Color = " & C(S).ToArgb & " WHERE ID = " & CInt(Graph.ChartGroups(0).ChartData(S).Tag)))
+            ExecuteQuery("UPDATE Station SET Color = ? WHERE ID = ?", C(S).ToArgb, CInt(Graph.ChartGroups(0).ChartData(S).Tag))
         Next
         ConnectionClose()
     End Sub

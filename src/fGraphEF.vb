@@ -20,10 +20,10 @@ Public Class fGraphEF
 
     Private Sub fGraphEF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Tag names both the category and its parameter, as in fReportEF_Load.
-        GetData(DT, QSQL("SELECT * FROM Category WHERE Name = """ & Tag & """"), True)
+        GetData(DT, "SELECT * FROM Category WHERE Name = ?", True, {Tag})
         CategoryID = CInt(DT.Rows(0).Item("ID")) : HasS = CStr(DT.Rows(0).Item("ColumnS") & "") <> ""
         Table = " [" & Tag & "]"
-        GetData(DT, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = """ & Tag & """ AND CategoryID = " & CategoryID), True)
+        GetData(DT, "SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ? AND CategoryID = ?", True, {Tag, CategoryID})
         Unit = DT.Rows(0).Item("Unit") & ""
         AddLabel("Y", Tag & " (" & Unit & ")", 12, 150).Style.Rotation = RotationEnum.Rotate270
         Graph.ChartLabels("Y").Compass = CompassEnum.South

@@ -161,8 +161,8 @@ Partial Public Class fGraphP
         ' The row of the station and date shown is replaced with the adjusted depths, with the
         ' statements of fDataS (delete) and fGraphCS (insert).
         ConnectionOpen()
-        ExecuteQuery("DELETE * FROM Metalimnion WHERE StationID = " & Mid(TN.Parent.Name, 2) & " AND" & QSign("Date") & " =" & DateToS(CDate(TN.Text)))
-        ExecuteQuery("INSERT INTO Metalimnion VALUES (Null, " & Mid(TN.Parent.Name, 2) & "," & DateToS(CDate(TN.Text)) & ", " & Replace(CStr(D1), ",", ".") & ", " & Replace(CStr(D2), ",", ".") & ")")
+        ExecuteQuery("DELETE * FROM Metalimnion WHERE StationID = ? AND" & QSign("Date") & " = ?", CInt(Mid(TN.Parent.Name, 2)), CDate(TN.Text))
+        ExecuteQuery("INSERT INTO Metalimnion VALUES (Null, ?, ?, ?, ?)", CInt(Mid(TN.Parent.Name, 2)), CDate(TN.Text), D1, D2)
         ConnectionClose()
         MsgBox("Saving adjusted stratification finished.", MsgBoxStyle.Information)
     End Sub
