@@ -8,7 +8,6 @@ Public Class fDatabaseF
     End Sub
     '========== CODING FORM ==========
     Private Sub fDatabaseF_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        fMain.GetData()
         DTP.Dispose()
         DTC.Dispose()
         Me.Dispose()

@@ -486,16 +486,6 @@ Namespace C1.Win.C1Chart
             Return New PointF(CSng(P.X + FX * P.Width), CSng(P.Bottom - FY * P.Height))
         End Function
 
-        Friend Sub FromPixel(PX As Integer, PY As Integer, ByRef X As Double, ByRef Y As Double)
-            Dim P As Rectangle = ChartArea.PlotArea.Rect
-            Dim AX = ChartArea.AxisX, AY = ChartArea.AxisY
-            Dim FX As Double = (PX - P.X) / Math.Max(1, P.Width), FY As Double = (P.Bottom - PY) / Math.Max(1, P.Height)
-            If AX.Reversed Then FX = 1 - FX
-            If AY.Reversed Then FY = 1 - FY
-            X = AX.ShownMin + FX * (AX.ShownMax - AX.ShownMin)
-            Y = AY.ShownMin + FY * (AY.ShownMax - AY.ShownMin)
-        End Sub
-
         '------------------------------------------------------------ drawing
         Private Sub Render(G As Graphics)
             EnsureLayout()

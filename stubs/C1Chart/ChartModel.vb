@@ -312,12 +312,6 @@ Namespace C1.Win.C1Chart
             Dim P As PointF = Chart.ToPixel(x, y)
             px = CInt(Math.Round(P.X)) : py = CInt(Math.Round(P.Y))
         End Sub
-
-        ' Data values at a pixel position in the control, from the last layout.
-        Public Sub CoordToDataCoord(px As Integer, py As Integer, ByRef x As Double, ByRef y As Double)
-            Chart.EnsureLayout()
-            Chart.FromPixel(px, py, x, y)
-        End Sub
     End Class
 
     Public Class ChartGroupsCollection
@@ -326,12 +320,6 @@ Namespace C1.Win.C1Chart
         Default Public ReadOnly Property Item(index As Integer) As ChartGroup
             Get
                 Return Groups(index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Group0 As ChartGroup
-            Get
-                Return Groups(0)
             End Get
         End Property
     End Class

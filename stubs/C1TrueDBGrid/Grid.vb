@@ -730,7 +730,7 @@ Namespace C1.Win.C1TrueDBGrid
             _rowColPending = False
             Dim r = Dgv.CurrentCellAddress.Y, c = Dgv.CurrentCellAddress.X
             If r < 0 OrElse (r = _lastRow AndAlso c = _lastCol) Then Return
-            Dim e As New RowColChangeEventArgs(_lastRow, _lastCol)
+            Dim e As New RowColChangeEventArgs
             _lastRow = r : _lastCol = c
             RaiseEvent RowColChange(Me, e)
         End Sub
@@ -811,7 +811,7 @@ Namespace C1.Win.C1TrueDBGrid
             _pendingCol = colIndex : _pendingRow = row
             Dgv.InEvent += 1
             Try
-                Dim ev As New BeforeColUpdateEventArgs(col.Display, colIndex, old)
+                Dim ev As New BeforeColUpdateEventArgs(col.Display, colIndex)
                 RaiseEvent BeforeColUpdate(Me, ev)
                 _pendingCancel = ev.Cancel
             Finally

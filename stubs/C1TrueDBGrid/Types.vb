@@ -67,9 +67,8 @@ Namespace C1.Win.C1TrueDBGrid
         Public Property Cancel As Boolean
         Public Property ColIndex As Integer
         Public Property Column As C1DisplayColumn
-        Public Property OldValue As Object
-        Public Sub New(col As C1DisplayColumn, index As Integer, old As Object)
-            Column = col : ColIndex = index : OldValue = old
+        Public Sub New(col As C1DisplayColumn, index As Integer)
+            Column = col : ColIndex = index
         End Sub
     End Class
 
@@ -94,11 +93,6 @@ Namespace C1.Win.C1TrueDBGrid
 
     Public Class RowColChangeEventArgs
         Inherits EventArgs
-        Public Property LastRow As Integer
-        Public Property LastCol As Integer
-        Public Sub New(lastRow As Integer, lastCol As Integer)
-            Me.LastRow = lastRow : Me.LastCol = lastCol
-        End Sub
     End Class
 
     ' Row is the index of the row being painted; the handler fills CellStyle and the grid paints with it.

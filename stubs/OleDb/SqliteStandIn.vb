@@ -253,7 +253,7 @@ Namespace Global.SqliteStandIn
             Return R
         End Function
 
-        ''' <summary>Jet: DISTINCT, GROUP BY and UNION come back sorted; TOP n becomes LIMIT n. Applied at every depth.</summary>
+        ''' <summary>Jet: DISTINCT, GROUP BY and UNION come back sorted. Applied at every depth.</summary>
         Function Order(L As List(Of Tok)) As List(Of Tok)
             For Each T In L
                 If T.Kind = "G"c Then T.Kids = Order(T.Kids)
@@ -271,13 +271,6 @@ Namespace Global.SqliteStandIn
             For I = Starts(Starts.Count - 1) To L.Count - 2
                 If L(I).IsWord("ORDER") AndAlso L(I + 1).IsWord("BY") Then OrderAt = I
             Next
-            Dim Limit As String = Nothing
-            ' TOP n of the first member.
-            Dim P = 1
-            If P < L.Count AndAlso L(P).IsWord("DISTINCT", "ALL") Then P += 1
-            If P + 1 < L.Count AndAlso L(P).IsWord("TOP") AndAlso L(P + 1).Kind = "N"c AndAlso Not (P + 2 < L.Count AndAlso L(P + 2).IsWord("PERCENT")) Then
-                Limit = L(P + 1).Text : L.RemoveRange(P, 2)
-            End If
             If OrderAt < 0 Then
                 Dim Add As String = Nothing
                 Dim FirstEnd = If(Starts.Count > 1, IndexOfWord(L, 0, "UNION"), L.Count)
@@ -294,7 +287,6 @@ Namespace Global.SqliteStandIn
                 End If
                 If Add IsNot Nothing Then L.Add(W("ORDER")) : L.Add(W("BY")) : L.Add(W(Add))
             End If
-            If Limit IsNot Nothing Then L.Add(W("LIMIT")) : L.Add(W(Limit))
             Return L
         End Function
 
@@ -310,7 +302,6 @@ Namespace Global.SqliteStandIn
             If L.Count = 0 OrElse Not L(0).IsWord("SELECT") Then Return Nothing
             Dim P = 1
             If P < L.Count AndAlso L(P).IsWord("DISTINCT", "ALL", "DISTINCTROW") Then P += 1
-            If P + 1 < L.Count AndAlso L(P).IsWord("TOP") Then P += 2
             Dim E = IndexOfWord(L, P, "FROM", "INTO")
             If E < 0 Then E = L.Count
             Return SplitCommas(L.GetRange(P, E - P))
@@ -328,10 +319,6 @@ Namespace Global.SqliteStandIn
             Dim Decl = JetType(TypeName, Size)
             If Decl = "BIT" AndAlso Not RestText.Contains("NOT NULL") Then Decl &= " NOT NULL ON CONFLICT REPLACE"
             If Decl.StartsWith("BIT") AndAlso Not RestText.Contains("DEFAULT") Then Decl &= " DEFAULT 0"
-            If Decl.StartsWith("INTEGER PRIMARY KEY") Then
-                Dim K = IndexOfWord(Rest, 0, "PRIMARY")
-                If K >= 0 AndAlso K + 1 < Rest.Count AndAlso Rest(K + 1).IsWord("KEY") Then Rest.RemoveRange(K, 2)
-            End If
             R.Add(W(Decl, L(1).Lead))
             R.AddRange(Rest)
             Return R
@@ -352,7 +339,6 @@ Namespace Global.SqliteStandIn
                 Case "CURRENCY", "MONEY", "DECIMAL" : Return "DECIMAL"
                 Case "DATE", "DATETIME", "TIME", "TIMESTAMP" : Return "DATETIME"
                 Case "BIT", "YESNO", "LOGICAL", "LOGICAL1", "BOOLEAN" : Return "BIT"
-                Case "COUNTER", "AUTOINCREMENT", "IDENTITY" : Return "INTEGER PRIMARY KEY AUTOINCREMENT"
                 Case "" : Return ""
                 Case Else : Return "BLOB"
             End Select
@@ -376,7 +362,7 @@ Namespace Global.SqliteStandIn
                 G.Kids = NewKids
                 Dim S = Render(L)
                 ' Jet keeps a table in primary key order.
-                If Dl = Dialect.Jet AndAlso HasKey AndAlso Not S.ToUpperInvariant().Contains("AUTOINCREMENT") Then S &= " WITHOUT ROWID"
+                If Dl = Dialect.Jet AndAlso HasKey Then S &= " WITHOUT ROWID"
                 R.Add(S)
                 Return R
             End If
@@ -482,7 +468,7 @@ Namespace Global.SqliteStandIn
                 Case "TEXT", "LONGTEXT", "VARCHAR", "VARCHAR2", "NVARCHAR", "NVARCHAR2", "CHAR", "NCHAR", "CLOB", "NCLOB", "MEMO", "NOTE", "STRING" : Return GetType(String)
                 Case "TINYINT", "BYTE" : Return GetType(Byte)
                 Case "SMALLINT", "SHORT" : Return GetType(Short)
-                Case "INT", "INTEGER", "LONG", "COUNTER" : Return GetType(Integer)
+                Case "INT", "INTEGER", "LONG" : Return GetType(Integer)
                 Case "BIGINT" : Return GetType(Long)
                 Case "FLOAT4", "SINGLE" : Return GetType(Single)
                 Case "DOUBLE", "FLOAT", "REAL", "FLOAT8", "BINARY_DOUBLE", "BINARY_FLOAT" : Return GetType(Double)
