@@ -48,7 +48,9 @@ Public Class fActivationA
             My.Application.DoEvents()
         End If
 
-        If If(Online, KeyA.ActivateLicense(tKey.Text), KeyA.ActivateCode(tCode.Text)) Then
+        Dim Done As Boolean
+        If Online Then Done = KeyA.ActivateLicense(tKey.Text) Else Done = KeyA.ActivateCode(tCode.Text)
+        If Done Then
             MsgBox("Activation Complete.", MsgBoxStyle.Information)
             fMain.rActivationD.Enabled = KeyA.IsRegistered
             Me.Close()

@@ -122,8 +122,8 @@ PrErr:
         Call MsgBox(Err.Description) : Cancel = True : GoTo PrEnd
     End Sub
     Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
-        Dim Limit, CF, QF As Double, I As Integer, StationN As String, X As Single
-        Dim Series As New Dictionary(Of String, ChartDataSeries), Limits As New Dictionary(Of String, ChartDataSeries), S As ChartDataSeries
+        Dim Limit, CF, QF As Double, I, J As Integer, StationN As String, X As Single
+        Dim Stations(-1) As String, S As ChartDataSeries
         ParameterC = DefaultColor
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, Nothing, Nothing, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
         Unit = Mid(tvP.SelectedNode.Name, 4)
@@ -161,26 +161,30 @@ PrErr:
                 If Limit > 0 Then .Item("Limit") = Math.Round(Limit * CF * .Item("Q") * QF * 86.4, 4)
                 ' One series per station (the parameter's colour, its own symbol), each with its limit line.
                 StationN = .Item("StationN") & ""
-                If Not Series.ContainsKey(StationN) Then
+                J = Array.IndexOf(Stations, StationN)
+                If J < 0 Then
+                    J = Stations.Length
+                    ReDim Preserve Stations(J)
+                    Stations(J) = StationN
                     S = Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
                     S.Label = StationN
                     S.FillStyle.Color1 = ParameterC
                     S.SymbolStyle.Color = ParameterC
-                    S.SymbolStyle.Shape = CType(Series.Count Mod 6 + 1, SymbolShapeEnum)
-                    Series(StationN) = S
+                    S.SymbolStyle.Shape = CType(J Mod 6 + 1, SymbolShapeEnum)
                     If Limit > 0 Then
                         S = Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
                         S.Label = "Limit (" & StationN & ")"
                         S.FillStyle.Color1 = MiscColor(12)
                         S.LineStyle.Pattern = LinePatternEnum.Dash
                         S.SymbolStyle.Shape = SymbolShapeEnum.None
-                        Limits(StationN) = S
                     End If
                 End If
                 ' x is the day count from the first date, as the graph forms place their points.
                 X = DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), CDate(.Item("Date")))
-                Series(StationN).PointData.Add(New PointF(X, .Item("Load")))
-                If Limit > 0 Then Limits(StationN).PointData.Add(New PointF(X, .Item("Limit")))
+                ' Each station's series, then its limit line when there is one.
+                If Limit > 0 Then J *= 2
+                Graph.ChartGroups(0).ChartData(J).PointData.Add(New PointF(X, .Item("Load")))
+                If Limit > 0 Then Graph.ChartGroups(0).ChartData(J + 1).PointData.Add(New PointF(X, .Item("Limit")))
             End With
         Next
         ViewTime(Graph, DT, lsTimeI, lsTimeI, False)

@@ -140,11 +140,11 @@ PrErr:
     ''' <summary>
     ''' The load per period through the checked stations of T (kg/day): for each station, the mean
     ''' of its daily loads on the dates of the period where concentration and flow were both
-    ''' measured, summed over the stations. Keys are "yyyy-MM" (month) or "yyyy" (year).
+    ''' measured, summed over the stations. Rows (Period, Load), Period "yyyy-MM" (month) or "yyyy" (year).
     ''' </summary>
-    Private Function Loads(ByVal T As TreeView, ByRef Station As String, ByVal Message As Boolean) As Dictionary(Of String, Double)
-        Dim CF, QF As Double, K As String, UnitQ As String, I As Integer
-        Dim Sum As New Dictionary(Of String, Double), N As New Dictionary(Of String, Integer), R As New Dictionary(Of String, Double)
+    Private Function Loads(ByVal T As TreeView, ByRef Station As String, ByVal Message As Boolean) As DataTable
+        Dim CF, QF As Double, K As String, UnitQ As String, I As Integer, Row As DataRow
+        Dim S As New DataTable, R As New DataTable
         If Not HasID(T, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, Nothing, Nothing, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Return Nothing
         Unit = Mid(tvP.SelectedNode.Name, 4)
         GetData(DTC, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ""Flow"" AND CategoryID = 3"), True)
@@ -156,38 +156,48 @@ PrErr:
         GetData(DTC, QSQL2("SELECT" & Table & ".StationID," & DateF1(0, Table) & ", Avg(" & ParameterQ & ") AS C, Avg(" & IIfQ("Flow.[Flow<] <> 0", "Flow.Flow / 2", "Flow.Flow") & ") AS Q" & _
             Replace(FromQ, " WHERE ", " INNER JOIN Flow ON" & Table & ".StationID = Flow.StationID AND" & Table & ".[Date] = Flow.[Date] WHERE ", 1, 1) & _
             " AND [" & Parameter & "] IS NOT Null AND Flow.Flow IS NOT Null GROUP BY" & Table & ".StationID," & DateF2(0, Table)), True)
+        ' Per period and station (K): the sum and the number of the daily loads.
+        S.Columns.Add("K") : S.Columns.Add("Period") : S.Columns.Add("Sum", GetType(Double)) : S.Columns.Add("N", GetType(Integer))
+        S.PrimaryKey = New DataColumn() {S.Columns("K")}
+        R.Columns.Add("Period") : R.Columns.Add("Load", GetType(Double))
+        R.PrimaryKey = New DataColumn() {R.Columns("Period")}
         For I = 0 To DTC.Rows.Count - 1
             With DTC.Rows(I)
-                K = Format(.Item("Year"), "0000") & IIf(IU = 0, "-" & Format(.Item("Month"), "00"), "") & "|" & .Item("StationID")
-                If Not Sum.ContainsKey(K) Then Sum(K) = 0 : N(K) = 0
+                K = Format(.Item("Year"), "0000") & IIf(IU = 0, "-" & Format(.Item("Month"), "00"), "")
+                Row = S.Rows.Find(K & "|" & .Item("StationID"))
+                If Row Is Nothing Then Row = S.Rows.Add(K & "|" & .Item("StationID"), K, 0, 0)
                 ' Load (kg/day) = C (mg/L = g/m³) x Q (m³/s) x 86400 s/day / 1000 g/kg = C x Q x 86.4.
-                Sum(K) += .Item("C") * CF * .Item("Q") * QF * 86.4
-                N(K) += 1
+                Row("Sum") += .Item("C") * CF * .Item("Q") * QF * 86.4
+                Row("N") += 1
             End With
         Next
-        For Each K In Sum.Keys
-            If Not R.ContainsKey(Split(K, "|")(0)) Then R(Split(K, "|")(0)) = 0
-            R(Split(K, "|")(0)) += Sum(K) / N(K)
+        For Each Row In S.Rows
+            If R.Rows.Find(Row("Period")) Is Nothing Then R.Rows.Add(Row("Period"), 0)
+            R.Rows.Find(Row("Period"))("Load") += Row("Sum") / Row("N")
         Next
         Return R
     End Function
     Public Sub ViewBalance(Optional ByVal Message As Boolean = False)
-        Dim LI, LO As Dictionary(Of String, Double), Keys As New List(Of String), I As Integer, S As ChartDataSeries, Row As DataRow
+        Dim LI, LO, P As DataTable, RI, RO As DataRow, K As String, I As Integer, S As ChartDataSeries, Row As DataRow
         IU = lsTimeU.SelectedIndex
         LI = Loads(TV, StationI, Message)
         If LI Is Nothing Then Exit Sub
         LO = Loads(TV2, StationO, Message)
         If LO Is Nothing Then Exit Sub
-        Keys.AddRange(LI.Keys.Union(LO.Keys).OrderBy(Function(X) X))
+        ' The periods of either side (Merge adds those of LO that LI lacks), in order.
+        P = LI.Copy()
+        P.Merge(LO)
         ' Retained = inflow - outflow, for the periods that have both; a side with no load in a
         ' period is left empty.
         DT.Rows.Clear()
-        For Each K In Keys
+        For Each Q As DataRow In P.Select("", "Period")
+            K = Q("Period")
+            RI = LI.Rows.Find(K) : RO = LO.Rows.Find(K)
             Row = DT.NewRow()
-            Row("Period") = If(IU = 0, MonthName(Val(Mid(K, 6)), True) & " " & Mid(K, 1, 4), K)
-            If LI.ContainsKey(K) Then Row("Inflow") = Math.Round(LI(K), 4)
-            If LO.ContainsKey(K) Then Row("Outflow") = Math.Round(LO(K), 4)
-            If LI.ContainsKey(K) And LO.ContainsKey(K) Then Row("Retained") = Math.Round(LI(K) - LO(K), 4)
+            If IU = 0 Then Row("Period") = MonthName(Val(Mid(K, 6)), True) & " " & Mid(K, 1, 4) Else Row("Period") = K
+            If RI IsNot Nothing Then Row("Inflow") = Math.Round(RI("Load"), 4)
+            If RO IsNot Nothing Then Row("Outflow") = Math.Round(RO("Load"), 4)
+            If RI IsNot Nothing And RO IsNot Nothing Then Row("Retained") = Math.Round(RI("Load") - RO("Load"), 4)
             DT.Rows.Add(Row)
         Next
         SetGrid(gData, DT)

@@ -10,7 +10,7 @@ Imports C1.Win.C1Chart
 Public Class fAnalysisT
     Private DT As New DataTable, DTC As New DataTable
     ' The station categories' parameters (ViewParameter) behind the three lists, in list order.
-    Private tvH As New TreeView, Nodes As New List(Of TreeNode)
+    Private tvH As New TreeView, Nodes(-1) As TreeNode
     Private Project, Station As String
 
 #Region " Form "
@@ -24,7 +24,8 @@ Public Class fAnalysisT
         ViewParameter(tvH, True, False)
         For Each T As TreeNode In tvH.Nodes
             For Each P As TreeNode In T.Nodes
-                Nodes.Add(P)
+                ReDim Preserve Nodes(Nodes.Length)
+                Nodes(Nodes.Length - 1) = P
                 lsSD.AddItem(P.Text & ";" & T.Text)
                 lsChl.AddItem(P.Text & ";" & T.Text)
                 lsTP.AddItem(P.Text & ";" & T.Text)
@@ -179,20 +180,26 @@ PrErr:
             Exit Sub
         End If
         ' One series per index and station: the index's colour, the station's symbol.
-        Dim Series As New Dictionary(Of String, ChartDataSeries), Stations As New List(Of String), S As ChartDataSeries, K As String
+        Dim Stations(-1) As String, S As ChartDataSeries, K As String
         For Each R As DataRow In DT.Rows
             K = "TSI (" & R("Index") & ") - " & R("StationN")
-            If Not Stations.Contains(R("StationN") & "") Then Stations.Add(R("StationN") & "")
-            If Not Series.ContainsKey(K) Then
+            If Array.IndexOf(Stations, R("StationN") & "") < 0 Then
+                ReDim Preserve Stations(Stations.Length)
+                Stations(Stations.Length - 1) = R("StationN") & ""
+            End If
+            S = Nothing
+            For Each X As ChartDataSeries In Graph.ChartGroups(0).ChartData.SeriesList
+                If X.Label = K Then S = X
+            Next
+            If S Is Nothing Then
                 S = Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
                 S.Label = K
                 S.FillStyle.Color1 = C(Array.IndexOf(Index, R("Index")))
                 S.SymbolStyle.Color = S.FillStyle.Color1
-                S.SymbolStyle.Shape = CType(Stations.IndexOf(R("StationN") & "") Mod 6 + 1, SymbolShapeEnum)
-                Series(K) = S
+                S.SymbolStyle.Shape = CType(Array.IndexOf(Stations, R("StationN") & "") Mod 6 + 1, SymbolShapeEnum)
             End If
             ' x is the day count from the first date, as the graph forms place their points.
-            Series(K).PointData.Add(New PointF(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), CDate(R("Date"))), R("TSI")))
+            S.PointData.Add(New PointF(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), CDate(R("Date"))), R("TSI")))
         Next
         With Graph.ChartArea.AxisY
             .Min = Math.Min(0, Math.Floor(DT.Compute("Min(TSI)", "") / 10) * 10)

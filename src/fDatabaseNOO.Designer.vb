@@ -106,7 +106,7 @@ Partial Class fDatabaseNOO
         Me.tSource.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
         Me.tSource.Size = New System.Drawing.Size(232, 22)
         Me.tSource.TabIndex = 0
-        Me.tSource.Tag = Nothing
+        Me.tSource.Tag = "data source"
         Me.tSource.TextDetached = True
         Me.tSource.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
         '
@@ -134,7 +134,7 @@ Partial Class fDatabaseNOO
         Me.tUser.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
         Me.tUser.Size = New System.Drawing.Size(232, 22)
         Me.tUser.TabIndex = 1
-        Me.tUser.Tag = Nothing
+        Me.tUser.Tag = "user name"
         Me.tUser.TextDetached = True
         Me.tUser.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
         '

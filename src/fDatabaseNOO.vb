@@ -18,8 +18,7 @@ Public Class fDatabaseNOO
     End Sub
 
     Private Sub bOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bOK.Click
-        If tSource.Text = "" Then MsgBox("Please define data source.", MsgBoxStyle.Exclamation) : tSource.Select() : Exit Sub
-        If tUser.Text = "" Then MsgBox("Please define user name.", MsgBoxStyle.Exclamation) : tUser.Select() : Exit Sub
+        If IsEmpty(tSource) OrElse IsEmpty(tUser) Then Exit Sub
         If Not Open And Not File.Exists(ApPath & "Template.XLSX") Then MsgBox("Can not find Template.XLSX", MsgBoxStyle.Exclamation) : Exit Sub
 
         Dim CS As New DbConnectionStringBuilder
@@ -43,7 +42,7 @@ Public Class fDatabaseNOO
             Try
                 ConnectionOpen()
                 For Each S As String In fDatabaseNOS.TemplateSQL()
-                    ExecuteQuery(S)
+                    ExecuteQuery(QSQL2(S))
                 Next
                 ConnectionClose()
                 Directory.CreateDirectory(DesktopPath) ' a desktop folder may be missing outside Windows

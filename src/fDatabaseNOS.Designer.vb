@@ -110,7 +110,7 @@ Partial Class fDatabaseNOS
         Me.tServer.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
         Me.tServer.Size = New System.Drawing.Size(232, 22)
         Me.tServer.TabIndex = 0
-        Me.tServer.Tag = Nothing
+        Me.tServer.Tag = "server name"
         Me.tServer.Text = "localhost"
         Me.tServer.TextDetached = True
         Me.tServer.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
@@ -139,7 +139,7 @@ Partial Class fDatabaseNOS
         Me.tDatabase.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
         Me.tDatabase.Size = New System.Drawing.Size(232, 22)
         Me.tDatabase.TabIndex = 1
-        Me.tDatabase.Tag = Nothing
+        Me.tDatabase.Tag = "database name"
         Me.tDatabase.TextDetached = True
         Me.tDatabase.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
         '
@@ -181,7 +181,7 @@ Partial Class fDatabaseNOS
         Me.tUser.Padding = New System.Windows.Forms.Padding(2, 2, 2, 1)
         Me.tUser.Size = New System.Drawing.Size(232, 22)
         Me.tUser.TabIndex = 3
-        Me.tUser.Tag = Nothing
+        Me.tUser.Tag = "user name"
         Me.tUser.TextDetached = True
         Me.tUser.VisualStyleBaseStyle = C1.Win.C1Input.VisualStyle.Office2007Blue
         '

@@ -17,9 +17,7 @@ Public Class fDatabaseNOS
     End Sub
 
     Private Sub bOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bOK.Click
-        If tServer.Text = "" Then MsgBox("Please define server name.", MsgBoxStyle.Exclamation) : tServer.Select() : Exit Sub
-        If tDatabase.Text = "" Then MsgBox("Please define database name.", MsgBoxStyle.Exclamation) : tDatabase.Select() : Exit Sub
-        If Not cWindows.Checked And tUser.Text = "" Then MsgBox("Please define user name.", MsgBoxStyle.Exclamation) : tUser.Select() : Exit Sub
+        If IsEmpty(tServer) OrElse IsEmpty(tDatabase) OrElse (Not cWindows.Checked AndAlso IsEmpty(tUser)) Then Exit Sub
         If Not Open And Not File.Exists(ApPath & "Template.XLSX") Then MsgBox("Can not find Template.XLSX", MsgBoxStyle.Exclamation) : Exit Sub
 
         Dim CS As New SqlConnectionStringBuilder
@@ -45,7 +43,7 @@ Public Class fDatabaseNOS
             If Not Open Then
                 ConnectionOpen()
                 For Each S As String In TemplateSQL()
-                    ExecuteQuery(S)
+                    ExecuteQuery(QSQL2(S))
                 Next
                 ConnectionClose()
                 Directory.CreateDirectory(DesktopPath) ' a desktop folder may be missing outside Windows
@@ -85,16 +83,15 @@ Public Class fDatabaseNOS
 
     ''' <summary>
     ''' The tables and rows of Template.MDB (src/Template.sql) in the types of the active server, DBType 1
-    ''' (MS SQL) or 2 (Oracle), as fProjectPr and fDatabasePr write them; [names] become "names" for Oracle.
+    ''' (MS SQL) or 2 (Oracle), as fProjectPr and fDatabasePr write them; QSQL2 makes [names] "names" for Oracle.
     ''' </summary>
-    Friend Shared Function TemplateSQL() As List(Of String)
+    Friend Shared Function TemplateSQL() As Collection
         Dim O As Boolean = (DBType = SvrType.MSOracle)
         Dim B As String = IIf(O, "number(3)", "tinyint")        ' Byte
         Dim N As String = IIf(O, "number(5)", "smallint")       ' Integer
         Dim L As String = IIf(O, "number(10)", "int")           ' Long
         Dim Y As String = IIf(O, "number(1) DEFAULT 0 NOT Null", "bit NOT Null DEFAULT 0") ' Yes/No
-        Dim T As Func(Of Integer, String) = Function(Size) IIf(O, "varchar2(", "nvarchar(") & Size & ")"
-        Dim S As New List(Of String) From {
+        Dim S As New Collection From {
             "CREATE TABLE Project (ID " & B & " PRIMARY KEY, Name " & T(50) & ", SurfaceName " & T(100) & ", Description " & T(4000) & ")",
             "CREATE TABLE Station (ID " & N & " PRIMARY KEY, ProjectID " & B & ", Name " & T(50) & ", X float, Y float, [Group] " & T(50) & ", Distance float, Color " & L & ")",
             "CREATE TABLE Category (ID " & B & " PRIMARY KEY, [Lock] " & Y & ", Name " & T(64) & ", ColumnS " & T(3) & ", ColumnD " & T(3) & ", ColumnDpF " & T(3) & ", ColumnDpT " & T(3) & ")",
@@ -124,6 +121,10 @@ Public Class fDatabaseNOS
             S.Add("INSERT INTO CategoryD VALUES (" & C(0) & ", " & C(10) & ", '" & C(6) & "', " & C(7) & ", '" & C(8) & "', 0, 0, 0, '" & C(9) & "', Null)")
             S.Add("CREATE TABLE [" & C(1) & "] (ID " & L & " PRIMARY KEY, ProjectID " & B & ", StationID " & N & ", [Date] date, DepthF real, DepthT real, [" & C(6) & "] float, [" & C(6) & "<] " & Y & ")")
         Next
-        Return S.Select(Function(Q) QSQL2(Q)).ToList()
+        Return S
+    End Function
+
+    Private Shared Function T(ByVal Size As Integer) As String
+        Return IIf(DBType = SvrType.MSOracle, "varchar2(", "nvarchar(") & Size & ")"
     End Function
 End Class

@@ -42,21 +42,28 @@ Public Class fStatisticH
 
         ' The values as fStatisticD reads them, a "<" value halved.
         GetData(DTV, QSQL2("SELECT Round(" & ParameterQ & ", 4) AS [" & Parameter & "]" & FromQ & " AND [" & Parameter & "] IS NOT Null"), True)
-        Dim V As Double() = DTV.Rows.Cast(Of DataRow).Select(Function(R) CDbl(R(0))).ToArray()
-        Dim N As Integer = V.Length, K As Integer, W As Double, Min As Double, Max As Double
+        Dim N As Integer = DTV.Rows.Count, K As Integer, W As Double, Min As Double, Max As Double, X As Double
 
         DT.Rows.Clear()
         Graph.ChartGroups(0).ChartData(0).PointData.Clear()
         Graph.ChartArea.AxisX.ValueLabels.Clear()
         If N > 0 Then
-            Min = V.Min() : Max = V.Max() : Mean = V.Average()
+            Min = DTV.Rows(0)(0) : Max = Min : Mean = 0
+            For I = 0 To N - 1
+                X = DTV.Rows(I)(0)
+                If X < Min Then Min = X
+                If X > Max Then Max = X
+                Mean += X
+            Next
+            Mean /= N
             K = CInt(Math.Ceiling(Math.Log(N, 2))) + 1
             If Max = Min Then K = 1
             W = (Max - Min) / K
             For I = 0 To K - 1
                 DT.Rows.Add(I + 1, Math.Round(Min + I * W, 4), Math.Round(IIf(I = K - 1, Max, Min + (I + 1) * W), 4), 0)
             Next
-            For Each X As Double In V
+            For Each R As DataRow In DTV.Rows
+                X = R(0)
                 ' The small allowance keeps a value on a class bound out of the class below it.
                 I = IIf(W = 0, 0, Math.Min(K - 1, CInt(Math.Floor((X - Min) / W + 0.000000001))))
                 DT.Rows(I)("Count") += 1

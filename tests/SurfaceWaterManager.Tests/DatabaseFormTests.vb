@@ -170,7 +170,7 @@ Public Class DatabaseFormTests
                 StillShown = F.Visible
                 F.bCancel.PerformClick()
             End Sub), Main.rDatabaseO, 1)
-        Assert.Equal({"Please define server name."}, Empty)
+        Assert.Equal({"Please type server name."}, Empty)
         Assert.Single(Failed)
         Assert.True(StillShown)
         Assert.Equal(SvrType.MSAccess, DBType)
@@ -238,7 +238,7 @@ Public Class DatabaseFormTests
                 F.tUser.Text = "scott"
                 F.bOK.PerformClick()
             End Sub, Step1), Main.rDatabaseN, 1, 2)
-        Assert.Equal({"Please define user name."}, Asked)
+        Assert.Equal({"Please type user name."}, Asked)
         Assert.Equal("New Database By Wizard: Step 1", Caption)
         Assert.Equal(SvrType.MSOracle, DBType)
     End Sub
