@@ -32,11 +32,6 @@ Public Class fGraphC
         mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, Nothing, bSaveColor, bClose)
     End Sub
 
-    ''' <summary>The start of the period of a row: its date, month or year (IU 0, 1, 2).</summary>
-    Private Function RowDate(ByVal R As DataRow) As Date
-        Return If(IU = 0, CDate(R("Date")), DateSerial(R("Year"), If(IU = 1, R("Month"), 1), 1))
-    End Function
-
     ''' <summary>
     ''' fReportC.CheckSeries: Series becomes the index of the station's series, a new one when the
     ''' station has none yet, coloured by Station.Color or else by the colour its position had.
@@ -73,7 +68,7 @@ Public Class fGraphC
         Graph.ChartGroups(0).ChartData.SeriesList.Clear()
         For I = 0 To RC
             CheckSeries(DT.Rows(I)("StationID"), DT.Rows(I)("StationN"))
-            If Not IsDBNull(DT.Rows(I)(Parameter)) Then Graph.ChartGroups(0).ChartData(Series).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), CSng(DT.Rows(I)(Parameter))))
+            If Not IsDBNull(DT.Rows(I)(Parameter)) Then Graph.ChartGroups(0).ChartData(Series).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0), IU), RowDate(DT.Rows(I), IU)), CSng(DT.Rows(I)(Parameter))))
         Next
         Series = -1
         Graph.Header.Text = Parameter & " Comparison"
@@ -146,8 +141,8 @@ Public Class fGraphC
         Next
         ' The rows come ordered by period, so each new period starts a new sheet row.
         For I = 0 To RC
-            If RowDate(DT.Rows(I)) <> D Then
-                D = RowDate(DT.Rows(I)) : R += 1
+            If RowDate(DT.Rows(I), IU) <> D Then
+                D = RowDate(DT.Rows(I), IU) : R += 1
                 WS.Cells(R, 1) = Format(D, "M-d-yyyy")
             End If
             For S As Integer = 0 To N - 1

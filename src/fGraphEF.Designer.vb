@@ -126,6 +126,10 @@ Partial Class fGraphEF
         Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
         Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
+        Me.Graph.PropBag = "<Chart><Legend Visible=""False"" />" & _
+            "<Label Name=""Y"" Text="""" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /><Label Name=""X"" Text="""" X=""150"" Y=""487"" />" & _
+            "<Label Name=""Project"" Text=""Project :"" X=""10"" Y=""45"" /><Label Name=""ProjectV"" Text="""" X=""100"" Y=""45"" />" & _
+            "<Label Name=""Station"" Text=""Station :"" X=""10"" Y=""62"" /><Label Name=""StationV"" Text="""" X=""100"" Y=""62"" /></Chart>"
         Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 51
         Me.Graph.Visible = False

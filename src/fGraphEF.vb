@@ -25,16 +25,11 @@ Public Class fGraphEF
         Table = " [" & Tag & "]"
         GetData(DT, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = """ & Tag & """ AND CategoryID = " & CategoryID), True)
         Unit = DT.Rows(0).Item("Unit") & ""
-        AddLabel("Y", Tag & " (" & Unit & ")", 12, 150).Style.Rotation = RotationEnum.Rotate270
-        Graph.ChartLabels("Y").Compass = CompassEnum.South
+        Graph.ChartLabels("Y").Text = Tag & " (" & Unit & ")"
         DT.Reset()
-        AddLabel("X", "", 150, 487)
-        AddLabel("Project", "Project :", 10, 45)
-        AddLabel("ProjectV", "", 100, 45)
-        AddLabel("Station", "Station :", 10, 62).Visible = HasS
-        AddLabel("StationV", "", 100, 62).Visible = HasS
+        Graph.ChartLabels("Station").Visible = HasS
+        Graph.ChartLabels("StationV").Visible = HasS
         Graph.Header.Text = Tag
-        Graph.Legend.Visible = False
         Graph.ChartArea.Location = New Point(0, IIf(HasS, 74, 57))
 
         If HasS Then
@@ -50,17 +45,6 @@ Public Class fGraphEF
         mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
     End Sub
 
-    Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
-        AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
-        AddLabel.Name = Name : AddLabel.Text = Text : AddLabel.Compass = CompassEnum.East
-        AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
-    End Function
-
-    ''' <summary>The start of the period of a row: its date, month or year (IU 0, 1, 2).</summary>
-    Private Function RowDate(ByVal R As DataRow) As Date
-        Return If(IU = 0, CDate(R("Date")), DateSerial(R("Year"), If(IU = 1, R("Month"), 1), 1))
-    End Function
-
     Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
         If Not HasID(TV, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, CategoryID, CStr(Tag), ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
 
@@ -75,7 +59,7 @@ Public Class fGraphEF
             .SymbolStyle.Color = ParameterC
             .PointData.Clear()
             For I = 0 To RC
-                If Not IsDBNull(DT.Rows(I).Item(Tag)) Then .PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), CSng(DT.Rows(I).Item(Tag))))
+                If Not IsDBNull(DT.Rows(I).Item(Tag)) Then .PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0), IU), RowDate(DT.Rows(I), IU)), CSng(DT.Rows(I).Item(Tag))))
             Next
         End With
         Graph.ChartLabels("ProjectV").Text = Project
@@ -128,7 +112,7 @@ Public Class fGraphEF
         WS.Cells(1, 2) = Tag
         WS.Cells(2, 2) = Unit
         For I = 0 To RC
-            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I)), "M-d-yyyy")
+            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I), IU), "M-d-yyyy")
             If Not IsDBNull(DT.Rows(I).Item(Tag)) Then WS.Cells(R, 2) = Replace(Math.Round(DT.Rows(I).Item(Tag), 4), ",", ".")
             My.Application.DoEvents()
             If Cancel Then GoTo L0

@@ -28,11 +28,6 @@ Public Class fGraphR
         mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, Nothing, Nothing, bClose)
     End Sub
 
-    ''' <summary>The start of the period of a row: its date, month or year (IU 0, 1, 2).</summary>
-    Private Function RowDate(ByVal R As DataRow) As Date
-        Return If(IU = 0, CDate(R("Date")), DateSerial(R("Year"), If(IU = 1, R("Month"), 1), 1))
-    End Function
-
     Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, 0, Parameter, ParameterQ, Nothing, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
 
@@ -50,8 +45,8 @@ Public Class fGraphR
             Next
             For I = 0 To RC
                 If Not IsDBNull(DT.Rows(I)("VMin")) Then
-                    .ChartData(0).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), DT.Rows(I)("VMin")))
-                    .ChartData(1).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), DT.Rows(I)("VMax")))
+                    .ChartData(0).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0), IU), RowDate(DT.Rows(I), IU)), DT.Rows(I)("VMin")))
+                    .ChartData(1).PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0), IU), RowDate(DT.Rows(I), IU)), DT.Rows(I)("VMax")))
                 End If
             Next
         End With
@@ -116,7 +111,7 @@ Public Class fGraphR
         WS.Cells(2, 2) = Mid(tvP.SelectedNode.Name, 4)
         WS.Cells(2, 3) = Mid(tvP.SelectedNode.Name, 4)
         For I = 0 To RC
-            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I)), "M-d-yyyy")
+            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I), IU), "M-d-yyyy")
             If Not IsDBNull(DT.Rows(I)("VMin")) Then
                 WS.Cells(R, 2) = Replace(Math.Round(DT.Rows(I)("VMin"), 4), ",", ".")
                 WS.Cells(R, 3) = Replace(Math.Round(DT.Rows(I)("VMax"), 4), ",", ".")

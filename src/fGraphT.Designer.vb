@@ -131,7 +131,13 @@ Partial Class fGraphT
         Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
         Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
-        Me.Graph.PropBag = "<Chart><Group Series=""1"" Trends=""1"" /></Chart>"
+        Me.Graph.PropBag = "<Chart><Legend Visible=""False"" /><Area X=""0"" Y=""74"" /><Group Series=""1"" Trends=""1"" />" & _
+            "<Label Name=""Y"" Text="""" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /><Label Name=""X"" Text="""" X=""150"" Y=""487"" />" & _
+            "<Label Name=""Project"" Text=""Project :"" X=""10"" Y=""45"" /><Label Name=""ProjectV"" Text="""" X=""100"" Y=""45"" />" & _
+            "<Label Name=""Station"" Text=""Station :"" X=""10"" Y=""62"" /><Label Name=""StationV"" Text="""" X=""100"" Y=""62"" />" & _
+            "<Label Name=""RegressionF"" Text=""Regression Function :"" X=""10"" Y=""62"" /><Label Name=""RegressionFV"" Text="""" X=""165"" Y=""62"" />" & _
+            "<Label Name=""RegressionC"" Text=""Coefficient of Determination :"" X=""10"" Y=""79"" /><Label Name=""RegressionC2"" Text="""" X=""0"" Y=""76"" /><Label Name=""RegressionCV"" Text="""" X=""215"" Y=""79"" />" & _
+            "<Label Name=""Stratification"" Text=""Stratification :"" X=""10"" Y=""96"" /><Label Name=""StratificationV"" Text="""" X=""100"" Y=""96"" /></Chart>"
         Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 51
         Me.Graph.Visible = False

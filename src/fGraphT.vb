@@ -18,23 +18,6 @@ Public Class fGraphT
     End Sub
 
     Private Sub fGraphT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AddLabel("Y", "", 12, 150).Style.Rotation = RotationEnum.Rotate270
-        Graph.ChartLabels("Y").Compass = CompassEnum.South
-        AddLabel("X", "", 150, 487)
-        AddLabel("Project", "Project :", 10, 45)
-        AddLabel("ProjectV", "", 100, 45)
-        AddLabel("Station", "Station :", 10, 62)
-        AddLabel("StationV", "", 100, 62)
-        AddLabel("RegressionF", "Regression Function :", 10, 62)
-        AddLabel("RegressionFV", "", 165, 62)
-        AddLabel("RegressionC", "Coefficient of Determination :", 10, 79)
-        AddLabel("RegressionC2", "", 0, 76)
-        AddLabel("RegressionCV", "", 215, 79)
-        AddLabel("Stratification", "Stratification :", 10, 96)
-        AddLabel("StratificationV", "", 100, 96)
-        Graph.Legend.Visible = False
-        Graph.ChartArea.Location = New Point(0, 74)
-
         AddGroup(lsGroup)
         ViewTree(TV, cGroup, lsGroup)
         ViewParameter(tvP, False, False)
@@ -44,17 +27,6 @@ Public Class fGraphT
         AddLine(lsLine)
         mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
     End Sub
-
-    Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
-        AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
-        AddLabel.Name = Name : AddLabel.Text = Text : AddLabel.Compass = CompassEnum.East
-        AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
-    End Function
-
-    ''' <summary>The start of the period of a row: its date, month or year (IU 0, 1, 2).</summary>
-    Private Function RowDate(ByVal R As DataRow) As Date
-        Return If(IU = 0, CDate(R("Date")), DateSerial(R("Year"), If(IU = 1, R("Month"), 1), 1))
-    End Function
 
     Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
@@ -72,7 +44,7 @@ Public Class fGraphT
             .SymbolStyle.Color = ParameterC
             .PointData.Clear()
             For I = 0 To RC
-                If Not IsDBNull(DT.Rows(I)(Parameter)) Then .PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0)), RowDate(DT.Rows(I))), CSng(DT.Rows(I)(Parameter))))
+                If Not IsDBNull(DT.Rows(I)(Parameter)) Then .PointData.Add(New PointF(DateDiff("d", RowDate(DT.Rows(0), IU), RowDate(DT.Rows(I), IU)), CSng(DT.Rows(I)(Parameter))))
             Next
         End With
         Graph.Header.Text = Parameter & " Trend"
@@ -160,7 +132,7 @@ Public Class fGraphT
         WS.Cells(2, 4) = "R²"
         WS.Cells(2, 5) = Graph.ChartLabels("RegressionCV").Text
         For I = 0 To RC
-            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I)), "M-d-yyyy")
+            WS.Cells(R, 1) = Format(RowDate(DT.Rows(I), IU), "M-d-yyyy")
             If Not IsDBNull(DT.Rows(I).Item(Parameter)) Then WS.Cells(R, 2) = Replace(Math.Round(DT.Rows(I).Item(Parameter), 4), ",", ".")
             My.Application.DoEvents()
             If Cancel Then GoTo L0

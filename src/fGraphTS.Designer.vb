@@ -126,7 +126,22 @@ Partial Class fGraphTS
         Me.Graph.ForeColor = System.Drawing.Color.FromArgb(CType(CType(70, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(140, Byte), Integer))
         Me.Graph.Location = New System.Drawing.Point(252, 10)
         Me.Graph.Name = "Graph"
-        Me.Graph.PropBag = "<Chart><Group Series=""1"" Trends=""1"" /></Chart>"
+        Me.Graph.PropBag = "<Chart><Legend Visible=""False"" /><Area X=""0"" Y=""74"" /><Group Series=""1"" Trends=""1"" />" & _
+            "<Label Name=""Y"" Text="""" X=""12"" Y=""150"" Rotation=""Rotate270"" Compass=""South"" /><Label Name=""X"" Text="""" X=""150"" Y=""487"" />" & _
+            "<Label Name=""Project"" Text=""Project :"" X=""10"" Y=""45"" /><Label Name=""ProjectV"" Text="""" X=""100"" Y=""45"" />" & _
+            "<Label Name=""Station"" Text=""Station :"" X=""10"" Y=""62"" /><Label Name=""StationV"" Text="""" X=""100"" Y=""62"" />" & _
+            "<Label Name=""RegressionF"" Text=""Regression Function :"" X=""10"" Y=""62"" /><Label Name=""RegressionFV0"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFV1"" Text="""" X=""165"" Y=""62"" />" & _
+            "<Label Name=""RegressionFV2"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX2"" Text=""2"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV3"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX3"" Text=""3"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV4"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX4"" Text=""4"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV5"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX5"" Text=""5"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV6"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX6"" Text=""6"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV7"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX7"" Text=""7"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV8"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX8"" Text=""8"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV9"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX9"" Text=""9"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionFV10"" Text="""" X=""165"" Y=""62"" /><Label Name=""RegressionFVX10"" Text=""10"" X=""0"" Y=""60"" Size=""6"" Visible=""False"" />" & _
+            "<Label Name=""RegressionC"" Text=""Coefficient of Determination :"" X=""10"" Y=""79"" /><Label Name=""RegressionC2"" Text="""" X=""0"" Y=""76"" /><Label Name=""RegressionCV"" Text="""" X=""215"" Y=""79"" />" & _
+            "<Label Name=""Stratification"" Text=""Stratification :"" X=""10"" Y=""96"" /><Label Name=""StratificationV"" Text="""" X=""100"" Y=""96"" /></Chart>"
         Me.Graph.Size = New System.Drawing.Size(754, 506)
         Me.Graph.TabIndex = 51
         Me.Graph.Visible = False

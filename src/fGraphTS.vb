@@ -18,30 +18,6 @@ Public Class fGraphTS
     End Sub
 
     Private Sub fGraphTS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AddLabel("Y", "", 12, 150).Style.Rotation = RotationEnum.Rotate270
-        Graph.ChartLabels("Y").Compass = CompassEnum.South
-        AddLabel("X", "", 150, 487)
-        AddLabel("Project", "Project :", 10, 45)
-        AddLabel("ProjectV", "", 100, 45)
-        AddLabel("Station", "Station :", 10, 62)
-        AddLabel("StationV", "", 100, 62)
-        AddLabel("RegressionF", "Regression Function :", 10, 62)
-        For I = 0 To 10
-            AddLabel("RegressionFV" & I, "", 165, 62)
-            If I > 1 Then
-                With AddLabel("RegressionFVX" & I, I, 0, 60)
-                    .Visible = False : .Style.Font = New Font(Graph.Font.FontFamily, 6)
-                End With
-            End If
-        Next
-        AddLabel("RegressionC", "Coefficient of Determination :", 10, 79)
-        AddLabel("RegressionC2", "", 0, 76)
-        AddLabel("RegressionCV", "", 215, 79)
-        AddLabel("Stratification", "Stratification :", 10, 96)
-        AddLabel("StratificationV", "", 100, 96)
-        Graph.Legend.Visible = False
-        Graph.ChartArea.Location = New Point(0, 74)
-
         AddGroup(lsGroup)
         ViewTree(TV, cGroup, lsGroup)
         ViewParameter(tvP, False, False)
@@ -61,12 +37,6 @@ Public Class fGraphTS
         mProcedure.SetGraph(Me.Width, Me.Height, sGraph, Graph, sTV, TV, pFilter, bView, bExport, bSaveGraph, bChangeColor, bSaveColor, bClose)
     End Sub
 
-    Private Function AddLabel(ByVal Name As String, ByVal Text As String, ByVal X As Integer, ByVal Y As Integer) As Label
-        AddLabel = Graph.ChartLabels.LabelsCollection.AddNewLabel()
-        AddLabel.Name = Name : AddLabel.Text = Text : AddLabel.Compass = CompassEnum.East
-        AddLabel.AttachMethodData.X = X : AddLabel.AttachMethodData.Y = Y
-    End Function
-
     Public Sub ViewGraph(Optional ByVal Message As Boolean = False)
         If Not HasID(TV, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, cStratification, lsStratification, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Exit Sub
 
@@ -74,7 +44,7 @@ Public Class fGraphTS
         ' February), a monthly mean sits mid-month.
         Dim Y As String = IIf(DBType < 2, " Year(" & Table & ".[Date]) ", " Extract(Year FROM" & Table & ".[Date]) ")
         Dim M As String = IIf(DBType < 2, " Month(" & Table & ".[Date]) ", " Extract(Month FROM" & Table & ".[Date]) ")
-        Dim D As String = IIf(DBType < 2, ", Day(" & Table & ".[Date]) ", ", Extract(Day FROM" & Table & ".[Date]) ")
+        Dim D As String = IIf(DBType < 2, ", Day(" & Table & ".[Date]) ", ", Extract(Day FROM" & Table & ".[Date]) "), DD As Integer
         IU = lsTimeU.SelectedIndex
         Unit = Mid(tvP.SelectedNode.Name, 4)
         RC = GetData(DT, QSQL2("SELECT" & M & "AS [Month]" & IIf(IU = 0, D & "AS [Day]", "") & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & " GROUP BY" & IIf(IU = 0, Table & ".[Date]", Y & "," & M) & "ORDER BY" & M & IIf(IU = 0, D, "")), True)
@@ -85,7 +55,9 @@ Public Class fGraphTS
             .SymbolStyle.Color = ParameterC
             .PointData.Clear()
             For I = 0 To RC
-                If Not IsDBNull(DT.Rows(I)(Parameter)) Then .PointData.Add(New PointF({0, 31, 60, 91, 121, 152, 182, 213, 244, 274, 305, 335}(DT.Rows(I)("Month") - 1) + If(IU = 1, 15, DT.Rows(I)("Day") - 1), DT.Rows(I)(Parameter)))
+                DD = 15
+                If IU = 0 Then DD = DT.Rows(I)("Day") - 1
+                If Not IsDBNull(DT.Rows(I)(Parameter)) Then .PointData.Add(New PointF({0, 31, 60, 91, 121, 152, 182, 213, 244, 274, 305, 335}(DT.Rows(I)("Month") - 1) + DD, DT.Rows(I)(Parameter)))
             Next
         End With
         Graph.Header.Text = Parameter & " Seasonal Trend"

@@ -138,6 +138,15 @@ Module mProcedure
         End If
     End Sub
 
+    ' The start of the period of a row of DateF1(IU): its date, month or year (IU 0, 1, 2).
+    Public Function RowDate(R As DataRow, IU As Integer) As Date
+        If IU = 0 Then Return CDate(R("Date"))
+
+        If IU = 1 Then Return DateSerial(CInt(R("Year")), CInt(R("Month")), 1)
+
+        Return DateSerial(CInt(R("Year")), 1, 1)
+    End Function
+
     Public Sub SaveColor(CategoryID As Integer, Parameter As String, ParameterC As Color)
         ConnectionOpen()
 
