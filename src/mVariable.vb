@@ -49,12 +49,4 @@ Public Module mVariable
     Public MiscColor(13) As Color
     Public DefaultColor As Color = Color.FromArgb(79, 129, 189)
 
-    ''' <summary>
-    ''' Stands in for the Windows screen copy (gdi32 BitBlt), which cannot be had here. It copies
-    ''' nothing: the map picture that its callers save stays blank.
-    ''' </summary>
-    Public Function BitBlt(hDestDC As IntPtr, x As Integer, y As Integer, nWidth As Integer, nHeight As Integer, hSrcDC As IntPtr, xSrc As Integer, ySrc As Integer, dwRop As Integer) As Boolean
-        Return True
-    End Function
-
 End Module
