@@ -125,12 +125,13 @@ Public Class fReportP
         ' here.
         TN = DT.Rows(0).Item("Name")
         With DT
-            For Me.I = 0 To .Rows.Count - 1
-                With .Rows(I)
+            For Me.I = 0 To .Rows.Count
+                With .Rows(IIf(I < .Rows.Count, I, I - 1))
                     ' Rows come ordered by category. When the category changes, one count query
                     ' runs for the previous category's columns, and only columns with a nonzero
-                    ' count become choices for the third parameter.
-                    If TN <> .Item("Name") Or I = DT.Rows.Count - 1 Then
+                    ' count become choices for the third parameter. One pass past the last row
+                    ' runs it for the last category, with all its columns in Q.
+                    If TN <> .Item("Name") Or I = DT.Rows.Count Then
                         GetData(DTR, QSQL2("SELECT" & Mid(Q, 2) & " FROM [" & TN & "]"), True)
                         For J As Integer = 0 To DTR.Columns.Count - 1
                             If Not IsDBNull(DTR.Rows(0).Item(J)) AndAlso DTR.Rows(0).Item(J) > 0 Then
@@ -263,7 +264,7 @@ Public Class fReportP
             End If
 
             If HasP3 Then
-                GetData(DT2, QSQL2("SELECT (DepthF + DepthT) / 2 AS Depth, Round(Avg(" & IIfQ("[" & P(2) & "<] <> 0", "[" & P(2) & "] / 2", "[" & P(2) & "]", "") & "), 4) AS [" & P(2) & "] FROM [" & lsParameter3.Columns(2).Text & "] WHERE " & Mid(ID2, 7) & " AND [Date] =" & DateToS(DTR.Rows(I).Item("Date")) & "GROUP BY (DepthF + DepthT) / 2 ORDER BY (DepthF + DepthT) / 2"), True)
+                GetData(DT2, QSQL2("SELECT (DepthF + DepthT) / 2 AS Depth, Round(Avg(" & IIfQ("[" & P(2) & "<] <> 0", "[" & P(2) & "] / 2", "[" & P(2) & "]", "") & "), 4) AS [" & P(2) & "] FROM [" & lsParameter3.Columns(2).Text & "] WHERE " & Mid(ID2, 9) & " AND [Date] =" & DateToS(DTR.Rows(I).Item("Date")) & "GROUP BY (DepthF + DepthT) / 2 ORDER BY (DepthF + DepthT) / 2"), True)
                 Graph.ChartGroups(0).ChartData(IP).PointData.Clear()
                 Graph3.ChartGroups(0).ChartData.SeriesList(0).PointData.Clear()
                 For Me.I2 = 0 To DT2.Rows.Count - 1

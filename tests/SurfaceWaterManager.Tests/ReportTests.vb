@@ -1,7 +1,7 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>The PDF reports: Report > Yearly > Trend (J40) and Report > All Graphs (J46), viewed and saved
-''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext.</summary>
+''' <summary>The PDF reports: Report > Yearly > Trend (J40), Report > All Graphs (J46) and the others, viewed and saved
+''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext, or the charts' points.</summary>
 Public Class ReportTests
     Implements IDisposable
 
@@ -106,6 +106,34 @@ Public Class ReportTests
             Assert.Contains(Line, Read.Text)
         Next
         Assert.Equal(IO.File.ReadAllBytes(ADPath & "Report.PDF"), Save(AddressOf F.bSave.PerformClick, NewFile()))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>The points of a series of a report form's chart.</summary>
+    Private Shared Function Points(Graph As C1.Win.C1Chart.C1Chart, Series As Integer) As PointF()
+        Return Graph.ChartGroups(0).ChartData(Series).PointData.Cast(Of PointF).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ProfileReportDrawsTheLastSampleParameterOfTheLastCategory()
+        Dim Main As fMain = Lake("Profile")
+        Execute("INSERT INTO [Phytoplankton Biomass] (ID, StationID, [Date], DepthF, DepthT, Daphnia) VALUES (1, 1," & DateToS(#7/1/2020#) & ", 0, 2, 4)")
+        CType(Main.rReportD.View, ToolStripDropDownItem).ShowDropDown()
+        Click(Main.rReportD, 0)
+        Dim F As fReportP = MyProject.Forms.fReportP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        ' The sample list offers the last parameter of the last category, and its station filter finds the sample.
+        Dim Samples As DataTable = F.lsParameter3.DataSource
+        F.lsParameter3.SelectedIndex = Samples.Rows.IndexOf(Samples.Select("Parameter = 'Phytoplankton Biomass - Daphnia'").Single())
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover and the six dates' charts two a page; the last chart (7/1/2020) has the sample at depth 1.
+        Dim Read = Pdf(ADPath & "ReportDP.PDF")
+        Assert.Equal(4, Read.Pages)
+        Assert.Contains("Profile Daily Report", Read.Text)
+        Assert.Equal({1.0F}, Points(F.Graph, 1).Select(Function(P) P.Y))
         F.bClose.PerformClick()
     End Sub
 End Class
