@@ -325,13 +325,13 @@ Public Class fReportPZ
     Public Sub ViewReport()
         If Not HasID() Then Exit Sub
         On Error GoTo L1
+        IU = lsTimeU.SelectedIndex
         Dim SDte1 As String = DateF1(IU, "")
         Dim SDte2 As String = DateF2(IU, "")
         Dim PY As String = " AND " & IIf(DBType < 2, "Year(Date", "Extract(Year FROM [Date]") & ") = "
         Dim PM As String = " AND " & IIf(DBType < 2, "Month(Date", "Extract(Month FROM [Date]") & ") = "
         Dim IDM As String = IIf(cRangeD.Checked, Replace(IDS, " AND" & DateRange(lsDate1.Value, lsDate2.Value), ""), IDS)
         Dim CC As Integer = -1
-        IU = lsTimeU.SelectedIndex
         ReDim Preserve C(lsParameter.CheckedItems.Count - 1)
         IG = -1
         PS = lsPercentage.Text

@@ -136,4 +136,23 @@ Public Class ReportTests
         Assert.Equal({1.0F}, Points(F.Graph, 1).Select(Function(P) P.Y))
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub PlanktonReportGroupsByTheAverageUnitChosenBeforeTheFirstView()
+        Dim Main As fMain = Lake("Plankton")
+        Dim Dates = {#5/1/2020#, #5/15/2020#, #6/1/2020#}
+        For I = 0 To 2
+            Execute("INSERT INTO [Zooplankton Concentration] (ID, StationID, [Date], DepthF, DepthT, Total, Daphnia) VALUES (" & I + 1 & ", 1," & DateToS(Dates(I)) & ", 0, 1, 10, " & I + 2 & ")")
+        Next
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Zooplankton Concentration").View, ToolStripItem).PerformClick()
+        Dim F As fReportPZ = Main.MdiChildren.OfType(Of fReportPZ).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.lsTimeU.SelectedIndex = 1
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' Averaged by month: May and June 2020, one point each.
+        Assert.Equal({0.0F, 31.0F}, Points(F.Graph, 0).Select(Function(P) P.X))
+        F.bClose.PerformClick()
+    End Sub
 End Class
