@@ -204,7 +204,7 @@ Public Class fReportTS
                 ' Mid(DC, 6, Len(DC) - 8) drops the leading " AND " and the trailing " = ",
                 ' leaving the year expression with its closing bracket, so the group matches the
                 ' WHERE year.
-                GetData(DT, QSQL2("SELECT" & DP & "AS [Month]" & IIf(IU = 0, DLRow & "AS [Day]", "") & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & DC & DTR.Rows(I).Item("Year") & " GROUP BY" & IIf(IU = 0, Table & ".[Date]", Mid(DC, 6, Len(DC) - 8) & "," & DP) & "ORDER BY" & DP & IIf(IU = 0, DLRow, "")), True)
+                GetData(DT, QSQL2("SELECT" & DP & "AS [Month]" & IIf(IU = 0, DLRow & "AS [Day]", "") & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & DC & DTR.Rows(I).Item("Year") & " GROUP BY " & IIf(IU = 0, Table & ".[Date]", Mid(DC, 6, Len(DC) - 8) & "," & DP) & "ORDER BY" & DP & IIf(IU = 0, DLRow, "")), True)
             Else
                 GetData(DT, QSQL2("SELECT" & DP & "AS [Month]" & DLRow & "AS [Day], " & ParameterQ & " AS [" & Parameter & "]" & FromQ & DC & DTR.Rows(I).Item("Year") & " ORDER BY" & DP & DLRow), True)
             End If

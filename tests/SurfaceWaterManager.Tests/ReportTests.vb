@@ -155,4 +155,23 @@ Public Class ReportTests
         Assert.Equal({0.0F, 31.0F}, Points(F.Graph, 0).Select(Function(P) P.X))
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub SeasonalTrendReportAveragedByMonthWritesAChartPerYear()
+        Dim Main As fMain = Lake("SeasonalTrend")
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Seasonal Trend").View, ToolStripItem).PerformClick()
+        Dim F As fReportTS = MyProject.Forms.fReportTS
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.cTimeU.Checked = True
+        F.lsTimeU.SelectedIndex = 1
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover with the map, then the charts of 2019 and 2020.
+        Dim Read = Pdf(ADPath & "ReportYTS.PDF")
+        Assert.Equal(2, Read.Pages)
+        Assert.Contains("Temperature Seasonal Trend Yearly Report", Read.Text)
+        F.bClose.PerformClick()
+    End Sub
 End Class
