@@ -143,7 +143,9 @@ Public Class fReportS
         Next
         For I2 = 0 To RC
             ' X is days from the first row. For averaged periods it counts from the first of each
-            ' month, so January to March of a non-leap year gives 59.
+            ' month, so January to March of a non-leap year gives 59. It is kept in a local I, as
+            ' the form's I is the period counter read below.
+            Dim I As Integer
             If IU = 0 Then I = DateDiff("d", DT.Rows(0).Item("Date"), DT.Rows(I2).Item("Date")) Else _
             I = DateDiff("d", DateSerial(DT.Rows(0).Item("Year"), DT.Rows(0).Item("Month"), 1), DateSerial(DT.Rows(I2).Item("Year"), DT.Rows(I2).Item("Month"), 1))
             Dim D1 As Single = DT.Rows(I2).Item("Depth1"), D2 As Single = DT.Rows(I2).Item("Depth2")

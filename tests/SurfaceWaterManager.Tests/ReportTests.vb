@@ -174,4 +174,23 @@ Public Class ReportTests
         Assert.Contains("Temperature Seasonal Trend Yearly Report", Read.Text)
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub YearlyStratificationReportWritesAPagePerYear()
+        Dim Main As fMain = Lake("Stratification")
+        For Each D In {#5/1/2019#, #6/1/2019#, #7/1/2019#, #5/1/2020#, #6/1/2020#, #7/1/2020#}
+            Execute("INSERT INTO Metalimnion VALUES (1, 1," & DateToS(D) & ", 2, 5)")
+        Next
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Stratification").View, ToolStripItem).PerformClick()
+        Dim F As fReportS = Main.MdiChildren.OfType(Of fReportS).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover, then one page per year with the layers and the bottom line.
+        Dim Read = Pdf(ADPath & "ReportYS.PDF")
+        Assert.Equal(3, Read.Pages)
+        Assert.Contains("Stratification Yearly Report", Read.Text)
+        F.bClose.PerformClick()
+    End Sub
 End Class
