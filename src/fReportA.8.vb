@@ -100,7 +100,7 @@ Partial Public Class fReportA
         ' Daily and annual group by full date, giving one point per sample. Monthly groups by year
         ' and month, giving one mean per month per year. In every case points are ordered by
         ' calendar position, not by year.
-        GetData(DT, QSQL2("SELECT" & Month & "AS [Month]" & IIf(IU = 0 Or IU = 2, Day & "AS [Day]", "") & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & " GROUP BY" & IIf(IU = 0 Or IU = 2, Table & ".[Date]", Year & "," & Month) & "ORDER BY" & Month & IIf(IU = 0 Or IU = 2, Day, "")), True)
+        RC = GetData(DT, QSQL2("SELECT" & Month & "AS [Month]" & IIf(IU = 0 Or IU = 2, Day & "AS [Day]", "") & ", Round(Avg(" & ParameterQ & "), 4) AS [" & Parameter & "]" & FromQ & " GROUP BY" & IIf(IU = 0 Or IU = 2, Table & ".[Date]", Year & "," & Month) & "ORDER BY" & Month & IIf(IU = 0 Or IU = 2, Day, "")), True)
 
         GraphTS.ChartGroups(0).ChartData.TrendsList(0).LineStyle.Color = MiscColor(0)
         GraphTS.ChartGroups(0).ChartData(0).SymbolStyle.Color = ParameterC

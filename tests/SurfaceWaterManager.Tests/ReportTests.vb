@@ -193,4 +193,21 @@ Public Class ReportTests
         Assert.Contains("Stratification Yearly Report", Read.Text)
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportAveragedByYearPlotsEverySeasonalDate()
+        Dim Main As fMain = Lake("AllGraphsYear")
+        CType(Main.rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.lsTimeU.SelectedIndex = 2
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The trend has the two years; the seasonal trend has each of the six dates.
+        Assert.Equal(2, Points(F.GraphT, 0).Length)
+        Assert.Equal(6, Points(F.GraphTS, 0).Length)
+        F.bClose.PerformClick()
+    End Sub
 End Class
