@@ -386,7 +386,7 @@ ErrorHandler:
         Next
 
         ' Drops the leading " OR " and ", ".
-        IDS = Mid(IDS, 5) : Project = Mid(Project, 3)
+        IDS = IIf(cGroup.Checked, QSQL("[Group] = """ & lsGroup.Text & """"), Mid(IDS, 5)) : Project = Mid(Project, 3)
 
         HasID = IDS <> ""
 

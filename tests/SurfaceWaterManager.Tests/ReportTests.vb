@@ -210,4 +210,23 @@ Public Class ReportTests
         Assert.Equal(6, Points(F.GraphTS, 0).Length)
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportByGroupListsTheGroupsStations()
+        Dim Main As fMain = Lake("AllParametersGroup")
+        Execute("UPDATE Station SET [Group] = 'North' WHERE ID = 1")
+        CType(Main.rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        F.cGroup.Checked = True
+        F.lsGroup.SelectedIndex = 0
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover lists St1 alone, then St1's Temperature chart.
+        Dim Read = Pdf(ADPath & "ReportTA.PDF")
+        Assert.Equal(2, Read.Pages)
+        Assert.Contains("1. St1 (10, 20)", Read.Text)
+        Assert.DoesNotContain("St2", Read.Text)
+        F.bClose.PerformClick()
+    End Sub
 End Class
