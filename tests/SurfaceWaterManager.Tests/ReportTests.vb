@@ -1,7 +1,7 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>The PDF reports: Report > Yearly > Trend (J40) and Report > All Graphs (J46), viewed and saved
-''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext.</summary>
+''' <summary>The PDF reports: Report > Yearly > Trend (J40), Report > All Graphs (J46) and the others, viewed and saved
+''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext, or the charts' points.</summary>
 Public Class ReportTests
     Implements IDisposable
 
@@ -131,6 +131,127 @@ Public Class ReportTests
         For Each Line In {"Profile Daily Report", "Lake A", "St1", #5/1/2019# & " to " & #7/1/2020#}
             Assert.Contains(Line, Read.Text)
         Next
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>The points of a series of a report form's chart.</summary>
+    Private Shared Function Points(Graph As C1.Win.C1Chart.C1Chart, Series As Integer) As PointF()
+        Return Graph.ChartGroups(0).ChartData(Series).PointData.Cast(Of PointF).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ProfileReportDrawsTheLastSampleParameterOfTheLastCategory()
+        Dim Main As fMain = Lake("Profile")
+        Execute("INSERT INTO [Phytoplankton Biomass] (ID, StationID, [Date], DepthF, DepthT, Daphnia) VALUES (1, 1," & DateToS(#7/1/2020#) & ", 0, 2, 4)")
+        CType(Main.rReportD.View, ToolStripDropDownItem).ShowDropDown()
+        Click(Main.rReportD, 0)
+        Dim F As fReportP = MyProject.Forms.fReportP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        ' The sample list offers the last parameter of the last category, and its station filter finds the sample.
+        Dim Samples As DataTable = F.lsParameter3.DataSource
+        F.lsParameter3.SelectedIndex = Samples.Rows.IndexOf(Samples.Select("Parameter = 'Phytoplankton Biomass - Daphnia'").Single())
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover and the six dates' charts two a page; the last chart (7/1/2020) has the sample at depth 1.
+        Dim Read = Pdf(ADPath & "ReportDP.PDF")
+        Assert.Equal(4, Read.Pages)
+        Assert.Contains("Profile Daily Report", Read.Text)
+        Assert.Equal({1.0F}, Points(F.Graph, 1).Select(Function(P) P.Y))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub PlanktonReportGroupsByTheAverageUnitChosenBeforeTheFirstView()
+        Dim Main As fMain = Lake("Plankton")
+        Dim Dates = {#5/1/2020#, #5/15/2020#, #6/1/2020#}
+        For I = 0 To 2
+            Execute("INSERT INTO [Zooplankton Concentration] (ID, StationID, [Date], DepthF, DepthT, Total, Daphnia) VALUES (" & I + 1 & ", 1," & DateToS(Dates(I)) & ", 0, 1, 10, " & I + 2 & ")")
+        Next
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Zooplankton Concentration").View, ToolStripItem).PerformClick()
+        Dim F As fReportPZ = Main.MdiChildren.OfType(Of fReportPZ).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.lsTimeU.SelectedIndex = 1
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' Averaged by month: May and June 2020, one point each.
+        Assert.Equal({0.0F, 31.0F}, Points(F.Graph, 0).Select(Function(P) P.X))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SeasonalTrendReportAveragedByMonthWritesAChartPerYear()
+        Dim Main As fMain = Lake("SeasonalTrend")
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Seasonal Trend").View, ToolStripItem).PerformClick()
+        Dim F As fReportTS = MyProject.Forms.fReportTS
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.cTimeU.Checked = True
+        F.lsTimeU.SelectedIndex = 1
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover with the map, then the charts of 2019 and 2020.
+        Dim Read = Pdf(ADPath & "ReportYTS.PDF")
+        Assert.Equal(2, Read.Pages)
+        Assert.Contains("Temperature Seasonal Trend Yearly Report", Read.Text)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub YearlyStratificationReportWritesAPagePerYear()
+        Dim Main As fMain = Lake("Stratification")
+        For Each D In {#5/1/2019#, #6/1/2019#, #7/1/2019#, #5/1/2020#, #6/1/2020#, #7/1/2020#}
+            Execute("INSERT INTO Metalimnion VALUES (1, 1," & DateToS(D) & ", 2, 5)")
+        Next
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Stratification").View, ToolStripItem).PerformClick()
+        Dim F As fReportS = Main.MdiChildren.OfType(Of fReportS).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover, then one page per year with the layers and the bottom line.
+        Dim Read = Pdf(ADPath & "ReportYS.PDF")
+        Assert.Equal(3, Read.Pages)
+        Assert.Contains("Stratification Yearly Report", Read.Text)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportAveragedByYearPlotsEverySeasonalDate()
+        Dim Main As fMain = Lake("AllGraphsYear")
+        CType(Main.rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.lsTimeU.SelectedIndex = 2
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The trend has the two years; the seasonal trend has each of the six dates.
+        Assert.Equal(2, Points(F.GraphT, 0).Length)
+        Assert.Equal(6, Points(F.GraphTS, 0).Length)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportByGroupListsTheGroupsStations()
+        Dim Main As fMain = Lake("AllParametersGroup")
+        Execute("UPDATE Station SET [Group] = 'North' WHERE ID = 1")
+        CType(Main.rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        F.cGroup.Checked = True
+        F.lsGroup.SelectedIndex = 0
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' The cover lists St1 alone, then St1's Temperature chart.
+        Dim Read = Pdf(ADPath & "ReportTA.PDF")
+        Assert.Equal(2, Read.Pages)
+        Assert.Contains("1. St1 (10, 20)", Read.Text)
+        Assert.DoesNotContain("St2", Read.Text)
         F.bClose.PerformClick()
     End Sub
 End Class
