@@ -65,7 +65,7 @@ Public Class fStatisticH
             For Each R As DataRow In DTV.Rows
                 X = R(0)
                 ' The small allowance keeps a value on a class bound out of the class below it.
-                I = IIf(W = 0, 0, Math.Min(K - 1, CInt(Math.Floor((X - Min) / W + 0.000000001))))
+                I = IIf(W = 0, 0, Math.Min(K - 1, Math.Floor((X - Min) / W + 0.000000001)))
                 DT.Rows(I)("Count") += 1
             Next
             For I = 0 To K - 1

@@ -128,6 +128,11 @@ Public Class GraphTests2
         F.bView.PerformClick()
         Assert.Equal({1.0F, 1.0F, 2.0F, 1.0F}, Bars.Select(Function(P) P.Y).ToArray())
         Assert.Equal(2.5, F.Graph.ChartArea.AxisX.ValueLabels(0).NumericValue, 6)
+
+        ' January only: one value, one class.
+        F.lsDate2.Value = #1/31/2020#
+        F.bView.PerformClick()
+        Assert.Equal({1.0F}, Bars.Select(Function(P) P.Y).ToArray())
         F.bClose.PerformClick()
     End Sub
 End Class
