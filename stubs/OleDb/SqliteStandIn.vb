@@ -520,7 +520,11 @@ Namespace Global.SqliteStandIn
                 If T.IsWord("Avg", "StDev") Then Return GetType(Double)
                 If T.IsWord("IIf") Then
                     Dim Args = SplitCommas(E(1).Kids)
-                    If Args.Count = 3 Then Return If(TypeOfExpr(Args(1)), TypeOfExpr(Args(2)))
+                    If Args.Count <> 3 Then Return Nothing
+                    ' Jet's type is the wider branch's: Double when one numeric branch is Double or of unknown type.
+                    Dim A = TypeOfExpr(Args(1)), B = TypeOfExpr(Args(2)), Wide = {GetType(Short), GetType(Integer), GetType(Double), Nothing}
+                    If A Is B OrElse Array.IndexOf(Wide, A) < 0 OrElse Array.IndexOf(Wide, B) < 0 Then Return If(A, B)
+                    Return Wide(Math.Min(2, Math.Max(Array.IndexOf(Wide, A), Array.IndexOf(Wide, B))))
                 End If
             End If
             Return Nothing

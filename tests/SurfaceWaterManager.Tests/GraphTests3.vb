@@ -107,9 +107,9 @@ Public Class GraphTests3
         Dim Main As fMain = NewDatabase("Stratification")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
         Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
-        ' June 3 to 5 m; July 4 to 4.5 m (drawn at least 1 m thick); August isothermal.
+        ' June 3 to 4.5 m; July 4 to 4.5 m (drawn at least 1 m thick); August isothermal.
         Dim ID = 0
-        For Each S In {(#6/1/2021#, 3.0, 5.0, 10.0), (#7/1/2021#, 4.0, 4.5, 12.0), (#8/1/2021#, 0.0, 0.0, 8.0)}
+        For Each S In {(#6/1/2021#, 3.0, 4.5, 10.0), (#7/1/2021#, 4.0, 4.5, 12.0), (#8/1/2021#, 0.0, 0.0, 8.0)}
             AddMetalimnion(1, S.Item1, S.Item2, S.Item3)
             ID += 1 : AddField(ID, 1, S.Item1, 0, 20)
             ID += 1 : AddField(ID, 1, S.Item1, S.Item4, 10)
@@ -125,14 +125,14 @@ Public Class GraphTests3
         ' Months at their days from June; the bars add up to the deepest sample, 12 m.
         Dim Layers = F.Graph.ChartGroups(0).ChartData
         Assert.Equal({New PointF(0, 3), New PointF(30, 4)}, Points(Layers(0)))
-        Assert.Equal({New PointF(0, 2), New PointF(30, 1)}, Points(Layers(1)))
-        Assert.Equal({New PointF(0, 7), New PointF(30, 7)}, Points(Layers(2)))
+        Assert.Equal({New PointF(0, 1.5), New PointF(30, 1)}, Points(Layers(1)))
+        Assert.Equal({New PointF(0, 7.5), New PointF(30, 7)}, Points(Layers(2)))
         Assert.Equal({New PointF(61, 12)}, Points(Layers(3)))
         Assert.Equal(12.0, F.Graph.ChartArea.AxisY.Max)
         ' The bottom-line graph: the metalimnion's top and bottom and the deepest sample of each month.
         Dim Lines = F.Graph2.ChartGroups(0).ChartData
         Assert.Equal({New PointF(0, 3), New PointF(30, 4)}, Points(Lines(0)))
-        Assert.Equal({New PointF(0, 5), New PointF(30, 5)}, Points(Lines(1)))
+        Assert.Equal({New PointF(0, 4.5), New PointF(30, 5)}, Points(Lines(1)))
         Assert.Equal({New PointF(0, 10), New PointF(30, 12), New PointF(61, 8)}, Points(Lines(2)))
         ' Layers and lines in the colour profile's colours.
         Assert.Equal({MiscColor(1), MiscColor(2), MiscColor(3), MiscColor(4)}, Enumerable.Range(0, 4).Select(Function(I) Layers(I).FillStyle.Color1).ToArray())
