@@ -20,6 +20,7 @@ Namespace C1.Win.C1TrueDBGrid
         Private _lastRow As Integer = -1
         Private _lastCol As Integer = -1
         Private _rowColPending As Boolean
+        Private _firstRow As Boolean          ' the bound grid's first current row: RowColChange is owed
         Private _syncPending As Boolean
         Private _pendingCol As Integer = -1   ' the cell whose edit is being stored
         Private _pendingRow As Integer = -1
@@ -410,6 +411,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ' ---- binding and columns ----
         Friend Overrides Sub Bind()
+            Dim First = _lastRow < 0
             _suppress += 1 : _selSuppress += 1
             Try
                 If Dgv.IsCurrentCellInEditMode Then Dgv.CancelEdit() : Dgv.EndEdit()
@@ -427,6 +429,8 @@ Namespace C1.Win.C1TrueDBGrid
             End Try
             _lastRow = Dgv.CurrentCellAddress.Y : _lastCol = Dgv.CurrentCellAddress.X
             _rowNoView = 0
+            ' The forms take the first current row of the bound grid from RowColChange, as a move.
+            If First AndAlso _lastRow >= 0 Then _firstRow = True : Dgv_CurrentCellChanged(Dgv, EventArgs.Empty)
             Dgv.Invalidate()
         End Sub
 
@@ -729,7 +733,8 @@ Namespace C1.Win.C1TrueDBGrid
         Private Sub RaiseRowColChange()
             _rowColPending = False
             Dim r = Dgv.CurrentCellAddress.Y, c = Dgv.CurrentCellAddress.X
-            If r < 0 OrElse (r = _lastRow AndAlso c = _lastCol) Then Return
+            If r < 0 OrElse (r = _lastRow AndAlso c = _lastCol AndAlso Not _firstRow) Then Return
+            _firstRow = False
             Dim e As New RowColChangeEventArgs(_lastRow, _lastCol)
             _lastRow = r : _lastCol = c
             RaiseEvent RowColChange(Me, e)

@@ -115,8 +115,6 @@ Public Class DatabaseFormTests
         Dim Step3Shown As Boolean
         Dim Step2 = Drive(Of fDatabaseS)(
             Sub(F)
-                F.gDataP.Row = 1 : Pump()
-                F.gDataP.Row = 0 : Pump()
                 Dim R = CType(F.gData.DataSource, DataTable).NewRow()
                 R("ID") = 1 : R("Name") = "S1"
                 CType(F.gData.DataSource, DataTable).Rows.Add(R)
@@ -124,7 +122,7 @@ Public Class DatabaseFormTests
             End Sub, Drive(Of fDatabasePr)(Sub(F) Step3Shown = True, ChooseFile(DB)))
         Dim Step1 = Drive(Of fDatabaseP)(
             Sub(F)
-                Add(F.gData.DataSource, 1, "P1") : Add(F.gData.DataSource, 2, "P2")
+                Add(F.gData.DataSource, 1, "P1")
                 F.bSave.PerformClick()
             End Sub, Step2)
 
