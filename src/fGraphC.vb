@@ -12,7 +12,7 @@ Public Class fGraphC
     Dim DTC As New DataTable
     Dim Table As String, Parameter As String, ParameterQ As String
     Dim HasS As Boolean, Project As String, Station As String, FromQ As String
-    Dim C(0) As Color
+    Dim C(0), CS(0) As Color
     Dim Series As Integer = -1
     Dim RC As Integer = -1
     Dim I, IU As Integer
@@ -39,15 +39,17 @@ Public Class fGraphC
 
     ''' <summary>
     ''' fReportC.CheckSeries: Series becomes the index of the station's series, a new one when the
-    ''' station has none yet, coloured by Station.Color or else by the colour its position had.
+    ''' station has none yet, coloured by Station.Color or else by the colour the station had (CS, by ID).
     ''' </summary>
     Private Sub CheckSeries(ByVal ID As Integer, ByVal Label As String)
         For Series = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
             If Graph.ChartGroups(0).ChartData.SeriesList(Series).Tag = ID Then Exit Sub
         Next
         If Series > UBound(C) Then ReDim Preserve C(Series)
+        If ID > UBound(CS) Then ReDim Preserve CS(ID)
         With Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
-            If C(Series).IsEmpty Then C(Series) = .FillStyle.Color1
+            If CS(ID).IsEmpty Then CS(ID) = .FillStyle.Color1
+            C(Series) = CS(ID)
             For Each R As DataRow In DTC.Rows
                 If R("ID") = ID AndAlso Not IsDBNull(R("Color")) Then C(Series) = Color.FromArgb(R("Color"))
             Next
@@ -235,6 +237,7 @@ L1:
         Graph.ChartLabels("Tooltip").Visible = False
         If Series < 0 Then Exit Sub
         ChangeColor(Graph, C(Series), Series)
+        CS(Graph.ChartGroups(0).ChartData(Series).Tag) = C(Series)
     End Sub
 
     Private Sub fGraphC_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove

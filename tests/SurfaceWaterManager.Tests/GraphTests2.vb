@@ -97,6 +97,26 @@ Public Class GraphTests2
     End Sub
 
     <Fact>
+    Public Sub ComparisonColoursFollowTheStationOverViews()
+        Dim Main = LakeWithTemperatures("ComparisonViews")
+        OpenGraph(Main, "Comparison")
+        Dim F As fGraphC = MyProject.Forms.fGraphC
+        F.TV.Nodes(0).Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.bView.PerformClick()
+        Dim S3 As Color = F.Graph.ChartGroups(0).ChartData(2).FillStyle.Color1
+
+        ' S1 and S3 only: S3 is now second, after red S2's place, and keeps its own colour.
+        F.TV.Nodes(0).Checked = False
+        F.TV.Nodes(0).Nodes(0).Checked = True
+        F.TV.Nodes(0).Nodes(2).Checked = True
+        F.bView.PerformClick()
+        Assert.Equal("S3", F.Graph.ChartGroups(0).ChartData(1).Label)
+        Assert.Equal(S3, F.Graph.ChartGroups(0).ChartData(1).FillStyle.Color1)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub HistogramCountsTheValuesInSturgesClasses()
         Dim Main As fMain = NewDatabase("Histogram")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
