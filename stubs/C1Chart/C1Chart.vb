@@ -296,7 +296,8 @@ Namespace C1.Win.C1Chart
             Dim AS2 As Size = If(ChartArea.SizeSet, ChartArea.SetSize, New Size(W - AL.X - If(LegendOn, Legend.Rect.Width + 20, 0), H - AL.Y))
             ChartArea.Rect = New Rectangle(AL, AS2)
             Dim M As Padding = ChartArea.Margins
-            Dim Inner As New Rectangle(AL.X + M.Left, AL.Y + M.Top, Math.Max(10, AS2.Width - M.Horizontal), Math.Max(10, AS2.Height - M.Vertical))
+            ' The inner margins are kept inside the control when the area runs past it.
+            Dim Inner As New Rectangle(AL.X + M.Left, AL.Y + M.Top, Math.Max(10, Math.Min(AS2.Width, W - AL.X) - M.Horizontal), Math.Max(10, Math.Min(AS2.Height, H - AL.Y) - M.Vertical))
 
             If IsPie Then
                 Dim D As Integer = Math.Max(10, Math.Min(Inner.Width, Inner.Height) - 10)
@@ -317,7 +318,9 @@ Namespace C1.Win.C1Chart
                 Dim TitleY As Integer = If(ChartArea.AxisY.Text = "", 0, CInt(Font.Height) + 4)
                 Dim TitleX As Integer = If(ChartArea.AxisX.Text = "", 0, CInt(Font.Height) + 4)
                 Plot = New Rectangle(Inner.X + YW + 6 + TitleY, Inner.Y + 6, 0, 0)
-                Plot.Width = Math.Max(10, Inner.Right - Plot.X - 6)
+                ' Room on the right for half the last X annotation, which is centred on its tick.
+                Dim XT = Ticks(ChartArea.AxisX), XR As Integer = If(XT.Count = 0, 0, CInt(Measure.MeasureString(XT(XT.Count - 1).Value, Font).Width) \ 2)
+                Plot.Width = Math.Max(10, Inner.Right - Plot.X - Math.Max(6, XR))
                 Plot.Height = Math.Max(10, Inner.Bottom - XH - 6 - TitleX - Plot.Y)
             Next
             ChartArea.PlotArea.Rect = Plot
@@ -593,9 +596,12 @@ Namespace C1.Win.C1Chart
                         If S.FitType = FitTypeEnum.Spline AndAlso Pts.Length > 2 Then G.DrawCurve(P, Pts, 0.5F) Else G.DrawLines(P, Pts)
                     End Using
                 End If
-                For Each Q In Pts
+                ' Symbols of points on the plot's edges are drawn whole.
+                Dim Clip = G.Clip : G.ResetClip()
+                For Each Q In Pts.Where(Function(P) RectangleF.Inflate(ChartArea.PlotArea.Rect, 1, 1).Contains(P))
                     DrawSymbol(G, S.SymbolStyle, Q)
                 Next
+                G.Clip = Clip
             Next
         End Sub
 
