@@ -19,7 +19,7 @@ Public Class fActivationD
         Me.Dispose()
 
         If Not KeyA.IsRegistered() Then
-            fMain.Close()
+            fMain.BeginInvoke(New MethodInvoker(AddressOf fMain.Close))
         End If
     End Sub
 
