@@ -18,6 +18,14 @@ Namespace C1.Win.C1Ribbon
                 BackColor = value
             End Set
         End Property
+
+        ''' <summary>Windows gives a maximised form the screen's size before Load, and fMain_Load sizes
+        ''' fBackGround, and through it every child, from it; under Mono the size comes later, from the
+        ''' window manager, or never without one. The form takes the screen's working area first.</summary>
+        Protected Overrides Sub OnLoad(e As EventArgs)
+            If WindowState = FormWindowState.Maximized Then Bounds = Screen.FromControl(Me).WorkingArea
+            MyBase.OnLoad(e)
+        End Sub
     End Class
 
     ''' <summary>Tooltip look of the ribbon (accepted, not used).</summary>

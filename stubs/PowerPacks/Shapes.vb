@@ -48,6 +48,15 @@ Namespace Microsoft.VisualBasic.PowerPacks
             MyBase.OnLocationChanged(e)
         End Sub
 
+        ''' <summary>Scales the shapes with the form's controls (the form's font scaling).</summary>
+        Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+            For Each S As RectangleShape In mShapes
+                S.Location = New Point(CInt(S.Left * factor.Width), CInt(S.Top * factor.Height))
+                S.Size = New Size(CInt(S.Width * factor.Width), CInt(S.Height * factor.Height))
+            Next
+            MyBase.ScaleControl(factor, specified)
+        End Sub
+
         Private Sub HostPaint(sender As Object, e As PaintEventArgs)
             e.Graphics.TranslateTransform(Left, Top)
             For Each S As Shape In mShapes
