@@ -44,7 +44,7 @@ Public Class fDatabaseP
     End Sub
     '========== CODING GRID ==========
     Private Sub gData_BeforeColUpdate(ByVal sender As System.Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles gData.BeforeColUpdate
-        If gData.Col = 1 AndAlso NameExists(gData, DT, ID, 0, 0) Then Exit Sub
+        If Not (gData.Col = 1 AndAlso NameExists(gData, DT, ID, 0, 0)) Then Exit Sub
         e.Cancel = True
         CheckName = True
     End Sub
@@ -75,7 +75,7 @@ Public Class fDatabaseP
         ConnectionOpen()
         ExecuteQuery("DELETE * FROM Project")
         For I = 0 To DT.Rows.Count - 1
-            ExecuteQuery("INSERT INTO Project VALUES (" & I + 1 & QSQL(", """ & DT.Rows(I).Item("Name") & """, """ & DT.Rows(I).Item("SurfaceName") & """, """ & DT.Rows(I).Item("Description") & """)"))
+            If DT.Rows(I).RowState <> DataRowState.Deleted Then ExecuteQuery("INSERT INTO Project VALUES (" & I + 1 & QSQL(", """ & DT.Rows(I).Item("Name") & """, """ & DT.Rows(I).Item("SurfaceName") & """, """ & DT.Rows(I).Item("Description") & """)"))
         Next
         ConnectionClose()
     End Sub

@@ -241,19 +241,18 @@ Partial Public Class fDatabasePr
         For I2 = 1 To Workbook.Worksheets.Count
           If Workbook.Worksheets(I2).Name = DT.Rows(I).Item("Name") Then
             Sheet2 = Workbook.Worksheets(I2)
+            CK1 = 1                   'find CK1
+            While Not Sheet2.Cells(1, CK1).Value = ""
+              CK1 += 1
+            End While
             If ID > 9 And ID < 14 Then
               Sheet2.Range(Sheet2.Cells(1, 6), Sheet2.Cells(1, CK1)).EntireColumn.Delete()
               CK1 = 6
-            Else                      'find CK1
-              CK1 = 1
-              While Not Sheet2.Cells(1, CK1).Value = ""
-                CK1 += 1
-              End While
             End If
             Exit For
           End If
         Next
-        mFunction.GetData(DTD, QSQL2("SELECT Name FROM CategoryD WHERE CategoryID = " & ID & " AND [Lock] = 0 ORDER BY Name"), False)
+        mFunction.GetData(DTD, "SELECT CategoryD.Name," & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & QSQL2("FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryID = " & ID & " AND [Lock] = 0 ORDER BY CategoryD.Name"), False)
         For I2 = 0 To DTD.Rows.Count - 1
           CT1 = DTD.Rows(I2).Item("Name")
           DBField = QSign(CT1)
@@ -320,7 +319,7 @@ Partial Public Class fDatabasePr
         Sheet2.Columns("A:B").ColumnWidth = 20.71
         Sheet2.Columns("C:E").ColumnWidth = 10
         Sheet2.Columns("C").NumberFormat = "m/d/yyyy"
-        mFunction.GetData(DTD, QSQL2("SELECT Name FROM CategoryD WHERE CategoryID = " & ID & " ORDER BY Name"), False)
+        mFunction.GetData(DTD, "SELECT CategoryD.Name," & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & QSQL2("FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryID = " & ID & " ORDER BY CategoryD.Name"), False)
         For I2 = 0 To DTD.Rows.Count - 1
           CT1 = DTD.Rows(I2).Item("Name")
           DBField = QSign(CT1)

@@ -69,7 +69,7 @@ Public Class DatabaseFormTests
                 F.gData.Row = DT.Rows.Count - 1 : Pump()
                 Dim DTD As DataTable = F.gDataD.DataSource
                 Add(DTD, 1, False, "TP", 5, "", 0, 0, 0)
-                Add(DTD, 2, False, "TN", 5, "", 0, 0, 0)
+                Add(DTD, 2, False, "TN", 0, "ppm", 0, 0, 0)
                 F.bSave.PerformClick()
             End Sub, Step4)
         Dim Station = Sub(F As fDatabaseS, ID As Integer, Name As String)
@@ -90,8 +90,9 @@ Public Class DatabaseFormTests
             End Sub, Step3)
         Dim Step1 = Drive(Of fDatabaseP)(
             Sub(F)
-                Dim DT As DataTable = F.gData.DataSource
-                Add(DT, 1, "P1") : Add(DT, 2, "P2")
+                GridTests.TypeIn(F.gData, 0, "Name", "P1")
+                GridTests.TypeIn(F.gData, 1, "Name", "P2")
+                F.gData.Row = 0 : Pump()
                 F.bSave.PerformClick()
             End Sub, Step2)
 
@@ -106,6 +107,39 @@ Public Class DatabaseFormTests
         Dim Data = Query("SELECT * FROM Nutrients")
         Assert.Empty(Data.Rows)
         Assert.Equal({"TN", "TN<", "TP", "TP<"}, Data.Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName).Where(Function(N) N.StartsWith("T")).OrderBy(Function(N) N).ToArray())
+        ' The template's headings from column D, with their units in row 2.
+        Using P As New OfficeOpenXml.ExcelPackage(New FileInfo(Template))
+            Dim Heads = Function(Sheet As String) String.Join(" ", Enumerable.Range(4, 4).Select(Function(C) P.Workbook.Worksheets(Sheet).Cells(1, C).Text & "/" & P.Workbook.Worksheets(Sheet).Cells(2, C).Text))
+            Assert.Equal("From Depth/m To Depth/m TN/ppm TP/mg/L", Heads("Nutrients"))
+            Assert.Equal("From Depth/m To Depth/m Total/#/L /", Heads("Zooplankton Concentration"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WizardStep1DeletesRowsOfItsDatabase()
+        ' A template that holds two projects, so Step 1 opens on rows of the database.
+        NewDatabase("Projects")
+        Execute("INSERT INTO Project VALUES (1, ""Lake One"", ""Lake"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake Two"", ""Lake"", """")")
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "Template-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        File.Copy(DBFile, Path.Combine(Folder, "Template.MDB"))
+        File.Copy(TestHost.Folder & "Template.XLSX", Path.Combine(Folder, "Template.XLSX"))
+        Dim DB As String = Path.Combine(Path.GetTempPath(), "WizardDelete-" & Guid.NewGuid().ToString("N") & ".MDB")
+        Dim Main As fMain = MainWindow()
+        ApPath = Folder & "/"
+        Try
+            Run(Drive(Of fDatabaseP)(
+                Sub(F)
+                    F.gData.Row = 0 : Pump()
+                    F.bDelete.PerformClick()
+                    F.bClose.PerformClick()
+                End Sub, ChooseFile(DB)), Main.rDatabaseN, 1, 0)
+        Finally
+            ApPath = TestHost.Folder
+        End Try
+        Assert.Equal(DB, DBFile)
+        Assert.Equal({"Lake Two"}, Query("SELECT Name FROM Project").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
     End Sub
 
     <Fact>

@@ -11,7 +11,7 @@ Public Class GridTests
     End Function
 
     ''' <summary>Moves to a cell (row, column by name) of the grid, types Text into it and ends the edit.</summary>
-    Private Shared Sub TypeIn(G As C1TrueDBGrid, Row As Integer, Col As String, Text As String)
+    Friend Shared Sub TypeIn(G As C1TrueDBGrid, Row As Integer, Col As String, Text As String)
         Dim D = View(G)
         D.Focus()
         D.CurrentCell = D(G.Columns.ToList().IndexOf(G.Columns(Col)), Row)
