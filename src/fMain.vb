@@ -491,6 +491,7 @@ Public Class fMain
 
     Private Sub rDatabaseNTA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         NewDBA()
+        If dFileS.FileName = "" Then Exit Sub
         GetData()
     End Sub
 
@@ -504,6 +505,7 @@ Public Class fMain
 
     Private Sub rDatabaseNWA_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         NewDBA()
+        If dFileS.FileName = "" Then Exit Sub
         ' The wizard path shows fDatabaseP next instead of calling GetData.
         fDatabaseP.ShowDialog()
     End Sub
@@ -833,13 +835,13 @@ Public Class fMain
     ''' </summary>
     Sub NewDBA()
         ' Create New Database for MS Access
+        dFileS.FileName = ""
         If Not File.Exists(ApPath & "Template.MDB") Or Not File.Exists(ApPath & "Template.XLSX") Then
             MsgBox("Can not find Template.MDB and / or Template.XLSX", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
         ' ------------------------------------------------------------------
-        dFileS.FileName = ""
-        dFileS.ShowDialog()
+        If dFileS.ShowDialog() <> DialogResult.OK Then dFileS.FileName = ""
         If dFileS.FileName = "" Then Exit Sub
         DBFile = dFileS.FileName
         ' File.Copy without overwrite throws if DBFile exists. dFileS_FileOk keeps the dialog open
@@ -860,10 +862,10 @@ Public Class fMain
         Dim I As Integer
         ' SetStatus reads DBType, so it has to be set before that call.
         DBType = 0
-        ' Scans back to the last backslash and keeps what follows as DBName, e.g. C:\Data\Lake.mdb
-        ' gives Lake.mdb. With no backslash, DBName keeps its previous value.
+        ' Scans back to the last backslash (or the machine's separator, "/" under Mono) and keeps what
+        ' follows as DBName, e.g. C:\Data\Lake.mdb gives Lake.mdb. With neither, DBName keeps its previous value.
         For I = Len(DBFile) To 1 Step -1
-            If Mid(DBFile, I, 1) = "\" Then
+            If Mid(DBFile, I, 1) = "\" Or Mid(DBFile, I, 1) = Path.DirectorySeparatorChar Then
                 DBName = Mid(DBFile, I + 1)
                 Exit For
             End If

@@ -70,6 +70,13 @@ Public Module TestHost
         Return True
     End Function
 
+    ''' <summary>Presses a file dialog's Cancel button; other forms are left alone.</summary>
+    Public Function CancelFile(D As Form) As Boolean
+        If D.CancelButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+        D.CancelButton.PerformClick()
+        Return True
+    End Function
+
     ''' <summary>Clicks a ribbon item, or an item of its menus given by their positions.</summary>
     Public Sub Click(Item As Object, ParamArray Path() As Integer)
         For Each I In Path : Item = Item.Items(I) : Next
