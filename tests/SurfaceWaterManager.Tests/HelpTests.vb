@@ -1,6 +1,7 @@
 Imports System.Reflection
 
-''' <summary>Help > About (J49) and Google Earth > View Map / View Satellite (J12).</summary>
+''' <summary>Help > About (J49), Help > Help and EULA (J48, J50), Activation > Purchase and Home Page (J53, J55) and Google Earth >
+''' View Map / View Satellite (J12).</summary>
 Public Class HelpTests
 
     <Fact>
@@ -18,6 +19,30 @@ Public Class HelpTests
         Dim Program = GetType(fMain).Assembly
         Assert.Equal({Program.GetCustomAttribute(Of AssemblyProductAttribute)().Product, "Version " & Program.GetName().Version.ToString(),
                       Program.GetCustomAttribute(Of AssemblyCopyrightAttribute)().Copyright, "This copy is not registered."}, Texts)
+    End Sub
+
+    ''' <summary>The help guide and the EULA are not shipped: each says its file in the start-up folder cannot be found.</summary>
+    <Fact>
+    Public Sub HelpAndEulaSayTheirFileCannotBeFound()
+        Dim Main As fMain = MainWindow()
+        Watch()
+        Click(Main.rHelpH)
+        Click(Main.rHelpE)
+        Assert.Equal({"File '" & Folder & "Help Guide.CHM' cannot be found", "File '" & Folder & "EULA.RTF' cannot be found"}, Messages)
+    End Sub
+
+    ''' <summary>A browser window each, at the page's address; a second click brings it back. (Mono's browser control has no
+    ''' engine here: nothing is fetched.)</summary>
+    <Fact>
+    Public Sub PurchaseAndHomePageOpenTheirPageInABrowser()
+        Dim Main As fMain = MainWindow()
+        Click(Main.rActivationP)
+        Click(Main.rActivationH)
+        Click(Main.rActivationP)
+        Dim B = Main.MdiChildren.OfType(Of fBrowser).ToArray()
+        Assert.Equal({"Purchase http://www.product-site.example/purchase/purchase.htm", "Home Page http://www.product-site.example"},
+                     B.Select(Function(F) F.Text & " " & F.URL).ToArray())
+        For Each F In B : F.bClose.PerformClick() : Next
     End Sub
 
     <Fact>
