@@ -332,7 +332,6 @@ Public Class fReportPZ
         Dim PM As String = " AND " & IIf(DBType < 2, "Month(Date", "Extract(Month FROM [Date]") & ") = "
         Dim IDM As String = IIf(cRangeD.Checked, Replace(IDS, " AND" & DateRange(lsDate1.Value, lsDate2.Value), ""), IDS)
         Dim CC As Integer = -1
-        ReDim Preserve C(lsParameter.CheckedItems.Count - 1)
         IG = -1
         PS = lsPercentage.Text
         Dim MinDate As Date

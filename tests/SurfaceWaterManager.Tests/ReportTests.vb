@@ -182,6 +182,25 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub PlanktonReportDrawsTheSpeciesLeftTicked()
+        Dim Main As fMain = Lake("PlanktonTicked")
+        Execute("INSERT INTO CategoryD VALUES (10, 0, 'Bosmina', 7, '', 0, 0, 0, 'H', Null)")
+        Execute("ALTER TABLE [Zooplankton Concentration] ADD COLUMN Bosmina DOUBLE, [Bosmina<] BIT")
+        Execute("INSERT INTO [Zooplankton Concentration] (ID, StationID, [Date], DepthF, DepthT, Total, Daphnia, Bosmina) VALUES (1, 1," & DateToS(#5/1/2020#) & ", 0, 1, 10, 2, 3)")
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Zooplankton Concentration").View, ToolStripItem).PerformClick()
+        Dim F As fReportPZ = Main.MdiChildren.OfType(Of fReportPZ).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        ' Daphnia (the first in the list) unticked: Bosmina alone, with its PDF.
+        F.lsParameter.SetItemChecked(0, False)
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Assert.Equal("Bosmina", F.Graph.ChartGroups(0).ChartData(0).Label)
+        Assert.Equal(2, Pdf(ADPath & "ReportYZo.PDF").Pages)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub SeasonalTrendReportAveragedByMonthWritesAChartPerYear()
         Dim Main As fMain = Lake("SeasonalTrend")
         CType(Main.rReportY.Items.First(Function(I) I.Text = "Seasonal Trend").View, ToolStripItem).PerformClick()
