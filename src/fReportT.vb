@@ -208,8 +208,8 @@ Public Class fReportT
 
         For I = 0 To DTR.Rows.Count - 1
             ' One query per row of DTR. With averaging, values are Round(Avg, 4) grouped by F2.
-            ' Without it, raw values are sorted by date, then value.
-            RC = GetData(DT, QSQL2("SELECT" & F1 & ", " & "" & IIf(cTimeU.Checked, "Round(Avg(" & ParameterQ & "), 4) AS [", "[") & Parameter & "]" & FromQ & Y & DTR.Rows(I)("Year") & IIf(ReportM, M & DTR.Rows(I)("Month"), "") & IIf(cTimeU.Checked, " GROUP BY" & F2, "") & " ORDER BY" & F2 & IIf(cTimeU.Checked, "", ", [" & Parameter & "]")), True)
+            ' Without it, each value (a "<" value halved) is taken, sorted by date, then value.
+            RC = GetData(DT, QSQL2("SELECT" & F1 & ", " & "" & IIf(cTimeU.Checked, "Round(Avg(" & ParameterQ & "), 4)", ParameterQ) & " AS [" & Parameter & "]" & FromQ & Y & DTR.Rows(I)("Year") & IIf(ReportM, M & DTR.Rows(I)("Month"), "") & IIf(cTimeU.Checked, " GROUP BY" & F2, "") & " ORDER BY" & F2 & IIf(cTimeU.Checked, "", ", [" & Parameter & "]")), True)
 
             ViewGraph()
             Application.DoEvents()

@@ -90,6 +90,23 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub YearlyTrendReportNotAveragedHalvesALessThanValue()
+        Dim Main As fMain = Lake("YearlyTrendRaw")
+        Execute("UPDATE Field SET [Temperature<] = -1 WHERE ID = 6")
+        CType(Main.rReportY.Items.First(Function(I) I.Text = "Trend").View, ToolStripItem).PerformClick()
+        Dim F As fReportT = Main.MdiChildren.OfType(Of fReportT).Last()
+        F.TV.Nodes(0).Nodes("S1").Checked = True
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        F.cTimeU.Checked = False
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' 2020: 13 and 14, then "<15" on 1 July as 7.5, as the averaged chart takes it.
+        Assert.Equal({13.0F, 14.0F, 7.5F}, Points(F.Graph, 0).Select(Function(P) P.Y))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub AllGraphsReportWritesTheHeaderTheMapAndEveryChart()
         Dim Main As fMain = Lake("AllGraphs")
         CType(Main.rReportA.View, ToolStripItem).PerformClick()
