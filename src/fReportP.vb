@@ -211,7 +211,7 @@ Public Class fReportP
             TV.Select()
             Exit Function
         End If
-        If lsParameter.SelectedIndex = -1 Then
+        If lsParameter.SelectedIndex < 1 Then
             MsgBox("Please select parameter.", MsgBoxStyle.Exclamation)
             lsParameter.Select()
             Exit Function

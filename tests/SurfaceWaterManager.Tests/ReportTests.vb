@@ -138,6 +138,10 @@ Public Class ReportTests
         Click(Main.rReportD, 0)
         Dim F As fReportP = MyProject.Forms.fReportP
         F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0)
+        ' Parameter 1 still "-", as the form opens.
+        Watch()
+        F.bView.PerformClick()
+        Assert.Equal({"Please select parameter."}, Messages)
         F.lsParameter.SelectedIndex = 1
         Watch()
         F.bView.PerformClick()
