@@ -152,6 +152,10 @@ Public Class ReportTests
         For Each Line In {"Profile Daily Report", "Lake A", "St1", #5/1/2019# & " to " & #7/1/2020#}
             Assert.Contains(Line, Read.Text)
         Next
+        ' Save, cancelled in its dialog: no copy under the offered name.
+        Watch(AddressOf CancelFile)
+        F.bSave.PerformClick()
+        Assert.False(File.Exists(F.dSave.FileName))
         F.bClose.PerformClick()
     End Sub
 
