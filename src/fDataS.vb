@@ -30,7 +30,7 @@ Public Class fDataS
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         Dim SQL As String
         ConnectionOpen()
-        For I = 0 To RC
+        For I = 0 To DT.Rows.Count - 1
             If DT.Rows(I).RowState = DataRowState.Modified Then
                 SQL = "UPDATE Metalimnion SET StationID = " & DT.Rows(I)("StationID") & "," & QSign("Date") & " =" & DateToS(DT.Rows(I)("Date"))
                 ' A null depth leaves the stored value unchanged, and a decimal comma becomes a

@@ -224,6 +224,30 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Data > Stratification (J15): a row deleted and saved, then another row's depth saved.</summary>
+    <Fact>
+    Public Sub StratificationSavesAgainAfterADelete()
+        Dim Main As fMain = NewDatabase("StratificationTwice")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""River A"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        For M = 3 To 5
+            Execute("INSERT INTO Metalimnion VALUES (Null, 1, " & DateToS(DateSerial(2020, M, 5)) & ", 1, 2)")
+        Next
+        Main.GetData()
+        Click(Main.rData, 0)
+        Dim F As fDataS = MyProject.Forms.fDataS
+        F.TV.Nodes(0).Checked = True
+        F.bView.PerformClick()
+        View(F.gData).Rows(2).Selected = True
+        F.bDelete.PerformClick()
+        Watch()
+        Press(F.bSave)
+        TypeIn(F.gData, 0, "DepthT", "3")
+        Press(F.bSave)
+        Assert.Equal({"3", "2"}, Query("SELECT DepthT FROM Metalimnion ORDER BY [Date]").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
     ''' <summary>Project > Template (J11): a parameter's column letter already in use is refused.</summary>
     <Fact>
     Public Sub TemplateRefusesALetterInUse()
