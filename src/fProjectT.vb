@@ -24,6 +24,7 @@ Public Class fProjectT
             End If
         Next
         dFile.FileName = IIf(DBType = 0, Replace(DBFile, ".MDB", " Template File", , , CompareMethod.Text), DesktopPath & DBName & " Template File")
+        FileName = ""
         dFile.ShowDialog()
         If FileName = "" Then Exit Sub
         Try

@@ -71,6 +71,32 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ''' <summary>Presses a file dialog's Cancel button once Mono's folder listing has ended, as TestHost.Choose waits for it.</summary>
+    Private Shared Function CancelListed(D As Form) As Boolean
+        If D.CancelButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+        Dim View = D.Controls.Cast(Of Control).First(Function(C) C.GetType().Name = "MWFFileView")
+        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Vfs = View.GetType().GetField("vfs", Flags).GetValue(View)
+        Dim Worker = CType(Vfs.GetType().GetField("worker", Flags).GetValue(Vfs), Threading.Thread)
+        If Worker IsNot Nothing Then Worker.Join(10000)
+        Return CancelFile(D)
+    End Function
+
+    ''' <summary>Project > Template: Generate Template cancelled after a first template leaves that file alone and writes nothing.</summary>
+    <Fact>
+    Public Sub CancelledTemplateWritesNothing()
+        NewDatabase("TemplateCancel")
+        Dim File As String = GenerateTemplate()
+        Dim Written As Date = IO.File.GetLastWriteTimeUtc(File)
+        CType(MainWindow().rProjectT.View, ToolStripItem).PerformClick()
+        Dim F As fProjectT = MyProject.Forms.fProjectT
+        Watch(AddressOf CancelListed)
+        F.bGenerate.PerformClick()
+        F.bClose.PerformClick()
+        Assert.Empty(Messages)
+        Assert.Equal(Written, IO.File.GetLastWriteTimeUtc(File))
+    End Sub
+
     <Fact>
     Public Sub ImportToScreenFlagsTheUnknownStationAndSavesTheGoodRows()
         Dim File As String = FilledTemplate("ImportScreen")
