@@ -214,7 +214,6 @@ Public Class fProjectT
         sheet.Columns("A:B").ColumnWidth = 20.71
         sheet.Columns("C:D").ColumnWidth = 13.57
         sheet.Columns("E:F").ColumnWidth = 10
-        sheet.Columns("C").NumberFormat = "m/d/yyyy"
         '---------------------------------------------------------------------------------------------------------------------------------------
         My.Application.DoEvents()
         If Cancel Then GoTo L0
@@ -233,6 +232,7 @@ Public Class fProjectT
         sheet.Range("A1:E2").Interior.Color = RGB(149, 179, 215)
         sheet.Columns("A:B").ColumnWidth = 20.71
         sheet.Columns("C:E").ColumnWidth = 10
+        sheet.Columns("C").NumberFormat = "m/d/yyyy"
         '---------------------------------------------------------------------------------------------------------------------------------------
         My.Application.DoEvents()
         If Cancel Then GoTo L0

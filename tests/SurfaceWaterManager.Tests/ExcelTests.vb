@@ -155,6 +155,34 @@ Public Class ExcelTests
         Assert.Equal({"St1 20.5 False", "St1 0.1 True", "St3 19 False"}, FieldRows())
     End Sub
 
+    ''' <summary>Import Directly (J17) of the generated template's Station sheet: the coordinates typed in it are saved.</summary>
+    <Fact>
+    Public Sub DirectImportSavesTheStationsCoordinates()
+        NewDatabase("ImportStation")
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Dim File As String = GenerateTemplate()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim Row = {"Lake A", "St1", 10.5, -20.25, "G1", 2}
+            For C = 0 To 5
+                P.Workbook.Worksheets("Station").Cells(3, C + 1).Value = Row(C)
+            Next
+            P.Save()
+        End Using
+        Watch(Function(D)
+                  If TypeOf D Is fDataI2 Then
+                      Dim F As fDataI2 = D
+                      F.bFile.PerformClick()
+                      F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Station"), True)
+                      F.bImport.PerformClick()
+                      F.Close()
+                      Return True
+                  End If
+                  Return Choose(D, File)
+              End Function)
+        CType(MainWindow().rDataI.Items(1).View, ToolStripItem).PerformClick()
+        Assert.Equal({"1 St1 10.5 -20.25 G1 2"}, Query("SELECT ProjectID, Name, X, Y, [Group], Distance FROM Station").Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
+    End Sub
+
     ''' <summary>Lake A with stations St1 (distance 0) and St2 (distance 1); Field temperatures at St1 on five dates
     ''' (5, 3, 3, 9, 5: two modes, 5 met first) and at St2 on the first date ("&lt;7").</summary>
     Private Sub FiveValues(Name As String)
