@@ -283,7 +283,7 @@ Partial Public Class fDataI1
                         RStep = StepProgress(fMain.rProgress, DataTableD.Rows.Count)
 
                         For IR = 0 To DataTableD.Rows.Count - 1
-                            CT2 = "SELECT * FROM [" & CT & "] WHERE " & IIf(CF1, "StationID = " & DataTableD.Rows(IR)("StationID"), "ProjectID = " & DataTableD.Rows(IR)("ProjectID")) & IIf(CF2, " AND [Date] =" & DateToS(DataTableD.Rows(IR)("Date")), "") & IIf(CF3, " AND DepthF = " & Replace(DataTableD.Rows(IR)("DepthF"), ",", ".") & " AND DepthT = " & Replace(DataTableD.Rows(IR)("DepthT"), ",", "."), "")
+                            CT2 = "SELECT * FROM [" & CT & "] WHERE " & IIf(CF1, "StationID = " & DataTableD.Rows(IR)("StationID"), "ProjectID = " & DataTableD.Rows(IR)("ProjectID")) & IIf(CF2, " AND [Date] =" & DateToS(DataTableD.Rows(IR)("Date")), "") & IIf(CF3, " AND DepthF = " & Replace(DataTableD.Rows(IR)("DepthF") & "", ",", ".") & " AND DepthT = " & Replace(DataTableD.Rows(IR)("DepthT") & "", ",", "."), "")
 
                             For I3 = 6 To DataTableD.Columns.Count - 1
 

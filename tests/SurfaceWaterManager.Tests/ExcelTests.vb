@@ -134,6 +134,31 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Import To Screen (J16) of a Vertical Import row of a category without depths (Flow), then Save.</summary>
+    <Fact>
+    Public Sub ImportToScreenSavesAVerticalRowWithoutDepths()
+        NewDatabase("ImportVertical")
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Execute("INSERT INTO Station VALUES (1, 1, 'St1', 10, 20, '', 0, Null)")
+        Dim File As String = GenerateTemplate()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim Row = {"Lake A", "St1", #6/3/2020#, Nothing, Nothing, "Flow", "Flow", 7}
+            For C = 0 To 7
+                P.Workbook.Worksheets("Vertical Import").Cells(3, C + 1).Value = Row(C)
+            Next
+            P.Save()
+        End Using
+        CType(MainWindow().rDataI.Items(0).View, ToolStripItem).PerformClick()
+        Dim F As fDataI1 = MyProject.Forms.fDataI1
+        Watch(Function(D) Choose(D, File))
+        F.bFile.PerformClick()
+        F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Vertical Import"), True)
+        F.bImport.PerformClick()
+        F.bSave.PerformClick()
+        Assert.Equal({"1 7"}, Query("SELECT StationID, Flow FROM Flow").Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub DirectImportListsTheBadRowAndSavesTheOthers()
         Dim File As String = FilledTemplate("ImportDirect")
