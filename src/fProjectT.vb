@@ -24,6 +24,7 @@ Public Class fProjectT
             End If
         Next
         dFile.FileName = IIf(DBType = 0, Replace(DBFile, ".MDB", " Template File", , , CompareMethod.Text), DesktopPath & DBName & " Template File")
+        FileName = ""
         dFile.ShowDialog()
         If FileName = "" Then Exit Sub
         Try
@@ -213,7 +214,6 @@ Public Class fProjectT
         sheet.Columns("A:B").ColumnWidth = 20.71
         sheet.Columns("C:D").ColumnWidth = 13.57
         sheet.Columns("E:F").ColumnWidth = 10
-        sheet.Columns("C").NumberFormat = "m/d/yyyy"
         '---------------------------------------------------------------------------------------------------------------------------------------
         My.Application.DoEvents()
         If Cancel Then GoTo L0
@@ -232,6 +232,7 @@ Public Class fProjectT
         sheet.Range("A1:E2").Interior.Color = RGB(149, 179, 215)
         sheet.Columns("A:B").ColumnWidth = 20.71
         sheet.Columns("C:E").ColumnWidth = 10
+        sheet.Columns("C").NumberFormat = "m/d/yyyy"
         '---------------------------------------------------------------------------------------------------------------------------------------
         My.Application.DoEvents()
         If Cancel Then GoTo L0

@@ -71,6 +71,32 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ''' <summary>Presses a file dialog's Cancel button once Mono's folder listing has ended, as TestHost.Choose waits for it.</summary>
+    Private Shared Function CancelListed(D As Form) As Boolean
+        If D.CancelButton Is Nothing OrElse D.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+        Dim View = D.Controls.Cast(Of Control).First(Function(C) C.GetType().Name = "MWFFileView")
+        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Vfs = View.GetType().GetField("vfs", Flags).GetValue(View)
+        Dim Worker = CType(Vfs.GetType().GetField("worker", Flags).GetValue(Vfs), Threading.Thread)
+        If Worker IsNot Nothing Then Worker.Join(10000)
+        Return CancelFile(D)
+    End Function
+
+    ''' <summary>Project > Template: Generate Template cancelled after a first template leaves that file alone and writes nothing.</summary>
+    <Fact>
+    Public Sub CancelledTemplateWritesNothing()
+        NewDatabase("TemplateCancel")
+        Dim File As String = GenerateTemplate()
+        Dim Written As Date = IO.File.GetLastWriteTimeUtc(File)
+        CType(MainWindow().rProjectT.View, ToolStripItem).PerformClick()
+        Dim F As fProjectT = MyProject.Forms.fProjectT
+        Watch(AddressOf CancelListed)
+        F.bGenerate.PerformClick()
+        F.bClose.PerformClick()
+        Assert.Empty(Messages)
+        Assert.Equal(Written, IO.File.GetLastWriteTimeUtc(File))
+    End Sub
+
     <Fact>
     Public Sub ImportToScreenFlagsTheUnknownStationAndSavesTheGoodRows()
         Dim File As String = FilledTemplate("ImportScreen")
@@ -108,6 +134,31 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Import To Screen (J16) of a Vertical Import row of a category without depths (Flow), then Save.</summary>
+    <Fact>
+    Public Sub ImportToScreenSavesAVerticalRowWithoutDepths()
+        NewDatabase("ImportVertical")
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Execute("INSERT INTO Station VALUES (1, 1, 'St1', 10, 20, '', 0, Null)")
+        Dim File As String = GenerateTemplate()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim Row = {"Lake A", "St1", #6/3/2020#, Nothing, Nothing, "Flow", "Flow", 7}
+            For C = 0 To 7
+                P.Workbook.Worksheets("Vertical Import").Cells(3, C + 1).Value = Row(C)
+            Next
+            P.Save()
+        End Using
+        CType(MainWindow().rDataI.Items(0).View, ToolStripItem).PerformClick()
+        Dim F As fDataI1 = MyProject.Forms.fDataI1
+        Watch(Function(D) Choose(D, File))
+        F.bFile.PerformClick()
+        F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Vertical Import"), True)
+        F.bImport.PerformClick()
+        F.bSave.PerformClick()
+        Assert.Equal({"1 7"}, Query("SELECT StationID, Flow FROM Flow").Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub DirectImportListsTheBadRowAndSavesTheOthers()
         Dim File As String = FilledTemplate("ImportDirect")
@@ -127,6 +178,34 @@ Public Class ExcelTests
         CType(MainWindow().rDataI.Items(1).View, ToolStripItem).PerformClick()
         Assert.Equal({"Field 5 B Station doesn't exist"}, Errors.Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
         Assert.Equal({"St1 20.5 False", "St1 0.1 True", "St3 19 False"}, FieldRows())
+    End Sub
+
+    ''' <summary>Import Directly (J17) of the generated template's Station sheet: the coordinates typed in it are saved.</summary>
+    <Fact>
+    Public Sub DirectImportSavesTheStationsCoordinates()
+        NewDatabase("ImportStation")
+        Execute("INSERT INTO Project VALUES (1, 'Lake A', 'A', '')")
+        Dim File As String = GenerateTemplate()
+        Using P As New ExcelPackage(New FileInfo(File))
+            Dim Row = {"Lake A", "St1", 10.5, -20.25, "G1", 2}
+            For C = 0 To 5
+                P.Workbook.Worksheets("Station").Cells(3, C + 1).Value = Row(C)
+            Next
+            P.Save()
+        End Using
+        Watch(Function(D)
+                  If TypeOf D Is fDataI2 Then
+                      Dim F As fDataI2 = D
+                      F.bFile.PerformClick()
+                      F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Station"), True)
+                      F.bImport.PerformClick()
+                      F.Close()
+                      Return True
+                  End If
+                  Return Choose(D, File)
+              End Function)
+        CType(MainWindow().rDataI.Items(1).View, ToolStripItem).PerformClick()
+        Assert.Equal({"1 St1 10.5 -20.25 G1 2"}, Query("SELECT ProjectID, Name, X, Y, [Group], Distance FROM Station").Rows.Cast(Of DataRow).Select(Function(R) String.Join(" ", R.ItemArray)).ToArray())
     End Sub
 
     ''' <summary>Lake A with stations St1 (distance 0) and St2 (distance 1); Field temperatures at St1 on five dates
