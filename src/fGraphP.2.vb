@@ -85,8 +85,8 @@ Partial Public Class fGraphP
             ' Rounds to 4 places and writes a dot-decimal string whatever separator the conversion
             ' produced.
             WST.Cells(iRowD, 1) = Replace(Math.Round(DT.Rows(I).Item("Depth"), 4), ",", ".")
-            WST.Cells(iRowD, 2) = Replace(Math.Round(DT.Rows(I).Item(P(0)), 4), ",", ".")
-            If HasP2 Then
+            If Not IsDBNull(DT.Rows(I).Item(P(0))) Then WST.Cells(iRowD, 2) = Replace(Math.Round(DT.Rows(I).Item(P(0)), 4), ",", ".")
+            If HasP2 AndAlso Not IsDBNull(DT.Rows(I).Item(P(1))) Then
                 WST.Cells(iRowD, 3) = Replace(Math.Round(DT.Rows(I).Item(P(1)), 4), ",", ".")
             End If
 
@@ -105,7 +105,7 @@ Partial Public Class fGraphP
         If HasP3 Then
             For I = 0 To DT2.Rows.Count - 1
                 WST.Cells(iRowPH, iR - 1) = Replace(Math.Round(DT2.Rows(I).Item("Depth"), 4), ",", ".")
-                WST.Cells(iRowPH, iR) = Replace(Math.Round(DT2.Rows(I).Item(P(2)), 4), ",", ".")
+                If Not IsDBNull(DT2.Rows(I).Item(P(2))) Then WST.Cells(iRowPH, iR) = Replace(Math.Round(DT2.Rows(I).Item(P(2)), 4), ",", ".")
 
                 My.Application.DoEvents()
                 If Cancel Then GoTo ExportEnded

@@ -5,6 +5,12 @@ Imports SurfaceWaterManager.My
 ''' Trend (J22), each through its form's own controls.
 ''' </summary>
 Public Class GraphTests1
+    Implements IDisposable
+
+    ''' <summary>Closes the main window, whose progress bar the Profile export painted, as ExcelTests does.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.fMain.Close()
+    End Sub
 
     ''' <summary>A new database with Lake A and its station S1.</summary>
     Private Function LakeWithStation(Name As String) As fMain
@@ -86,6 +92,39 @@ Public Class GraphTests1
         F.tValueD1.Value = 1
         F.tValueD2.Value = 5
         Assert.Equal({1.0, 5.0}, {F.Graph.ChartArea.AxisY.Min, F.Graph.ChartArea.AxisY.Max})
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ProfileExportLeavesTheDepthsWithoutAValueBlank()
+        Dim Main = LakeWithStation("ProfileExportBlank")
+        ' Oxygen is not measured at 2 m, nor Rotifers in the deeper zooplankton sample.
+        Execute("INSERT INTO CategoryD VALUES (1, 0, 'Oxygen', 0, 'mg/L', 0, 0, 0, 'G', Null)")
+        Execute("ALTER TABLE Field ADD COLUMN Oxygen Double, [Oxygen<] YesNo")
+        AddField(1, #6/1/2021#, 0, 0, 24)
+        AddField(2, #6/1/2021#, 2, 2, 22)
+        AddField(3, #6/1/2021#, 4, 4, 18)
+        Execute("UPDATE Field SET Oxygen = 13 - DepthF WHERE DepthF <> 2")
+        Execute("INSERT INTO CategoryD VALUES (10, 0, 'Rotifers', 7, '', 0, 0, 0, 'G', Null)")
+        Execute("ALTER TABLE [Zooplankton Concentration] ADD COLUMN Rotifers Double, [Rotifers<] YesNo")
+        Execute("INSERT INTO [Zooplankton Concentration] (ID, StationID, [Date], DepthF, DepthT, Total, Rotifers) VALUES (1, 1, " & DateToS(#6/1/2021#) & ", 0, 1, 40, 30)")
+        Execute("INSERT INTO [Zooplankton Concentration] (ID, StationID, [Date], DepthF, DepthT, Total) VALUES (2, 1, " & DateToS(#6/1/2021#) & ", 4, 6, 20)")
+        GraphTests2.OpenGraph(Main, "Profile")
+        Dim F As fGraphP = MyProject.Forms.fGraphP
+        F.TV.SelectedNode = F.TV.Nodes(0).Nodes(0).Nodes(0)
+        F.lsParameter.SelectedIndex = 1
+        F.lsParameter2.SelectedIndex = 2
+        F.lsParameter3.SelectedIndex = 2
+        Assert.Equal("Rotifers", F.lsParameter3.Text)
+        F.bView.PerformClick()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "ProfileBlank-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Watch(Function(D) Choose(D, File))
+        F.bExport.PerformClick()
+        Assert.Equal({"Exporting graph finished."}, Messages)
+        Using P As New OfficeOpenXml.ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Data")
+            Assert.Equal({"0 24 13 0.5 30", "2 22  5 ", "4 18 9  "}, Enumerable.Range(3, 3).Select(Function(R) String.Join(" ", Enumerable.Range(1, 6).Where(Function(C) C <> 4).Select(Function(C) S.Cells(R, C).Text))).ToArray())
+        End Using
         F.bClose.PerformClick()
     End Sub
 
