@@ -65,7 +65,7 @@ Partial Public Class fGraphD
          lYear = DT.Rows(0).Item("Year")
          If IU = 0 Then
             lDate = DT.Rows(0).Item("Date")
-         Else
+         ElseIf IU = 1 Then
             lMonth = DT.Rows(0).Item("Month")
          End If
       End If

@@ -6,6 +6,12 @@ Imports SurfaceWaterManager.My
 ''' (J28), Calculate Stratification (J29), and Save As Image, each through its form's own controls.
 ''' </summary>
 Public Class GraphTests3
+    Implements IDisposable
+
+    ''' <summary>Closes the main window, whose progress bar the exports painted, as ExcelTests does.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.fMain.Close()
+    End Sub
 
     Private Function Points(S As C1.Win.C1Chart.ChartDataSeries) As PointF()
         Return S.PointData.Cast(Of PointF).ToArray()
@@ -78,6 +84,26 @@ Public Class GraphTests3
         Dim Marks = F.Graph.ChartLabels.LabelsCollection.Cast(Of C1.Win.C1Chart.Label).Skip(11).ToArray()
         Assert.Equal({"S1", "S2", "S3"}, Marks.Select(Function(L) L.Text).ToArray())
         Assert.All(Marks, Sub(L) Assert.Equal(MiscColor(8), L.Style.ForeColor))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Presses an export button, answers its file dialog and reads the Data sheet's rows from row 3.</summary>
+    Private Function ExportedRows(Button As Button, Columns As Integer) As String()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Export-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Watch(Function(D) Choose(D, File))
+        Button.PerformClick()
+        Assert.Equal({"Exporting graph finished."}, Messages)
+        Using P As New OfficeOpenXml.ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Data")
+            Return Enumerable.Range(3, S.Dimension.End.Row - 2).Select(Function(R) String.Join(" ", Enumerable.Range(1, Columns).Select(Function(C) S.Cells(R, C).Text))).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DistancePlotExportByYearWritesTheYearsMeans()
+        Dim F = ViewDistancePlot(LakeAlongDistance("DistanceYear"))
+        F.lsTimeU.SelectedIndex = 2
+        Assert.Equal({"2021 S1 0 21", "2021 S2 5 17", "2021 S3 12 17"}, ExportedRows(F.bExport, 4))
         F.bClose.PerformClick()
     End Sub
 
