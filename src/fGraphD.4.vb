@@ -70,6 +70,7 @@ Partial Public Class fGraphD
          End If
       End If
       For I = 0 To RC
+         If IsDBNull(DT.Rows(I).Item("Distance")) Then Continue For
          rR = DT.Rows(I)
          If IU = 0 Then
             lC = (lDate <> rR.Item("Date"))

@@ -58,6 +58,7 @@ Partial Public Class fGraphD
         ' RC2 is the last row index, not a count. Data starts at sheet row 3, below the two header
         ' rows.
         For I = 0 To RC2
+            If IsDBNull(DT2.Rows(I).Item("Distance")) Then Continue For
             rowd = DT2.Rows(I)
             oSheet.Cells(i3, 1) = rowd("StationN")
             ' Rounds to 4 places with a dot decimal, e.g. 12,345678 becomes "12.3457".

@@ -108,6 +108,18 @@ Public Class GraphTests3
     End Sub
 
     <Fact>
+    Public Sub DistancePlotExportsLeaveOutAStationWithoutADistance()
+        Dim Main = LakeAlongDistance("DistanceNone")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (4, 1, ""S4"")")
+        AddField(7, 4, #6/1/2021#, 0, 30)
+        Dim F = ViewDistancePlot(Main)
+        F.lsGraph.SelectedIndex = 2
+        Assert.Equal({"6/1/2021 S1 0 20", "6/1/2021 S2 5 17", "6/1/2021 S3 12 15", "7/1/2021 S1 0 22", "7/1/2021 S3 12 19"}, ExportedRows(F.bExport, 4))
+        Assert.Equal({"S1 0 21", "S2 5 17", "S3 12 17"}, ExportedRows(F.bExport2, 3))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub SaveAsImageWritesTheGraphAsAJpegFile()
         Dim F = ViewDistancePlot(LakeAlongDistance("Image"))
         Dim File As String = Path.Combine(Path.GetTempPath(), "Distance-" & Guid.NewGuid().ToString("N") & ".jpg")
