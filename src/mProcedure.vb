@@ -848,6 +848,7 @@ Module mProcedure
             With DT.Rows(I)
                 If Project <> .Item("Name") Then
                     Project = CStr(.Item("Name"))
+                    Station = Nothing
 
                     nProject = TV.Nodes.Add(CStr("P" & .Item("ID")), CStr(.Item("Name")), 0, 0)
                 End If

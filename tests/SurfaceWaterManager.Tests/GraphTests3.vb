@@ -179,6 +179,21 @@ Public Class GraphTests3
     End Sub
 
     <Fact>
+    Public Sub StratificationListsEachLakesStationsThoughTheyShareAName()
+        Dim Main As fMain = NewDatabase("StratificationNames")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""Dam"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""Dam"")")
+        AddMetalimnion(1, #6/1/2021#, 3, 5)
+        AddMetalimnion(2, #6/1/2021#, 4, 6)
+        GraphTests2.OpenGraph(Main, "Stratification")
+        Dim F As fGraphS = MyProject.Forms.fGraphS
+        Assert.Equal({"Lake A: S1 Dam", "Lake B: S2 Dam"}, F.TV.Nodes.Cast(Of TreeNode).Select(Function(P) P.Text & ":" & String.Concat(P.Nodes.Cast(Of TreeNode).Select(Function(S) " " & S.Name & " " & S.Text))).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub ZooplanktonConcentrationStacksTheParametersAndTheirShares()
         Dim Main As fMain = NewDatabase("Zooplankton")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
