@@ -168,6 +168,7 @@ Err_:
                 ' BY above.
                 If Project <> .Item("Name") Then
                     Project = .Item("Name")
+                    Station = Nothing
                     Node1 = TV.Nodes.Add("P" & .Item("ID"), .Item("Name"), 0, 0)
                 End If
                 If Not IsDBNull(.Item("StationN")) Then

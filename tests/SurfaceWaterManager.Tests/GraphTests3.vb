@@ -265,6 +265,30 @@ Public Class GraphTests3
     End Sub
 
     <Fact>
+    Public Sub CalculateStratificationOfALakeWhoseStationHasTheOtherLakesName()
+        Dim Main As fMain = NewDatabase("CalculateNames")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""Dam"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""Dam"")")
+        For Each T In {(1, #6/1/2021#), (2, #7/1/2021#)}
+            AddField(T.Item1 * 2 - 1, T.Item1, T.Item2, 0, 20)
+            AddField(T.Item1 * 2, T.Item1, T.Item2, 5, 20)
+        Next
+        Watch(Function(D)
+                  Dim F = TryCast(D, fGraphCS)
+                  If F Is Nothing Then Return False
+                  F.TV.Nodes(1).Checked = True
+                  F.bCalculate.PerformClick()
+                  F.Close()
+                  Return True
+              End Function)
+        Click(Main.rGraphCS)
+        Assert.Equal("Calculating stratification finished.", Messages.Last())
+        Assert.Equal({"2 2021-07-01 0 0"}, Metalimnion())
+    End Sub
+
+    <Fact>
     Public Sub CalculateStratificationFindsTheMetalimnionFromTheTemperatures()
         Dim Main As fMain = NewDatabase("CalculateStratification")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
