@@ -586,7 +586,7 @@ Module mProcedure
                     XL.Add(DateDiff(DateInterval.Day, YY, MM) + DS, CStr(Year(MM)))
                 Next
             Case 3
-                YY = DateSerial((CInt(DT.Rows(0)("Year")) \ 10) * 10 + 10, 1, 1)
+                YY = DateSerial(((CInt(DT.Rows(0)("Year")) + 9) \ 10) * 10, 1, 1)
 
                 If TimeU = 0 Then
                     If CInt(DT.Rows(0)("Year")) <> Year(YY) Then DS = CInt(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), YY))

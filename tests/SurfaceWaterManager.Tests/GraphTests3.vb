@@ -179,6 +179,27 @@ Public Class GraphTests3
     End Sub
 
     <Fact>
+    Public Sub StratificationByYearMarksTheDecadeItStartsIn()
+        Dim Main As fMain = NewDatabase("StratificationDecade")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        AddMetalimnion(1, #6/1/2020#, 3, 5)
+        AddMetalimnion(1, #6/1/2021#, 4, 6)
+        AddField(1, 1, #6/1/2020#, 10, 8)
+        AddField(2, 1, #6/1/2021#, 10, 8)
+        GraphTests2.OpenGraph(Main, "Stratification")
+        Dim F As fGraphS = MyProject.Forms.fGraphS
+        F.TV.Nodes(0).Checked = True
+        F.lsTimeU.SelectedIndex = 2
+        F.lsTimeI.SelectedIndex = 3
+        ' Both graphs mark 2020 where the first year starts.
+        For Each G In {F.Graph, F.Graph2}
+            Assert.Equal({"0 2020"}, G.ChartArea.AxisX.ValueLabels.Cast(Of C1.Win.C1Chart.ValueLabel).Select(Function(L) L.NumericValue & " " & L.Text).ToArray())
+        Next
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub StratificationListsEachLakesStationsThoughTheyShareAName()
         Dim Main As fMain = NewDatabase("StratificationNames")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
