@@ -65,11 +65,12 @@ Partial Public Class fGraphD
          lYear = DT.Rows(0).Item("Year")
          If IU = 0 Then
             lDate = DT.Rows(0).Item("Date")
-         Else
+         ElseIf IU = 1 Then
             lMonth = DT.Rows(0).Item("Month")
          End If
       End If
       For I = 0 To RC
+         If IsDBNull(DT.Rows(I).Item("Distance")) Then Continue For
          rR = DT.Rows(I)
          If IU = 0 Then
             lC = (lDate <> rR.Item("Date"))

@@ -6,6 +6,12 @@ Imports SurfaceWaterManager.My
 ''' (J28), Calculate Stratification (J29), and Save As Image, each through its form's own controls.
 ''' </summary>
 Public Class GraphTests3
+    Implements IDisposable
+
+    ''' <summary>Closes the main window, whose progress bar the exports painted, as ExcelTests does.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.fMain.Close()
+    End Sub
 
     Private Function Points(S As C1.Win.C1Chart.ChartDataSeries) As PointF()
         Return S.PointData.Cast(Of PointF).ToArray()
@@ -81,6 +87,38 @@ Public Class GraphTests3
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>Presses an export button, answers its file dialog and reads the Data sheet's rows from row 3.</summary>
+    Private Function ExportedRows(Button As Button, Columns As Integer) As String()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "Export-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        Watch(Function(D) Choose(D, File))
+        Button.PerformClick()
+        Assert.Equal({"Exporting graph finished."}, Messages)
+        Using P As New OfficeOpenXml.ExcelPackage(New FileInfo(File))
+            Dim S = P.Workbook.Worksheets("Data")
+            Return Enumerable.Range(3, S.Dimension.End.Row - 2).Select(Function(R) String.Join(" ", Enumerable.Range(1, Columns).Select(Function(C) S.Cells(R, C).Text))).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DistancePlotExportByYearWritesTheYearsMeans()
+        Dim F = ViewDistancePlot(LakeAlongDistance("DistanceYear"))
+        F.lsTimeU.SelectedIndex = 2
+        Assert.Equal({"2021 S1 0 21", "2021 S2 5 17", "2021 S3 12 17"}, ExportedRows(F.bExport, 4))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub DistancePlotExportsLeaveOutAStationWithoutADistance()
+        Dim Main = LakeAlongDistance("DistanceNone")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (4, 1, ""S4"")")
+        AddField(7, 4, #6/1/2021#, 0, 30)
+        Dim F = ViewDistancePlot(Main)
+        F.lsGraph.SelectedIndex = 2
+        Assert.Equal({"6/1/2021 S1 0 20", "6/1/2021 S2 5 17", "6/1/2021 S3 12 15", "7/1/2021 S1 0 22", "7/1/2021 S3 12 19"}, ExportedRows(F.bExport, 4))
+        Assert.Equal({"S1 0 21", "S2 5 17", "S3 12 17"}, ExportedRows(F.bExport2, 3))
+        F.bClose.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub SaveAsImageWritesTheGraphAsAJpegFile()
         Dim F = ViewDistancePlot(LakeAlongDistance("Image"))
@@ -137,6 +175,42 @@ Public Class GraphTests3
         ' Layers and lines in the colour profile's colours.
         Assert.Equal({MiscColor(1), MiscColor(2), MiscColor(3), MiscColor(4)}, Enumerable.Range(0, 4).Select(Function(I) Layers(I).FillStyle.Color1).ToArray())
         Assert.Equal({MiscColor(5), MiscColor(6), MiscColor(7)}, Enumerable.Range(0, 3).Select(Function(I) Lines(I).FillStyle.Color1).ToArray())
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub StratificationByYearMarksTheDecadeItStartsIn()
+        Dim Main As fMain = NewDatabase("StratificationDecade")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        AddMetalimnion(1, #6/1/2020#, 3, 5)
+        AddMetalimnion(1, #6/1/2021#, 4, 6)
+        AddField(1, 1, #6/1/2020#, 10, 8)
+        AddField(2, 1, #6/1/2021#, 10, 8)
+        GraphTests2.OpenGraph(Main, "Stratification")
+        Dim F As fGraphS = MyProject.Forms.fGraphS
+        F.TV.Nodes(0).Checked = True
+        F.lsTimeU.SelectedIndex = 2
+        F.lsTimeI.SelectedIndex = 3
+        ' Both graphs mark 2020 where the first year starts.
+        For Each G In {F.Graph, F.Graph2}
+            Assert.Equal({"0 2020"}, G.ChartArea.AxisX.ValueLabels.Cast(Of C1.Win.C1Chart.ValueLabel).Select(Function(L) L.NumericValue & " " & L.Text).ToArray())
+        Next
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub StratificationListsEachLakesStationsThoughTheyShareAName()
+        Dim Main As fMain = NewDatabase("StratificationNames")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""Dam"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""Dam"")")
+        AddMetalimnion(1, #6/1/2021#, 3, 5)
+        AddMetalimnion(2, #6/1/2021#, 4, 6)
+        GraphTests2.OpenGraph(Main, "Stratification")
+        Dim F As fGraphS = MyProject.Forms.fGraphS
+        Assert.Equal({"Lake A: S1 Dam", "Lake B: S2 Dam"}, F.TV.Nodes.Cast(Of TreeNode).Select(Function(P) P.Text & ":" & String.Concat(P.Nodes.Cast(Of TreeNode).Select(Function(S) " " & S.Name & " " & S.Text))).ToArray())
         F.bClose.PerformClick()
     End Sub
 
@@ -209,6 +283,30 @@ Public Class GraphTests3
         Assert.True(IsDBNull(Misc.Rows(0)("Trend")))
         Assert.Equal(Color.Purple.ToArgb, MiscColor(8).ToArgb)
         F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub CalculateStratificationOfALakeWhoseStationHasTheOtherLakesName()
+        Dim Main As fMain = NewDatabase("CalculateNames")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""Dam"")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (2, 2, ""Dam"")")
+        For Each T In {(1, #6/1/2021#), (2, #7/1/2021#)}
+            AddField(T.Item1 * 2 - 1, T.Item1, T.Item2, 0, 20)
+            AddField(T.Item1 * 2, T.Item1, T.Item2, 5, 20)
+        Next
+        Watch(Function(D)
+                  Dim F = TryCast(D, fGraphCS)
+                  If F Is Nothing Then Return False
+                  F.TV.Nodes(1).Checked = True
+                  F.bCalculate.PerformClick()
+                  F.Close()
+                  Return True
+              End Function)
+        Click(Main.rGraphCS)
+        Assert.Equal("Calculating stratification finished.", Messages.Last())
+        Assert.Equal({"2 2021-07-01 0 0"}, Metalimnion())
     End Sub
 
     <Fact>
