@@ -1,7 +1,8 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Report > Monthly / Yearly > Elevation (J39), Distance Plot (J42), Range Plot (J43) and Comparison (J44):
-''' the PDF read back as ReportTests does, and the points of the last period's chart.</summary>
+''' <summary>Report > Monthly / Yearly > Elevation (J39), Distance Plot (J42), Range Plot (J43) and Comparison (J44), Report > All
+''' Graphs (J46) and All Parameters Trend (J47): the PDF read back as ReportTests does, and the points, labels and colours of the
+''' last chart.</summary>
 Public Class ReportTests2
     Implements IDisposable
 
@@ -112,6 +113,23 @@ Public Class ReportTests2
         Assert.Contains("Temperature Comparison Yearly Report", Read.Text)
         ' 2020: each station's means on 1 May (day 0) and 1 June (day 31).
         Assert.Equal({"St1 0:11 31:12", "St2 0:12 31:13"}, Series(F.Graph))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Opens Report > All Graphs on a lake and picks Field > Temperature.</summary>
+    Private Function AllGraphs(Name As String) As fReportA
+        CType(Lake(Name).rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        Return F
+    End Function
+
+    <Fact>
+    Public Sub AllGraphsReportWithoutPlanktonSpeciesWritesEveryChart()
+        ' The new database's plankton categories hold only their Total.
+        Dim F = AllGraphs("AllGraphsNoSpecies")
+        View(F.TV, Nothing, F.bView)
+        Assert.Equal(10, ReportTests.Pdf(ADPath & "Report.PDF").Pages)
         F.bClose.PerformClick()
     End Sub
 End Class
