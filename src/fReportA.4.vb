@@ -138,7 +138,7 @@ Partial Public Class fReportA
             .Item("StationV").Text = Station
             .Item("Stratification").Visible = cStratification.Checked
             ' The array order must match the items of lsStratification.
-            .Item("StratificationV").Text = (New String() {"Epilimnion / Isothermal", "Metalimnion", "Hypolimnion"})(lsStratification.SelectedIndex)
+            .Item("StratificationV").Text = (New String() {"Epilimnion", "Metalimnion", "Hypolimnion", "Isothermal"})(lsStratification.SelectedIndex)
             .Item("StratificationV").Visible = cStratification.Checked
             .Item("Y").Text = Parameter & " (" & Mid(tvP.SelectedNode.Name, 4) & ")"
         End With

@@ -132,4 +132,19 @@ Public Class ReportTests2
         Assert.Equal(10, ReportTests.Pdf(ADPath & "Report.PDF").Pages)
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportOfTheIsothermalLayer()
+        Dim F = AllGraphs("AllGraphsIsothermal")
+        For Each D In {"5/1/2019", "6/1/2019", "5/1/2020", "6/1/2020"}
+            Execute("INSERT INTO Metalimnion VALUES (1, 2, #" & D & "#, 0, 0)")
+        Next
+        F.cStratification.Checked = True
+        F.lsStratification.SelectedIndex = 3
+        View(F.TV, Nothing, F.bView)
+        ' The distance plot names the layer, and its average holds St2 (2 km), the isothermal station, alone.
+        Assert.Equal("Isothermal", F.GraphD.ChartLabels("StratificationV").Text)
+        Assert.Equal({"Average 2:11.5"}, Series(F.GraphD2))
+        F.bClose.PerformClick()
+    End Sub
 End Class
