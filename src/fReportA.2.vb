@@ -134,6 +134,7 @@ Partial Public Class fReportA
 
             If C(Series).IsEmpty Then C(Series) = .FillStyle.Color1
 
+            .LineStyle.Pattern = IIf(cViewL.Checked, LinePatternEnum.Solid, LinePatternEnum.None)
             .LineStyle.Thickness = 2
             ' The combo index is used directly as the fit type, so the order of items in lsLine
             ' must follow the FitTypeEnum values.

@@ -147,4 +147,14 @@ Public Class ReportTests2
         Assert.Equal({"Average 2:11.5"}, Series(F.GraphD2))
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportWithoutLinesDrawsNoDistanceLines()
+        Dim F = AllGraphs("AllGraphsNoLine")
+        F.cViewL.Checked = False
+        View(F.TV, Nothing, F.bView)
+        Assert.All(F.GraphD.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries),
+                   Sub(S) Assert.Equal(C1.Win.C1Chart.LinePatternEnum.None, S.LineStyle.Pattern))
+        F.bClose.PerformClick()
+    End Sub
 End Class
