@@ -38,6 +38,7 @@ Partial Public Class fReportA
             GraphPZ.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
             GraphPZ2.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
             If IsDBNull(Table2.Rows(I).Item("Color")) And CPZ(I).IsEmpty Then CPZ(I) = GraphPZ.ChartGroups(0).ChartData(I).FillStyle.Color1
+            If Not IsDBNull(Table2.Rows(I).Item("Color")) Then CPZ(I) = Color.FromArgb(Table2.Rows(I).Item("Color"))
         Next
         ColumnN = IIf(ColumnN = "", " 0", Mid(ColumnN, 3)) & " AS [~Total_] "
         RC = GetData(DT, QSQL2("SELECT Q.*," & ColumnN & "FROM (SELECT" & IIf(DBType = 1, " TOP 100 PERCENT", "") & DateF1(IU, "") & Column & " FROM [" & Table & "] LEFT JOIN Station ON [" & Table & "].StationID = Station.ID WHERE " & SQL & " GROUP BY" & DateF2(IU, "") & "ORDER BY" & DateF2(IU, "") & QAS & "Q"), True)

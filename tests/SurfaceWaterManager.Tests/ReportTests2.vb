@@ -157,4 +157,15 @@ Public Class ReportTests2
                    Sub(S) Assert.Equal(C1.Win.C1Chart.LinePatternEnum.None, S.LineStyle.Pattern))
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportDrawsASpeciesInItsSavedColour()
+        Dim F = AllGraphs("AllGraphsColour")
+        Execute("INSERT INTO CategoryD VALUES (13, 0, 'Daphnia', 9, '', 0, 0, 0, 'G', " & Color.Teal.ToArgb() & ")")
+        Execute("ALTER TABLE [Phytoplankton Biomass] ADD COLUMN Daphnia DOUBLE, [Daphnia<] BIT")
+        View(F.TV, Nothing, F.bView)
+        ' The last plankton charts are Phytoplankton Biomass's.
+        Assert.Equal(Color.Teal.ToArgb(), F.GraphPZ.ChartGroups(0).ChartData(0).FillStyle.Color1.ToArgb())
+        F.bClose.PerformClick()
+    End Sub
 End Class
