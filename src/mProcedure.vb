@@ -644,7 +644,7 @@ Module mProcedure
         Else
             I2 = CInt(DT.Rows(0)("Month"))
 
-            If lsTimeU.SelectedIndex = 0 AndAlso DateAndTime.Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True))
+            If lsTimeU.SelectedIndex <> 0 OrElse DateAndTime.Day(CDate(DT.Rows(0)("Date"))) = 1 Then XL.Add(0, MonthName(I2, True))
 
             For I = 1 To LR
                 If I2 <> DT.Rows(I)("Month") Then

@@ -116,6 +116,16 @@ Public Class ReportTests2
         F.bClose.PerformClick()
     End Sub
 
+    <Fact>
+    Public Sub YearlyComparisonReportAveragedByMonthLabelsEveryMonth()
+        Dim F = Open(Of fReportC)(Lake("ComparisonMonth").rReportY, "Comparison")
+        F.lsTimeU.SelectedIndex = 1
+        View(F.TV, F.tvP, F.bView)
+        ' 2020: May at day 0 and June at day 31, each month named under its points.
+        Assert.Equal({"0 May", "31 Jun"}, F.Graph.ChartArea.AxisX.ValueLabels.Cast(Of C1.Win.C1Chart.ValueLabel).Select(Function(V) V.NumericValue & " " & V.Text))
+        F.bClose.PerformClick()
+    End Sub
+
     ''' <summary>Opens Report > All Graphs on a lake and picks Field > Temperature.</summary>
     Private Function AllGraphs(Name As String) As fReportA
         CType(Lake(Name).rReportA.View, ToolStripItem).PerformClick()
