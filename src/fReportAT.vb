@@ -155,6 +155,11 @@ Public Class fReportAT
             For I3 = 0 To RC
                 If IsDBNull(DT.Rows(I3)(Parameter)) = False Then DS.PointData.Add(New PointF(DateDiff("d", DT.Rows(0)("Date"), DT.Rows(I3)("Date")), DT.Rows(I3)(Parameter)))
             Next
+        ElseIf IU = 2 Then
+            ' Averaged by year, rows carry only Year, so each is placed on its 1 January.
+            For I3 = 0 To RC
+                If IsDBNull(DT.Rows(I3)(Parameter)) = False Then DS.PointData.Add(New PointF(DateDiff("d", DateSerial(DT.Rows(0)("Year"), 1, 1), DateSerial(DT.Rows(I3)("Year"), 1, 1)), DT.Rows(I3)(Parameter)))
+            Next
         Else
             For I3 = 0 To RC
                 ' Averaged rows carry only Year and Month, so each is placed on the 1st of its

@@ -178,4 +178,17 @@ Public Class ReportTests2
         Assert.Equal(Color.Teal.ToArgb(), F.GraphPZ.ChartGroups(0).ChartData(0).FillStyle.Color1.ToArgb())
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportAveragedByYear()
+        CType(Lake("AllParametersYear").rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        F.cTimeU.Checked = True
+        F.lsTimeU.SelectedIndex = 2
+        View(F.TV, Nothing, F.bView)
+        ' The cover, then St1's and St2's charts; St2's yearly means sit on 1 January 2019 and 2020.
+        Assert.Equal(2, ReportTests.Pdf(ADPath & "ReportTA.PDF").Pages)
+        Assert.Equal({" 0:10.5 365:12.5"}, Series(F.Graph))
+        F.bClose.PerformClick()
+    End Sub
 End Class
