@@ -178,7 +178,7 @@ Public Class fReportAT
             ' Sign is written separately to avoid "+ -", e.g. coefficients -2.5 and 0.01234567
             ' give "y = 0.0123x - 2.5".
             Graph.ChartLabels("RegressionFV").Text = "y = " & Math.Round(RS.Coeffs(1), 4) & "x " & IIf(RS.Coeffs(0) < 0, "- ", "+ ") & Math.Abs(Math.Round(RS.Coeffs(0), 4))
-            Graph.ChartLabels("RegressionCV").Text = IIf(Math.Round(RS.Rsq, 4) = "NaN", "-", Math.Round(RS.Rsq, 4))
+            Graph.ChartLabels("RegressionCV").Text = IIf(Double.IsNaN(RS.Rsq), "-", Math.Round(RS.Rsq, 4))
             RS = Nothing
         End If
         ViewTime(Graph, DT, lsTimeU, lsTimeI, cTimeU.Checked, 10)

@@ -191,4 +191,14 @@ Public Class ReportTests2
         Assert.Equal({" 0:10.5 365:12.5"}, Series(F.Graph))
         F.bClose.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportOfEqualValuesHasNoRSquared()
+        CType(Lake("AllParametersEqual").rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        Execute("UPDATE Field SET Temperature = 7")
+        View(F.TV, Nothing, F.bView)
+        Assert.Equal("-", F.Graph.ChartLabels("RegressionCV").Text)
+        F.bClose.PerformClick()
+    End Sub
 End Class
