@@ -1,7 +1,8 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Report > Monthly / Yearly > Elevation (J39), Distance Plot (J42), Range Plot (J43) and Comparison (J44):
-''' the PDF read back as ReportTests does, and the points of the last period's chart.</summary>
+''' <summary>Report > Monthly / Yearly > Elevation (J39), Distance Plot (J42), Range Plot (J43) and Comparison (J44), Report > All
+''' Graphs (J46) and All Parameters Trend (J47): the PDF read back as ReportTests does, and the points, labels and colours of the
+''' last chart.</summary>
 Public Class ReportTests2
     Implements IDisposable
 
@@ -112,6 +113,92 @@ Public Class ReportTests2
         Assert.Contains("Temperature Comparison Yearly Report", Read.Text)
         ' 2020: each station's means on 1 May (day 0) and 1 June (day 31).
         Assert.Equal({"St1 0:11 31:12", "St2 0:12 31:13"}, Series(F.Graph))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub YearlyComparisonReportAveragedByMonthLabelsEveryMonth()
+        Dim F = Open(Of fReportC)(Lake("ComparisonMonth").rReportY, "Comparison")
+        F.lsTimeU.SelectedIndex = 1
+        View(F.TV, F.tvP, F.bView)
+        ' 2020: May at day 0 and June at day 31, each month named under its points.
+        Assert.Equal({"0 May", "31 Jun"}, F.Graph.ChartArea.AxisX.ValueLabels.Cast(Of C1.Win.C1Chart.ValueLabel).Select(Function(V) V.NumericValue & " " & V.Text))
+        F.bClose.PerformClick()
+    End Sub
+
+    ''' <summary>Opens Report > All Graphs on a lake and picks Field > Temperature.</summary>
+    Private Function AllGraphs(Name As String) As fReportA
+        CType(Lake(Name).rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        Return F
+    End Function
+
+    <Fact>
+    Public Sub AllGraphsReportWithoutPlanktonSpeciesWritesEveryChart()
+        ' The new database's plankton categories hold only their Total.
+        Dim F = AllGraphs("AllGraphsNoSpecies")
+        View(F.TV, Nothing, F.bView)
+        Assert.Equal(10, ReportTests.Pdf(ADPath & "Report.PDF").Pages)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportOfTheIsothermalLayer()
+        Dim F = AllGraphs("AllGraphsIsothermal")
+        For Each D In {"5/1/2019", "6/1/2019", "5/1/2020", "6/1/2020"}
+            Execute("INSERT INTO Metalimnion VALUES (1, 2, #" & D & "#, 0, 0)")
+        Next
+        F.cStratification.Checked = True
+        F.lsStratification.SelectedIndex = 3
+        View(F.TV, Nothing, F.bView)
+        ' The distance plot names the layer, and its average holds St2 (2 km), the isothermal station, alone.
+        Assert.Equal("Isothermal", F.GraphD.ChartLabels("StratificationV").Text)
+        Assert.Equal({"Average 2:11.5"}, Series(F.GraphD2))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportWithoutLinesDrawsNoDistanceLines()
+        Dim F = AllGraphs("AllGraphsNoLine")
+        F.cViewL.Checked = False
+        View(F.TV, Nothing, F.bView)
+        Assert.All(F.GraphD.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries),
+                   Sub(S) Assert.Equal(C1.Win.C1Chart.LinePatternEnum.None, S.LineStyle.Pattern))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllGraphsReportDrawsASpeciesInItsSavedColour()
+        Dim F = AllGraphs("AllGraphsColour")
+        Execute("INSERT INTO CategoryD VALUES (13, 0, 'Daphnia', 9, '', 0, 0, 0, 'G', " & Color.Teal.ToArgb() & ")")
+        Execute("ALTER TABLE [Phytoplankton Biomass] ADD COLUMN Daphnia DOUBLE, [Daphnia<] BIT")
+        View(F.TV, Nothing, F.bView)
+        ' The last plankton charts are Phytoplankton Biomass's.
+        Assert.Equal(Color.Teal.ToArgb(), F.GraphPZ.ChartGroups(0).ChartData(0).FillStyle.Color1.ToArgb())
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportAveragedByYear()
+        CType(Lake("AllParametersYear").rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        F.cTimeU.Checked = True
+        F.lsTimeU.SelectedIndex = 2
+        View(F.TV, Nothing, F.bView)
+        ' The cover, then St1's and St2's charts; St2's yearly means sit on 1 January 2019 and 2020.
+        Assert.Equal(2, ReportTests.Pdf(ADPath & "ReportTA.PDF").Pages)
+        Assert.Equal({" 0:10.5 365:12.5"}, Series(F.Graph))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AllParametersTrendReportOfEqualValuesHasNoRSquared()
+        CType(Lake("AllParametersEqual").rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        Execute("UPDATE Field SET Temperature = 7")
+        View(F.TV, Nothing, F.bView)
+        Assert.Equal("-", F.Graph.ChartLabels("RegressionCV").Text)
         F.bClose.PerformClick()
     End Sub
 End Class
