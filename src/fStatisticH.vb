@@ -101,6 +101,12 @@ Public Class fStatisticH
             .Item("StratificationV").Visible = cStratification.Checked
             .Item("X").Text = Parameter & " (" & Mid(tvP.SelectedNode.Name, 4) & ")"
         End With
+        ' The axis titles centred on the plot, as ViewTime places them.
+        Graph.GetImage()
+        With Graph.ChartArea.PlotArea
+            Graph.ChartLabels("Y").AttachMethodData.Y = .Location.Y + (.Size.Height - Graph.ChartLabels("Y").Size.Width) / 2
+            Graph.ChartLabels("X").AttachMethodData.X = .Location.X + (.Size.Width - Graph.ChartLabels("X").Size.Width) / 2
+        End With
 
         Graph.Visible = True
         bExport.Enabled = True

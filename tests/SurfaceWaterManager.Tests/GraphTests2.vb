@@ -140,6 +140,10 @@ Public Class GraphTests2
         Dim Mean = F.Graph.ChartArea.AxisX.ValueLabels(0)
         Assert.Equal(4.82, Mean.NumericValue, 6)
         Assert.Equal(MiscColor(11), Mean.Color)
+        ' The axis titles are centred on the plot.
+        Dim PA = F.Graph.ChartArea.PlotArea, X = F.Graph.ChartLabels("X"), Y = F.Graph.ChartLabels("Y")
+        Assert.Equal(PA.Location.X + PA.Size.Width / 2, X.AttachMethodData.X + X.Size.Width / 2, 0)
+        Assert.Equal(PA.Location.Y + PA.Size.Height / 2, Y.AttachMethodData.Y + Y.Size.Width / 2, 0)
 
         ' January to May only: 1, 2, 2.5, 3, 4 in 4 classes of width 0.75.
         F.cRangeD.Checked = True
