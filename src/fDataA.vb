@@ -681,6 +681,7 @@ Public Class fDataA
             NR = DT.Rows(I)
             If PP <> NR("ProjectN") & "" Then
                 PP = NR("ProjectN") & ""
+                SP = ""
                 NP = TV.Nodes.Add("P" & NR("ProjectID"), NR("ProjectN") & "", 0, 0)
             End If
             If IsDBNull(NR("StationN")) Then
