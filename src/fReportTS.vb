@@ -31,7 +31,7 @@ Public Class fReportTS
 
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         dSave.FileName = Parameter & " Seasonal Trend Yearly Report"
-        dSave.ShowDialog()
+        If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If dSave.FileName = "" Then Exit Sub
 

@@ -241,6 +241,10 @@ Public Class ReportTests
         Dim Read = Pdf(ADPath & "ReportYTS.PDF")
         Assert.Equal(2, Read.Pages)
         Assert.Contains("Temperature Seasonal Trend Yearly Report", Read.Text)
+        ' Save, cancelled in its dialog: no copy under the offered name.
+        Watch(AddressOf CancelFile)
+        F.bSave.PerformClick()
+        Assert.False(File.Exists(F.dSave.FileName))
         F.bClose.PerformClick()
     End Sub
 
@@ -260,6 +264,10 @@ Public Class ReportTests
         Dim Read = Pdf(ADPath & "ReportYS.PDF")
         Assert.Equal(3, Read.Pages)
         Assert.Contains("Stratification Yearly Report", Read.Text)
+        ' Save, cancelled in its dialog: no copy under the offered name.
+        Watch(AddressOf CancelFile)
+        F.bSave.PerformClick()
+        Assert.False(File.Exists(F.dSave.FileName))
         F.bClose.PerformClick()
     End Sub
 
