@@ -12,7 +12,7 @@ Public Class fGraphC
     Dim DTC As New DataTable
     Dim Table As String, Parameter As String, ParameterQ As String
     Dim HasS As Boolean, Project As String, Station As String, FromQ As String
-    Dim C(0), CS(0) As Color
+    Dim CS(0) As Color
     Dim Series As Integer = -1
     Dim RC As Integer = -1
     Dim I, IU As Integer
@@ -40,16 +40,14 @@ Public Class fGraphC
         For Series = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
             If Graph.ChartGroups(0).ChartData.SeriesList(Series).Tag = ID Then Exit Sub
         Next
-        If Series > UBound(C) Then ReDim Preserve C(Series)
         If ID > UBound(CS) Then ReDim Preserve CS(ID)
         With Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
             If CS(ID).IsEmpty Then CS(ID) = .FillStyle.Color1
-            C(Series) = CS(ID)
             For Each R As DataRow In DTC.Rows
-                If R("ID") = ID AndAlso Not IsDBNull(R("Color")) Then C(Series) = Color.FromArgb(R("Color"))
+                If R("ID") = ID AndAlso Not IsDBNull(R("Color")) Then CS(ID) = Color.FromArgb(R("Color"))
             Next
-            .FillStyle.Color1 = C(Series)
-            .SymbolStyle.Color = C(Series)
+            .FillStyle.Color1 = CS(ID)
+            .SymbolStyle.Color = CS(ID)
             .SymbolStyle.Shape = IIf(cViewP.Checked, SymbolShapeEnum.Box, SymbolShapeEnum.None)
             .LineStyle.Pattern = IIf(cViewL.Checked, LinePatternEnum.Solid, LinePatternEnum.None)
             .LineStyle.Thickness = 2
@@ -159,7 +157,9 @@ Public Class fGraphC
             For S As Integer = 1 To N
                 CH.SeriesCollection.NewSeries()
                 CH.SeriesCollection(S).Name = "=Data!" & WS.Cells(1, S + 1).Address(False, False)
-                CH.SeriesCollection(S).Border.Color = RGB(C(S - 1).R, C(S - 1).G, C(S - 1).B)
+                With CS(Graph.ChartGroups(0).ChartData(S - 1).Tag)
+                    CH.SeriesCollection(S).Border.Color = RGB(.R, .G, .B)
+                End With
                 CH.SeriesCollection(S).MarkerStyle = Microsoft.Office.Interop.Excel.XlMarkerStyle.xlMarkerStyleCircle
                 CH.SeriesCollection(S).XValues = "=Data!A3:A" & R
                 CH.SeriesCollection(S).Values = "=Data!" & WS.Cells(3, S + 1).Address(False, False) & ":" & WS.Cells(R, S + 1).Address(False, False)
@@ -207,7 +207,7 @@ L1:
     Private Sub bSaveColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSaveColor.Click
         ConnectionOpen()
         For S As Integer = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
-            ExecuteQuery("UPDATE Station SET Color = ? WHERE ID = ?", C(S).ToArgb, CInt(Graph.ChartGroups(0).ChartData(S).Tag))
+            ExecuteQuery("UPDATE Station SET Color = ? WHERE ID = ?", CS(Graph.ChartGroups(0).ChartData(S).Tag).ToArgb, CInt(Graph.ChartGroups(0).ChartData(S).Tag))
         Next
         ConnectionClose()
     End Sub
@@ -231,8 +231,7 @@ L1:
     Private Sub Graph_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Graph.Click
         Graph.ChartLabels("Tooltip").Visible = False
         If Series < 0 Then Exit Sub
-        ChangeColor(Graph, C(Series), Series)
-        CS(Graph.ChartGroups(0).ChartData(Series).Tag) = C(Series)
+        ChangeColor(Graph, CS(Graph.ChartGroups(0).ChartData(Series).Tag), Series)
     End Sub
 
     Private Sub fGraphC_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
