@@ -277,8 +277,8 @@ Partial Public Class fDatabasePr
             " Double, [" & CT1 & "<] YesNo", DBField & " float, [" & _
             CT1 & "<] bit NOT Null CONSTRAINT [DF_" & TableName & "_" & CT1 & "] DEFAULT 0", _
             "(" & DBField & " float, " & Chr(34) & CT1 & "<" & Chr(34) & " number(1) DEFAULT 0 NOT Null)"})(DBType))
-            ExecuteQuery(QSQL2("UPDATE CategoryD SET [Column] = '") & Mid(Sheet2.Cells(1, CK1 + I2).Address(, False), 1, InStr(Sheet2.Cells(1, CK1 + I2).Address(, False), "$") - 1) & "' WHERE CategoryID = " & ID & QSQL(" AND Name = " & Chr(34) & CT1 & Chr(34)))
           End If
+          ExecuteQuery(QSQL2("UPDATE CategoryD SET [Column] = '") & Mid(Sheet2.Cells(1, CK1 + I2).Address(, False), 1, InStr(Sheet2.Cells(1, CK1 + I2).Address(, False), "$") - 1) & "' WHERE CategoryID = " & ID & QSQL(" AND Name = " & Chr(34) & CT1 & Chr(34)))
           If Not IsNothing(Sheet2) Then  'excel
             Sheet2.Cells(1, CK1 + I2) = CT1
             Sheet2.Cells(2, CK1 + I2) = DTD.Rows(I2).Item("Unit")

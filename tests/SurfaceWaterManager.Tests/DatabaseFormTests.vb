@@ -70,6 +70,8 @@ Public Class DatabaseFormTests
                 Dim DTD As DataTable = F.gDataD.DataSource
                 Add(DTD, 1, False, "TP", 5, "", 0, 0, 0)
                 Add(DTD, 2, False, "TN", 0, "ppm", 0, 0, 0)
+                GridTests.Leave(F.gData, 3) : Pump()
+                Add(DTD, 2, False, "Copepoda", 0, "#/L", 0, 0, 0)
                 F.bSave.PerformClick()
             End Sub, Step4)
         Dim Station = Sub(F As fDatabaseS, ID As Integer, Name As String)
@@ -111,8 +113,10 @@ Public Class DatabaseFormTests
         Using P As New OfficeOpenXml.ExcelPackage(New FileInfo(Template))
             Dim Heads = Function(Sheet As String) String.Join(" ", Enumerable.Range(4, 4).Select(Function(C) P.Workbook.Worksheets(Sheet).Cells(1, C).Text & "/" & P.Workbook.Worksheets(Sheet).Cells(2, C).Text))
             Assert.Equal("From Depth/m To Depth/m TN/ppm TP/mg/L", Heads("Nutrients"))
-            Assert.Equal("From Depth/m To Depth/m Total/#/L /", Heads("Zooplankton Concentration"))
+            Assert.Equal("From Depth/m To Depth/m Copepoda/#/L Total/#/L", Heads("Zooplankton Concentration"))
         End Using
+        ' Each species has the letter of the column it was written to.
+        Assert.Equal({"Copepoda/F", "Total/G"}, Query("SELECT Name, [Column] FROM CategoryD WHERE CategoryID = 10 ORDER BY Name").Rows.Cast(Of DataRow).Select(Function(R) R(0) & "/" & R(1)).ToArray())
     End Sub
 
     <Fact>

@@ -23,7 +23,7 @@ Public Class GridTests
     End Sub
 
     ''' <summary>Moves to another row, so the grid stores the row being left.</summary>
-    Private Shared Sub Leave(G As C1TrueDBGrid, Row As Integer)
+    Friend Shared Sub Leave(G As C1TrueDBGrid, Row As Integer)
         Dim D = View(G)
         D.CurrentCell = D(D.CurrentCellAddress.X, Row)
         Application.DoEvents()
