@@ -181,7 +181,7 @@ Module mFunction
                     S2 &= ", " & TV.Nodes(I).Nodes(I2).Text
                 Next
 
-                If Not cGroup.Checked Then
+                If Not (HasS And cGroup.Checked) Then
                     ID &= " OR " & IIf(HasS, "Station.", "") & "ProjectID = " & Mid(TV.Nodes(I).Name, 2)
                     IDS &= " OR ProjectID = " & Mid(TV.Nodes(I).Name, 2)
                 End If
@@ -201,8 +201,8 @@ Module mFunction
 
         Project = Mid(S, 3)
         Station = Mid(S2, 3)
-        ID = IIf(cGroup.Checked, "Station.[Group] = " & QText(lsGroup.Text), "(" & Mid(ID, 5) & ")")
-        IDS = IIf(cGroup.Checked, "[Group] = " & QText(lsGroup.Text), "(" & Mid(IDS, 5) & ")")
+        ID = IIf(HasS And cGroup.Checked, "Station.[Group] = " & QText(lsGroup.Text), "(" & Mid(ID, 5) & ")")
+        IDS = IIf(HasS And cGroup.Checked, "[Group] = " & QText(lsGroup.Text), "(" & Mid(IDS, 5) & ")")
 
         HasID = (ID <> "()")
         If Not HasID Then

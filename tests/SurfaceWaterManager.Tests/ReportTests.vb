@@ -289,6 +289,32 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub AllGraphsReportByGroupDrawsTheElevationOfTheGroupsProjects()
+        Dim Main As fMain = Lake("AllGraphsGroup")
+        Execute("UPDATE Station SET [Group] = 'North' WHERE ID = 1")
+        Execute("INSERT INTO Project VALUES (2, 'Lake B', 'B', '')")
+        Execute("INSERT INTO Station VALUES (3, 2, 'St3', 12, 22, '', 0, Null)")
+        Execute("INSERT INTO Elevation VALUES (1, 1, Null, #5/1/2019#, Null, Null, 100, 0)")
+        Execute("INSERT INTO Elevation VALUES (2, 2, Null, #5/1/2019#, Null, Null, 200, 0)")
+        CType(Main.rReportA.View, ToolStripItem).PerformClick()
+        Dim F As fReportA = MyProject.Forms.fReportA
+        F.cGroup.Checked = True
+        F.lsGroup.SelectedIndex = 0
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        ' The chart is drawn again for Flow: its Elevation points are read as it is invalidated, which needs a handle.
+        Dim Elevation As Single() = Nothing
+        F.GraphEF.Handle.ToString()
+        AddHandler F.GraphEF.Invalidated, Sub() If F.GraphEF.Header.Text = "Elevation" Then Elevation = Points(F.GraphEF, 0).Select(Function(P) P.Y).ToArray()
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        Assert.True(IO.File.Exists(ADPath & "Report.PDF"))
+        ' Elevation is kept by project: Lake A's, whose St1 is in the group.
+        Assert.Equal({100.0F}, Elevation)
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub AllParametersTrendReportByGroupListsTheGroupsStations()
         Dim Main As fMain = Lake("AllParametersGroup")
         Execute("UPDATE Station SET [Group] = 'North' WHERE ID = 1")
