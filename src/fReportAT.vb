@@ -251,10 +251,10 @@ Public Class fReportAT
 
                     If IsDBNull(DTP.Rows(I2)("Color")) = True Then ParameterC = DefaultColor Else ParameterC = Color.FromArgb(DTP.Rows(I2)("Color"))
 
-                    ' When averaging, the alias keeps the column named after the parameter so
-                    ' ViewGraph can read it; rows whose "<" column is nonzero count at half their
-                    ' value.
-                    RC = GetData(DT, QSQL2("SELECT" & DateF1(IU, Cat2) & ", " & IIf(cTimeU.Checked, "Round(Avg(" & IIfQ("[" & Parameter & "<] <> 0", Cat & " / 2", Cat, "") & "), 4) AS ", "") & Cat &
+                    ' The alias keeps the column named after the parameter so ViewGraph can read
+                    ' it; rows whose "<" column is nonzero count at half their value, averaged or
+                    ' not.
+                    RC = GetData(DT, QSQL2("SELECT" & DateF1(IU, Cat2) & ", " & IIf(cTimeU.Checked, "Round(Avg(", "") & IIfQ("[" & Parameter & "<] <> 0", Cat & " / 2", Cat, "") & IIf(cTimeU.Checked, "), 4)", "") & " AS " & Cat &
                                            " FROM (" & Cat2 & " LEFT JOIN Station ON" & Cat2 & ".StationID = Station.ID)" &
                                            IIf(cStratification.Checked = True, " LEFT JOIN Metalimnion ON" & Cat2 & ".StationID = Metalimnion.StationID AND" & Cat2 & ".[Date] = Metalimnion.[Date]", "") &
                                            " WHERE " & Cat2 & ".StationID = " & DTS.Rows(I)("ID") & " AND " & Cat & " IS NOT Null" & Replace(ID, "Table", Cat2) & IIf(cTimeU.Checked = True, " GROUP BY" & DateF2(IU, Cat2), "") &
@@ -284,7 +284,7 @@ Public Class fReportAT
 
                 For I = 0 To DTS.Rows.Count - 1
 
-                    RC = GetData(DT, QSQL2("SELECT" & DateF1(IU, Cat2) & ", " & IIf(cTimeU.Checked, "Round(Avg(" & IIfQ("[" & Parameter & "<] <> 0", Cat & " / 2", Cat, "") & "), 4) AS ", "") & Cat &
+                    RC = GetData(DT, QSQL2("SELECT" & DateF1(IU, Cat2) & ", " & IIf(cTimeU.Checked, "Round(Avg(", "") & IIfQ("[" & Parameter & "<] <> 0", Cat & " / 2", Cat, "") & IIf(cTimeU.Checked, "), 4)", "") & " AS " & Cat &
                                             " FROM (" & Cat2 & " LEFT JOIN Station ON" & Cat2 & ".StationID = Station.ID)" &
                                             IIf(cStratification.Checked = True, " LEFT JOIN Metalimnion ON" & Cat2 & ".StationID = Metalimnion.StationID AND" & Cat2 & ".[Date] = Metalimnion.[Date]", "") &
                                             " WHERE " & Cat2 & ".StationID = " & DTS.Rows(I)("ID") & " AND " & Cat & " IS NOT Null" & Replace(ID, "Table", Cat2) & IIf(cTimeU.Checked = True, " GROUP BY" & DateF2(IU, Cat2), "") &

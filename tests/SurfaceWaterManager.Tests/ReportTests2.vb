@@ -193,6 +193,18 @@ Public Class ReportTests2
     End Sub
 
     <Fact>
+    Public Sub AllParametersTrendReportNotAveragedHalvesALessThanValue()
+        CType(Lake("AllParametersRaw").rReportAT.View, ToolStripItem).PerformClick()
+        Dim F As fReportAT = MyProject.Forms.fReportAT
+        Execute("UPDATE Field SET [Temperature<] = -1 WHERE ID = 15")
+        F.cTimeU.Checked = False
+        View(F.TV, Nothing, F.bView)
+        ' St2's eight samples, its "<15" of 1 June 2020 at 0 m drawn at 7.5.
+        Assert.Equal({7.5F, 8, 9, 10, 11, 12, 13, 14}, F.Graph.ChartGroups(0).ChartData(0).PointData.Cast(Of PointF).Select(Function(P) P.Y).OrderBy(Function(Y) Y))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub AllParametersTrendReportOfEqualValuesHasNoRSquared()
         CType(Lake("AllParametersEqual").rReportAT.View, ToolStripItem).PerformClick()
         Dim F As fReportAT = MyProject.Forms.fReportAT
