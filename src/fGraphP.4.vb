@@ -95,6 +95,8 @@ Partial Public Class fGraphP
         ' Both charts start from zero depth, and both take the user depth range.
         Graph.ChartArea.AxisY.Min = 0
         Graph2.ChartArea.AxisY.Min = 0
+        Graph.ChartArea.AxisY.AutoMax = True
+        Graph2.ChartArea.AxisY.AutoMax = True
 
         ' For Depth-Time
         If cRangeD.Checked And Not IsDBNull(tValueD1.Value) Then

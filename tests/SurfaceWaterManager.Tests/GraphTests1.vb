@@ -92,6 +92,10 @@ Public Class GraphTests1
         F.tValueD1.Value = 1
         F.tValueD2.Value = 5
         Assert.Equal({1.0, 5.0}, {F.Graph.ChartArea.AxisY.Min, F.Graph.ChartArea.AxisY.Max})
+        ' Unticked, the next View gives the depth axis back to the data's 0 to 6 m.
+        F.cRangeD.Checked = False
+        F.bView.PerformClick()
+        Assert.Equal({0.0, 6.0}, {F.Graph.ChartArea.AxisY.Min, F.Graph.ChartArea.AxisY.Max})
         F.bClose.PerformClick()
     End Sub
 
