@@ -745,6 +745,7 @@ Module mProcedure
                 I2 = CInt(DT.Rows(0)("Year"))
 
                 If I2 Mod 10 = 0 Then XL.Add(0, CStr(I2))
+                I2 = (I2 \ 10) * 10
 
                 For I = 1 To DT.Rows.Count - 1
                     If I2 <> (DT.Rows(I)("Year") \ 10) * 10 Then
@@ -753,7 +754,7 @@ Module mProcedure
                         If TimeU = 0 Then
                             XL.Add(DateDiff(DateInterval.Day, CDate(DT.Rows(0)("Date")), CDate(DT.Rows(I)("Date"))), CStr(I2))
                         ElseIf TimeU = 1 Then
-                            XL.Add(DateDiff(DateInterval.Day, DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month")), 1), DateSerial(I2, CInt(DT.Rows(I)("Month")), 1)), CStr(I2))
+                            XL.Add(DateDiff(DateInterval.Day, DateSerial(CInt(DT.Rows(0)("Year")), CInt(DT.Rows(0)("Month")), 1), DateSerial(CInt(DT.Rows(I)("Year")), CInt(DT.Rows(I)("Month")), 1)), CStr(I2))
                         ElseIf TimeU = 2 Then
                             XL.Add(DateDiff(DateInterval.Day, DateSerial(CInt(DT.Rows(0)("Year")), 1, 1), DateSerial(I2, 1, 1)), CStr(I2))
                         End If

@@ -200,6 +200,28 @@ Public Class GraphTests3
     End Sub
 
     <Fact>
+    Public Sub StratificationLayersMarkANewDecadeAtItsFirstRow()
+        Dim Main As fMain = NewDatabase("StratificationDecades")
+        Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
+        Execute("INSERT INTO Station (ID, ProjectID, Name) VALUES (1, 1, ""S1"")")
+        Dim Dates = {#6/1/2011#, #6/1/2016#, #6/1/2022#}
+        For I = 0 To 2
+            AddMetalimnion(1, Dates(I), 3, 5)
+            AddField(I + 1, 1, Dates(I), 10, 8)
+        Next
+        GraphTests2.OpenGraph(Main, "Stratification")
+        Dim F As fGraphS = MyProject.Forms.fGraphS
+        F.TV.Nodes(0).Checked = True
+        F.lsTimeI.SelectedIndex = 3
+        ' No mark for the 2010s, which began before the data; 2020 at 1 June 2022, 4018 days on, by Date and by Month.
+        For Each U In {0, 1}
+            F.lsTimeU.SelectedIndex = U
+            Assert.Equal({"4018 2020"}, F.Graph.ChartArea.AxisX.ValueLabels.Cast(Of C1.Win.C1Chart.ValueLabel).Select(Function(L) L.NumericValue & " " & L.Text).ToArray())
+        Next
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub StratificationListsEachLakesStationsThoughTheyShareAName()
         Dim Main As fMain = NewDatabase("StratificationNames")
         Execute("INSERT INTO Project VALUES (1, ""Lake A"", ""Lake"", """")")
