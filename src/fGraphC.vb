@@ -34,7 +34,8 @@ Public Class fGraphC
 
     ''' <summary>
     ''' fReportC.CheckSeries: Series becomes the index of the station's series, a new one when the
-    ''' station has none yet, coloured by Station.Color or else by the colour the station had (CS, by ID).
+    ''' station has none yet, coloured by Station.Color, else by the colour picked for the station (CS, by
+    ''' ID), else by the series' own default colour.
     ''' </summary>
     Private Sub CheckSeries(ByVal ID As Integer, ByVal Label As String)
         For Series = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
@@ -42,12 +43,11 @@ Public Class fGraphC
         Next
         If ID > UBound(CS) Then ReDim Preserve CS(ID)
         With Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
-            If CS(ID).IsEmpty Then CS(ID) = .FillStyle.Color1
             For Each R As DataRow In DTC.Rows
                 If R("ID") = ID AndAlso Not IsDBNull(R("Color")) Then CS(ID) = Color.FromArgb(R("Color"))
             Next
-            .FillStyle.Color1 = CS(ID)
-            .SymbolStyle.Color = CS(ID)
+            If Not CS(ID).IsEmpty Then .FillStyle.Color1 = CS(ID)
+            .SymbolStyle.Color = .FillStyle.Color1
             .SymbolStyle.Shape = IIf(cViewP.Checked, SymbolShapeEnum.Box, SymbolShapeEnum.None)
             .LineStyle.Pattern = IIf(cViewL.Checked, LinePatternEnum.Solid, LinePatternEnum.None)
             .LineStyle.Thickness = 2
@@ -157,7 +157,7 @@ Public Class fGraphC
             For S As Integer = 1 To N
                 CH.SeriesCollection.NewSeries()
                 CH.SeriesCollection(S).Name = "=Data!" & WS.Cells(1, S + 1).Address(False, False)
-                With CS(Graph.ChartGroups(0).ChartData(S - 1).Tag)
+                With Graph.ChartGroups(0).ChartData(S - 1).FillStyle.Color1
                     CH.SeriesCollection(S).Border.Color = RGB(.R, .G, .B)
                 End With
                 CH.SeriesCollection(S).MarkerStyle = Microsoft.Office.Interop.Excel.XlMarkerStyle.xlMarkerStyleCircle
@@ -207,7 +207,7 @@ L1:
     Private Sub bSaveColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSaveColor.Click
         ConnectionOpen()
         For S As Integer = 0 To Graph.ChartGroups(0).ChartData.SeriesList.Count - 1
-            ExecuteQuery("UPDATE Station SET Color = ? WHERE ID = ?", CS(Graph.ChartGroups(0).ChartData(S).Tag).ToArgb, CInt(Graph.ChartGroups(0).ChartData(S).Tag))
+            ExecuteQuery("UPDATE Station SET Color = ? WHERE ID = ?", Graph.ChartGroups(0).ChartData(S).FillStyle.Color1.ToArgb, CInt(Graph.ChartGroups(0).ChartData(S).Tag))
         Next
         ConnectionClose()
     End Sub

@@ -74,15 +74,7 @@ Public Class GraphTests2
         Assert.Equal({32.6667F, 124.0F}, Series(1).PointData.Select(Function(P) P.Y).ToArray())
 
         ' A click on S3's legend entry picks blue in the colour dialog; Save Color keeps it.
-        Dim R As Rectangle = F.Graph.Legend.RectFromSeries(0, 2)
-        GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F.Graph, {New MouseEventArgs(MouseButtons.None, 0, R.X + R.Width \ 2, R.Y + R.Height \ 2, 0)})
-        Watch(Function(D)
-                  Dim Owner = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(D)
-                  If TypeOf Owner Is ColorDialog Then CType(Owner, ColorDialog).Color = Color.Blue
-                  D.DialogResult = DialogResult.OK
-                  Return True
-              End Function)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F.Graph, {EventArgs.Empty})
+        PickColour(F.Graph, 2, Color.Blue)
         F.bSaveColor.PerformClick()
         Assert.Equal(Color.Blue.ToArgb, CInt(Query("SELECT Color FROM Station WHERE ID = 3").Rows(0)(0)))
         F.bClose.PerformClick()
@@ -96,23 +88,41 @@ Public Class GraphTests2
         F.bClose.PerformClick()
     End Sub
 
+    ''' <summary>A click on a series' legend entry, and Colour picked in the colour dialog it opens.</summary>
+    Private Shared Sub PickColour(Graph As C1.Win.C1Chart.C1Chart, Series As Integer, Colour As Color)
+        Dim R As Rectangle = Graph.Legend.RectFromSeries(0, Series)
+        GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Graph, {New MouseEventArgs(MouseButtons.None, 0, R.X + R.Width \ 2, R.Y + R.Height \ 2, 0)})
+        Watch(Function(D)
+                  Dim Owner = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(D)
+                  If TypeOf Owner Is ColorDialog Then CType(Owner, ColorDialog).Color = Colour
+                  D.DialogResult = DialogResult.OK
+                  Return True
+              End Function)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Graph, {EventArgs.Empty})
+    End Sub
+
     <Fact>
     Public Sub ComparisonColoursFollowTheStationOverViews()
         Dim Main = LakeWithTemperatures("ComparisonViews")
         OpenGraph(Main, "Comparison")
         Dim F As fGraphC = MyProject.Forms.fGraphC
-        F.TV.Nodes(0).Checked = True
         F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
-        F.bView.PerformClick()
-        Dim S3 As Color = F.Graph.ChartGroups(0).ChartData(2).FillStyle.Color1
-
-        ' S1 and S3 only: S3 is now second, after red S2's place, and keeps its own colour.
-        F.TV.Nodes(0).Checked = False
-        F.TV.Nodes(0).Nodes(0).Checked = True
+        Dim Colours = Function() F.Graph.ChartGroups(0).ChartData.SeriesList.Cast(Of C1.Win.C1Chart.ChartDataSeries).Select(Function(S) S.FillStyle.Color1.ToArgb).ToArray()
+        ' S3 alone takes the first default colour; with S1, which comes first, S3 takes the second.
         F.TV.Nodes(0).Nodes(2).Checked = True
         F.bView.PerformClick()
+        Dim First = Colours()(0)
+        F.TV.Nodes(0).Nodes(0).Checked = True
+        F.bView.PerformClick()
         Assert.Equal("S3", F.Graph.ChartGroups(0).ChartData(1).Label)
-        Assert.Equal(S3, F.Graph.ChartGroups(0).ChartData(1).FillStyle.Color1)
+        Assert.Equal(First, Colours()(0))
+        Assert.NotEqual(First, Colours()(1))
+
+        ' A colour picked for S3 stays with it when S3 is shown alone.
+        PickColour(F.Graph, 1, Color.Green)
+        F.TV.Nodes(0).Nodes(0).Checked = False
+        F.bView.PerformClick()
+        Assert.Equal({Color.Green.ToArgb}, Colours())
         F.bClose.PerformClick()
     End Sub
 
