@@ -132,7 +132,7 @@ PrErr:
         For I = 0 To DTC.Rows.Count - 1
             If DTC.Rows(I)("Name") = Parameter Then Limit = Val(DTC.Rows(I)("LimitH") & "")
         Next
-        GetData(DTC, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ""Flow"" AND CategoryID = 3"), True)
+        GetData(DTC, "SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ? AND CategoryID = ?", True, {"Flow", 3})
         UnitQ = DTC.Rows(0)("Unit") & ""
         ' Units to mg/L and m³/s: µg/L and mg/m³ are 1/1000 mg/L; 1 cfs is 0.028316846592 m³/s.
         CF = IIf(Unit = "µg/L" Or Unit = "mg/m³", 0.001, 1)

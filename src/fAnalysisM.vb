@@ -147,7 +147,7 @@ PrErr:
         Dim S As New DataTable, R As New DataTable
         If Not HasID(T, tvP, cGroup, lsGroup, cRangeD, lsDate1, lsDate2, Nothing, Nothing, Table, CategoryID, Parameter, ParameterQ, ParameterC, HasS, Project, Station, FromQ, "", "", Message) Then Return Nothing
         Unit = Mid(tvP.SelectedNode.Name, 4)
-        GetData(DTC, QSQL("SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ""Flow"" AND CategoryID = 3"), True)
+        GetData(DTC, "SELECT" & IIfQ("UnitID = 0", "Unit", "Unit.Name", "Unit") & " FROM CategoryD LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE CategoryD.Name = ? AND CategoryID = ?", True, {"Flow", 3})
         UnitQ = DTC.Rows(0)("Unit") & ""
         ' Units to mg/L and m³/s: µg/L and mg/m³ are 1/1000 mg/L; 1 cfs is 0.028316846592 m³/s.
         CF = IIf(Unit = "µg/L" Or Unit = "mg/m³", 0.001, 1)

@@ -23,7 +23,7 @@ Partial Public Class fGraphP
         ' list of ViewGraph lined up by index, as fReportP_Load fills them.
         lsParameter.AddItem("-")
         lsParameter2.AddItem("-")
-        GetData(DT, QSQL2("SELECT CategoryD.Name, Unit FROM CategoryD LEFT JOIN Category ON CategoryD.CategoryID = Category.ID WHERE Category.Name = 'Field' ORDER BY [Column]"), True)
+        GetData(DT, QSQL2("SELECT CategoryD.Name, Unit FROM CategoryD LEFT JOIN Category ON CategoryD.CategoryID = Category.ID WHERE Category.Name = ? ORDER BY [Column]"), True, {"Field"})
         ReDim Unit(DT.Rows.Count)
         For I = 0 To DT.Rows.Count - 1
             With DT.Rows(I)
@@ -44,7 +44,7 @@ Partial Public Class fGraphP
         DTU.Columns.Add("Unit")
         DTU.Rows.Add("-", Nothing, Nothing, "-", Nothing)
         GetData(DT, QSQL2("SELECT CategoryID, Category.Name, CategoryD.Name AS CategoryDN," & IIfQ("CategoryD.UnitID = 0", "CategoryD.Unit", "Unit.Name", "Unit") & _
-                          "FROM (Category LEFT JOIN CategoryD ON Category.ID = CategoryD.CategoryID) LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE Category.Name <> 'Field' AND" & QLen & "ColumnS) > 0 AND" & QLen & "ColumnDpF) > 0 ORDER BY Category.ID, [Column]"), True)
+                          "FROM (Category LEFT JOIN CategoryD ON Category.ID = CategoryD.CategoryID) LEFT JOIN Unit ON CategoryD.UnitID = Unit.ID WHERE Category.Name <> ? AND" & QLen & "ColumnS) > 0 AND" & QLen & "ColumnDpF) > 0 ORDER BY Category.ID, [Column]"), True, {"Field"})
         For I = 0 To DT.Rows.Count - 1
             With DT.Rows(I)
                 If Not IsDBNull(.Item("CategoryDN")) Then DTU.Rows.Add(.Item("Name") & " - " & .Item("CategoryDN"), .Item("CategoryID"), .Item("Name"), .Item("CategoryDN"), .Item("Unit"))
