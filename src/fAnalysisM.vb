@@ -165,14 +165,14 @@ PrErr:
             With DTC.Rows(I)
                 K = Format(.Item("Year"), "0000") & IIf(IU = 0, "-" & Format(.Item("Month"), "00"), "")
                 Row = S.Rows.Find(K & "|" & .Item("StationID"))
-                If Row Is Nothing Then Row = S.Rows.Add(K & "|" & .Item("StationID"), K, 0, 0)
+                If IsNothing(Row) Then Row = S.Rows.Add(K & "|" & .Item("StationID"), K, 0, 0)
                 ' Load (kg/day) = C (mg/L = g/m³) x Q (m³/s) x 86400 s/day / 1000 g/kg = C x Q x 86.4.
                 Row("Sum") += .Item("C") * CF * .Item("Q") * QF * 86.4
                 Row("N") += 1
             End With
         Next
         For Each Row In S.Rows
-            If R.Rows.Find(Row("Period")) Is Nothing Then R.Rows.Add(Row("Period"), 0)
+            If IsNothing(R.Rows.Find(Row("Period"))) Then R.Rows.Add(Row("Period"), 0)
             R.Rows.Find(Row("Period"))("Load") += Row("Sum") / Row("N")
         Next
         Return R
@@ -181,9 +181,9 @@ PrErr:
         Dim LI, LO, P As DataTable, RI, RO As DataRow, K As String, I As Integer, S As ChartDataSeries, Row As DataRow
         IU = lsTimeU.SelectedIndex
         LI = Loads(TV, StationI, Message)
-        If LI Is Nothing Then Exit Sub
+        If IsNothing(LI) Then Exit Sub
         LO = Loads(TV2, StationO, Message)
-        If LO Is Nothing Then Exit Sub
+        If IsNothing(LO) Then Exit Sub
         ' The periods of either side (Merge adds those of LO that LI lacks), in order.
         P = LI.Copy()
         P.Merge(LO)
@@ -195,9 +195,9 @@ PrErr:
             RI = LI.Rows.Find(K) : RO = LO.Rows.Find(K)
             Row = DT.NewRow()
             If IU = 0 Then Row("Period") = MonthName(Val(Mid(K, 6)), True) & " " & Mid(K, 1, 4) Else Row("Period") = K
-            If RI IsNot Nothing Then Row("Inflow") = Math.Round(RI("Load"), 4)
-            If RO IsNot Nothing Then Row("Outflow") = Math.Round(RO("Load"), 4)
-            If RI IsNot Nothing And RO IsNot Nothing Then Row("Retained") = Math.Round(RI("Load") - RO("Load"), 4)
+            If Not IsNothing(RI) Then Row("Inflow") = Math.Round(RI("Load"), 4)
+            If Not IsNothing(RO) Then Row("Outflow") = Math.Round(RO("Load"), 4)
+            If Not IsNothing(RI) And Not IsNothing(RO) Then Row("Retained") = Math.Round(RI("Load") - RO("Load"), 4)
             DT.Rows.Add(Row)
         Next
         SetGrid(gData, DT)

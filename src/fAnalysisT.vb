@@ -191,7 +191,7 @@ PrErr:
             For Each X As ChartDataSeries In Graph.ChartGroups(0).ChartData.SeriesList
                 If X.Label = K Then S = X
             Next
-            If S Is Nothing Then
+            If IsNothing(S) Then
                 S = Graph.ChartGroups(0).ChartData.SeriesList.AddNewSeries()
                 S.Label = K
                 S.FillStyle.Color1 = C(Array.IndexOf(Index, R("Index")))

@@ -29,11 +29,11 @@ Public Class fDatabaseNOS
             If Not Open Then
                 ' The database itself, from master; its name goes in as a parameter.
                 CS.InitialCatalog = "master"
-                Using C As New SqlConnection(CS.ConnectionString), Cmd As New SqlCommand("DECLARE @S nvarchar(300) = N'CREATE DATABASE ' + QUOTENAME(@Name); EXEC (@S)", C)
-                    Cmd.Parameters.AddWithValue("@Name", tDatabase.Text)
-                    C.Open()
-                    Cmd.ExecuteNonQuery()
-                End Using
+                Dim Cmd As New SqlCommand("DECLARE @S nvarchar(300) = N'CREATE DATABASE ' + QUOTENAME(@Name); EXEC (@S)", New SqlConnection(CS.ConnectionString))
+                Cmd.Parameters.AddWithValue("@Name", tDatabase.Text)
+                Cmd.Connection.Open()
+                Cmd.ExecuteNonQuery()
+                Cmd.Connection.Close()
             End If
             CS.InitialCatalog = tDatabase.Text
             Dim A As New SqlDataAdapter("SELECT Name FROM Category", CS.ConnectionString)

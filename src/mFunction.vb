@@ -96,7 +96,7 @@ Module mFunction
         'Fill A DataTable
         Dim I As Integer
         If Reset Then DT.Reset() Else DT.Clear()
-        If P Is Nothing Then P = {}
+        If IsNothing(P) Then P = {}
 
         ' P holds the values of the ? placeholders of CT, in order.
         If DBType = 0 Then
