@@ -268,12 +268,6 @@ Namespace C1.Win.C1TrueDBGrid
             Return Nothing
         End Function
 
-        Friend Function IndexOfRow(r As DataRow) As Integer
-            If _stale Then Rebuild()
-            If r Is NewRow AndAlso r IsNot Nothing Then Return _rows.Count
-            Return _rows.IndexOf(r)
-        End Function
-
         Friend Function FieldOf(col As C1DataColumn) As DataColumn
             If _table Is Nothing OrElse col Is Nothing OrElse col.DataField = "" Then Return Nothing
             Dim i = _table.Columns.IndexOf(col.DataField)
