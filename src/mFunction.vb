@@ -267,7 +267,7 @@ Module mFunction
                         Next
                     End If
 
-                    If Not cGroup.Checked Then
+                    If Not (HasS And cGroup.Checked) Then
                         ID &= " OR " & IIf(HasS, "Station", Table) & ".ProjectID = " & Mid(TV.Nodes(I).Name, 2)
                         IDS &= " OR ProjectID = " & Mid(TV.Nodes(I).Name, 2)
                     End If

@@ -189,6 +189,27 @@ Public Class GraphTests1
     End Sub
 
     <Fact>
+    Public Sub TrendOfElevationByGroupTakesTheGroupsProjects()
+        Dim Main = LakeWithStation("TrendGroup")
+        Execute("UPDATE Station SET [Group] = ""North""")
+        Execute("INSERT INTO Project VALUES (2, ""Lake B"", ""Lake"", """")")
+        Execute("INSERT INTO Elevation VALUES (1, 1, Null, #5/1/2019#, Null, Null, 100, 0)")
+        Execute("INSERT INTO Elevation VALUES (2, 1, Null, #6/1/2019#, Null, Null, 101, 0)")
+        Execute("INSERT INTO Elevation VALUES (3, 2, Null, #5/1/2019#, Null, Null, 200, 0)")
+        GraphTests2.OpenGraph(Main, "Trend")
+        Dim F As fGraphT = MyProject.Forms.fGraphT
+        F.cGroup.Checked = True
+        F.lsGroup.SelectedIndex = 0
+        F.tvP.SelectedNode = F.tvP.Nodes(0).Nodes(0)
+        Watch()
+        F.bView.PerformClick()
+        Assert.Empty(Messages)
+        ' Lake A's elevations: its station S1 is in the group.
+        Assert.Equal({New PointF(0, 100), New PointF(31, 101)}, Points(F.Graph.ChartGroups(0).ChartData(0)))
+        F.bClose.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub SeasonalTrendFitsThePolynomialOfTheChosenDegree()
         Dim Main = LakeWithStation("Seasonal")
         ' Two years of a quadratic in the day of year (a 29-day February: 10 March is day 69).
