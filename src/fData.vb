@@ -481,7 +481,7 @@ Public Class fData
             gData.Splits(0).DisplayColumns(I).ColumnDivider.Color = Color.FromArgb(255, 155, 175, 205)
             gData.Splits(0).DisplayColumns(I).AllowSizing = gData.Splits(0).DisplayColumns(I).Visible
             ' Columns beyond the six fixed ones plus the measurement count are locked.
-            gData.Splits(0).DisplayColumns(I).Locked = I > DTC.Rows.Count + 5
+            gData.Splits(0).DisplayColumns(I).Locked = I > DTC.Rows.Count + 5 OrElse (I = 1 And HasS)
         Next
         If HasS Then
             gDataS.DataSource = DTS

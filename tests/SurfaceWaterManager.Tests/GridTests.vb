@@ -153,6 +153,7 @@ Public Class GridTests
     <Fact>
     Public Sub DataRowsWithABelowLimitValueAreSavedAndSorted()
         Dim F As fData = OpenField("Data")
+        Assert.True(F.gData.Splits(0).DisplayColumns(1).Locked)
         Pick(F.gData, 0, 2, "S1")
         TypeIn(F.gData, 0, "Date", "2020-03-05")
         TypeIn(F.gData, 0, "Temperature", "8")
