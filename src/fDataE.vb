@@ -227,8 +227,8 @@ Public Class fDataE
                         ORG.Cells(RowCount, 1).Value = Me.DT.Rows(Me.I2).Item("ProjectN")
                         ORG.Cells(RowCount, 2).Value = Me.DT.Rows(Me.I2).Item("Name")
                         ORG.Cells(RowCount, 3).Value = Me.DT.Rows(Me.I2).Item("Date")
-                        ORG.Cells(RowCount, 4).Value = Replace(Me.DT.Rows(Me.I2).Item("DepthF"), ",", ".")
-                        ORG.Cells(RowCount, 5).Value = Replace(Me.DT.Rows(Me.I2).Item("DepthT"), ",", ".")
+                        ORG.Cells(RowCount, 4).Value = Replace(Me.DT.Rows(Me.I2).Item("DepthF") & "", ",", ".")
+                        ORG.Cells(RowCount, 5).Value = Replace(Me.DT.Rows(Me.I2).Item("DepthT") & "", ",", ".")
                         If Me.I2 Mod BD = 0 Then My.Application.DoEvents()
                         If Cancel Then GoTo L0
                         Me.rProgress.Value = (Me.I2 + 1) / Total * Me.rProgress.Maximum : RowCount = RowCount + 1
@@ -330,7 +330,7 @@ Public Class fDataE
                         ' starts at 3.
                         For Me.I3 = IIf(OJP And OJS, 3, IIf(OJP Or OJS, 2, 1)) To CatT
                             If Columns(Me.I3) = "DepthF" Or Columns(Me.I3) = "DepthT" Then
-                                ORG.Range(Alphabets(Me.I3) & RowCount).Value = Replace(Me.DT.Rows(Me.I2).Item(Columns(Me.I3)), ",", ".")
+                                ORG.Range(Alphabets(Me.I3) & RowCount).Value = Replace(Me.DT.Rows(Me.I2).Item(Columns(Me.I3)) & "", ",", ".")
                             ElseIf Not IsDBNull(Me.DT.Rows(Me.I2).Item(Columns(Me.I3))) Then
                                 ' The "<" prefix comes from the companion [Name<] field; a flagged
                                 ' 0,5 is written as "<0.5".
@@ -357,7 +357,7 @@ L0:     DTC.Dispose()
         Exit Sub
 ' After an error the message is shown and the run continues at L0 to close Excel and restore the
 ' culture.
-L1:     MsgBox(Err.Description)
+L1:     MsgBox(Err.Description) : Cancel = True
         GoTo L0
     End Sub
 End Class

@@ -226,12 +226,14 @@ Public Class ExcelTests
     <Fact>
     Public Sub ExportWritesTheRowsBackToTheirSheet()
         FiveValues("Export")
+        Execute("INSERT INTO Metalimnion VALUES (Null, 1, #6/1/2020#, Null, Null)")
         Dim File As String = Path.Combine(Path.GetTempPath(), "Export-" & Guid.NewGuid().ToString("N") & ".xlsx")
         Watch(Function(D)
                   If TypeOf D Is fDataE Then
                       Dim F As fDataE = D
                       F.bFile.PerformClick()
                       F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Field"), True)
+                      F.lsTab.SetItemChecked(F.lsTab.Items.IndexOf("Stratification"), True)
                       F.TV.Nodes(0).Checked = True
                       F.bExport.PerformClick()
                       F.Close()
@@ -246,6 +248,7 @@ Public Class ExcelTests
             Assert.Equal({"Project Name", "Station Name", "Date", "From Depth", "To Depth", "Temperature"}, Enumerable.Range(1, 6).Select(Function(C) S.Cells(1, C).Text).ToArray())
             Assert.Equal({"Lake A St1 6/1/2020 0 1 5", "Lake A St1 6/2/2020 0 1 3", "Lake A St1 6/3/2020 0 1 3", "Lake A St1 6/4/2020 0 1 9", "Lake A St1 6/5/2020 0 1 5", "Lake A St2 6/1/2020 0 1 <7"},
                          Enumerable.Range(3, 6).Select(Function(R) String.Join(" ", Enumerable.Range(1, 6).Select(Function(C) S.Cells(R, C).Text))).ToArray())
+            Assert.Equal("Lake A St1 6/1/2020  ", String.Join(" ", Enumerable.Range(1, 5).Select(Function(C) P.Workbook.Worksheets("Stratification").Cells(3, C).Text)))
         End Using
     End Sub
 
