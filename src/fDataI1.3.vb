@@ -22,6 +22,7 @@ Partial Public Class fDataI1
         Enable(False)
 
         ConnectionOpen()
+        Try
 
         For I = 0 To IT
 
@@ -46,7 +47,7 @@ Partial Public Class fDataI1
 
                         If DT(I).Rows(IR)("Import Error") = "" Then
 
-                            ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & IDP & ", """ & DT(I).Rows(IR)("Project Name") & Chr(34) & ", " & Chr(34) & DT(I).Rows(IR)("Surface Water Name") & Chr(34) & ", """ & DT(I).Rows(IR)("Project Description") & Chr(34) & ")"))
+                            ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & IDP & ", """ & Replace(DT(I).Rows(IR)("Project Name") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ", " & Chr(34) & Replace(DT(I).Rows(IR)("Surface Water Name") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ", """ & Replace(DT(I).Rows(IR)("Project Description") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ")"))
 
                             IDP = IIf(IDP = 1 And IDP < IDPMax, IDPMax + 1, IIf(IDP > 1 And IDP < IDPMin, IDP - 1, IDP + 1))
 
@@ -201,13 +202,13 @@ Partial Public Class fDataI1
 
                                     CT3 = QSQL2("CREATE TABLE [~Temp" & I2 & "] (ID number, ProjectID number(3), StationID number(5), [Date] date, DepthF real, DepthT real")
 
-                                    GetData(DTC, "SELECT * FROM" & QSign(CT) & " WHERE 1 = 2", True)
+                                    GetData(DataTableF, "SELECT * FROM" & QSign(CT) & " WHERE 1 = 2", True)
 
-                                    For I3 = 6 To DTC.Columns.Count - 2 Step 2
+                                    For I3 = 6 To DataTableF.Columns.Count - 2 Step 2
 
-                                        CN1 = DTC.Columns(I3).ColumnName
+                                        CN1 = DataTableF.Columns(I3).ColumnName
 
-                                        CT3 = CT3 & IIf(DBType = 1, ", [" & CN1 & "] float, [" & CN1 & "<] bit NOT Null CONSTRAINT [DF_VI_~Temp" & I2 & "] DEFAULT 0", ", """ & CN1 & """ float, """ & CN1 & "<"" number(1) DEFAULT 0 NOT Null")
+                                        CT3 = CT3 & IIf(DBType = 1, ", [" & CN1 & "] float, [" & CN1 & "<] bit NOT Null CONSTRAINT [DF_VI_~Temp" & I2 & "_" & CN1 & "] DEFAULT 0", ", """ & CN1 & """ float, """ & CN1 & "<"" number(1) DEFAULT 0 NOT Null")
 
                                     Next
 
@@ -246,7 +247,7 @@ Partial Public Class fDataI1
                         End If
                         'Validating "Escape"
                         If IR Mod RStep = 0 Then My.Application.DoEvents()
-                        If Cancel Then Exit Select
+                        If Cancel Then DropTempTables(0, DTV.Rows.Count) : Exit Select
                         'Progress bar
                         fMain.rProgress.Value = ((IR + 1) / RC) * fMain.rProgress.Maximum
 
@@ -316,7 +317,7 @@ Partial Public Class fDataI1
                             End If
                             'Validating "Escape"
                             If IR Mod RStep = 0 Then My.Application.DoEvents()
-                            If Cancel Then Exit Select
+                            If Cancel Then DropTempTables(I2, DTV.Rows.Count) : Exit Select
                             'Progress bar
                             fMain.rProgress.Value = ((IR + 1) / DataTableD.Rows.Count) * fMain.rProgress.Maximum
 
@@ -454,12 +455,20 @@ Partial Public Class fDataI1
 
         If Not Cancel Then MsgBox("Data saved.", MsgBoxStyle.Information)
 
+        Finally
         ConnectionClose()
         'Updating Project and Station
         GetDataP()
         GetDataS()
 
         Enable(True)
+        End Try
+    End Sub
+
+    Private Sub DropTempTables(ByVal First As Long, ByVal Count As Long)
+        For N As Long = First To Count - 1
+            ExecuteQuery("DROP TABLE" & QSign("~Temp" & N))
+        Next
     End Sub
 
 #End Region
