@@ -13,7 +13,7 @@ Partial Public Class fDataI1
         If Tab = "Vertical Import" Then
             For I2 = 0 To DTC.Rows.Count - 1
                 Row = DTC.Rows(I2)
-                If gData.Columns(6).Value = Row("ID") Then
+                If Not IsDBNull(gData.Columns(6).Value) AndAlso gData.Columns(6).Value = Row("ID") Then
                     ND = Row("ColumnS") & "" <> ""
                     ND1 = Row("ColumnD") & "" <> ""
                     NV = Row("ColumnDpF") & "" <> "" And Row("ColumnDpT") & "" <> ""
@@ -76,7 +76,7 @@ Partial Public Class fDataI1
                             End If
                             CT2 = "StationID = " & gData.Columns(I3).Value
                         Case "Date"
-                            If (Tab <> "Vertical Import" Or ND1) And IsNothing(gData.Columns(I3).Value) Then
+                            If (Tab <> "Vertical Import" Or ND1) And (IsNothing(gData.Columns(I3).Value) OrElse IsDBNull(gData.Columns(I3).Value)) Then
                                 ErrText = "Invalid / empty date"
                             Else
                                 CT2 = CT2 & " AND [Date] =" & DateToS(gData.Columns(I3).Value)
