@@ -37,6 +37,7 @@ Partial Public Class fDataI1
         ' decimal point. The caller's culture is restored once Excel is closed.
         System.Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
 
+        Try
         exApp = New Excel.Application
         oBook = exApp.Workbooks.Open(tFile.Text)
 
@@ -218,6 +219,7 @@ Stop0:
                         T(4) = Trim(oSheet.Cells(X, 4).Value)
                         T(5) = Trim(oSheet.Cells(X, 5).Value)
                         T(6) = 0 : T(7) = "" : T(8) = Trim(oSheet.Cells(X, 8).Value) : T(9) = 0
+                        bColumnS = False : bColumnD = False : bColumnDpF = False
 
                         For I2 = 0 To DTC.Rows.Count - 1
                             ' The category decides which of station, date and depth are checked
@@ -480,12 +482,14 @@ Stop2:
 Done:
         fMain.lStatus.Text = "" : fMain.rProgress.Value = 0
 
+        Finally
         ' The workbook is closed without saving, and the Excel process is ended.
-        oBook.Close(False)
-        exApp.Quit()
+        If oBook IsNot Nothing Then oBook.Close(False)
+        If exApp IsNot Nothing Then exApp.Quit()
 
         oSheet = Nothing : oBook = Nothing : exApp = Nothing
         System.Threading.Thread.CurrentThread.CurrentCulture = exCultureInfo
+        End Try
 
         If Not Cancel Then
             MsgBox("Import data finished.", MsgBoxStyle.Information)
