@@ -80,29 +80,33 @@ Public Class fDataI2
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
         Dim A As Object = New Excel.Application
-        Dim WB As Object = A.Workbooks.Open(tFile.Text)
-        For I = 1 To WB.Worksheets.Count
-            lsTab.Items.Add(WB.Worksheets(I).Name)
-        Next
-        WB.Close(False)
-        A.Quit()
-        WB = Nothing
-        A = Nothing
+        Dim WB As Object = Nothing
+        Try
+            WB = A.Workbooks.Open(tFile.Text)
+            For I = 1 To WB.Worksheets.Count
+                lsTab.Items.Add(WB.Worksheets(I).Name)
+            Next
+        Finally
+            If WB IsNot Nothing Then WB.Close(False)
+            A.Quit()
+            WB = Nothing
+            A = Nothing
 
-        System.Threading.Thread.CurrentThread.CurrentCulture = Cl
+            System.Threading.Thread.CurrentThread.CurrentCulture = Cl
+        End Try
     End Sub
 
     Public Sub Import()
         On Error GoTo ErrHandler
 
-        Dim F, F1, F2, F3, LT As Boolean
+        Dim F, F1, F2, F3, LT, VI As Boolean
         Dim Cl As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim Q, Q3, Q4, Q5, QT, CN As String
         Dim DTProject As New DataTable, DTStation As New DataTable, DTCategory As New DataTable, DTTemp As New DataTable
         Dim Q2(0), Cols(0) As String
         Dim ParamLimitH(0), ParamLimitL(0) As Double
         Dim A, WB, WS As Object
-        Dim LastCol, PID, StepR As Integer
+        Dim LastCol, PID, StepR, VT As Integer
         Dim ID, IDMin, IDMax, J, LastRow As Long
         Dim ProjID, ProjIDMin, ProjIDMax, CatID As Byte
         Dim StatID, StatIDMin, StatIDMax As Integer
@@ -346,6 +350,8 @@ NextIteration3:
 
                 Case "Vertical Import"
                     DTTemp.Reset()
+                    VI = True
+                    VT = 0
 
                     DTTemp.Columns.Add("Name", GetType(String))
                     DTTemp.Columns.Add("IDMin", GetType(Long))
@@ -489,7 +495,6 @@ NextIteration3:
                                     ID = IDMax + 1
                                 End If
                             End If
-                            DTTemp.Rows.Add(Q4, IDMin, IDMax, ID)
                             If DBType = 0 Then
                                 ExecuteQuery("SELECT * INTO [~Temp" & LastCol & "] FROM [" & Q4 & "] WHERE False")  '~Temp is tempTable
                             Else
@@ -502,6 +507,7 @@ NextIteration3:
                                 Next
                                 ExecuteQuery(QSQL2(QT) & ")")
                             End If
+                            DTTemp.Rows.Add(Q4, IDMin, IDMax, ID)
                         Else 'if exists then find the row to fill
                             GetData(DTCategory, QSQL2("SELECT * FROM [~Temp" & LastCol & "] WHERE " & IIf(F1, "StationID = ", "ProjectID = ") & PID & _
                                     IIf(F2, " AND [Date] =" & DateToS(Trim(WS.Cells(J, 3).Value)), "") & _
@@ -533,10 +539,12 @@ NextIteration4:
                     For J = 0 To DTTemp.Rows.Count - 1 'from tempTable
                         ExecuteQuery(QSQL2("INSERT INTO [" & DTTemp.Rows(J).Item("Name") & "] SELECT * FROM [~Temp" & J & "]")) 'from tempTable to mainTable
                         ExecuteQuery("DROP TABLE" & QSign("~Temp" & J))
+                        VT = J + 1
                         My.Application.DoEvents()
                         If Cancel Then GoTo CancelHandler
-                        fMain.rProgress.Value = CInt((J + 1) / DTTemp.Rows.Count * fMain.rProgress.Maximum)
+                        rProgress.Value = CInt((J + 1) / DTTemp.Rows.Count * rProgress.Maximum)
                     Next
+                    VI = False
 
                 Case Else 'param
                     LastCol = 0
@@ -713,14 +721,19 @@ NextIteration5:
         Next
 
 CancelHandler:
+        If VI Then
+            For J = VT To DTTemp.Rows.Count - 1
+                ExecuteQuery("DROP TABLE" & QSign("~Temp" & J))
+            Next
+        End If
         ConnectionClose()
         DTTemp.Dispose()
         DTCategory.Dispose()
         DTStation.Dispose()
         DTProject.Dispose()
 
-        WB.Close(False)
-        A.Quit()
+        If WB IsNot Nothing Then WB.Close(False)
+        If A IsNot Nothing Then A.Quit()
         WS = Nothing
         WB = Nothing
         A = Nothing
