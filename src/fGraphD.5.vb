@@ -80,7 +80,7 @@ Partial Public Class fGraphD
         Dim oSerie as Object
         oSerie = oChart.SeriesCollection(1)
         oSerie.MarkerStyle = IIf(Me.cViewP.Checked = True, Excel.XlMarkerStyle.xlMarkerStyleCircle, Excel.XlMarkerStyle.xlMarkerStyleNone)
-        oSerie.Name = "=Data!" & oSheet.Cells(3, 1).Address(False, False)
+        oSerie.Name = "=Data!" & oSheet.Cells(1, 3).Address(False, False)
         ' i3 - 1 is the last row written, e.g. RC2 = 9 gives rows 3 to 12.
         oSerie.XValues = "=Data!" & oSheet.Cells(3, 2).Address(False, False) & ":" & oSheet.Cells(i3 - 1, 2).Address(False, False)
         oSerie.Values = "=Data!" & oSheet.Cells(3, 3).Address(False, False) & ":" & oSheet.Cells(i3 - 1, 3).Address(False, False)
