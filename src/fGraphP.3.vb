@@ -110,7 +110,11 @@ Partial Public Class fGraphP
             X(2) = Graph3.ChartArea.AxisX.Max - XMin(2)
             If cRangeV3.Checked Then
                 If Not IsDBNull(tValue31.Value) Then XMin(2) = tValue31.Value
-                If Not IsDBNull(tValue32.Value) Then X(2) = tValue32.Value - XMin(2)
+                If Not IsDBNull(tValue32.Value) Then
+                    X(2) = tValue32.Value - XMin(2)
+                Else
+                    X(2) = Graph3.ChartArea.AxisX.Max - XMin(2)
+                End If
             End If
         End If
         'Series 1 point
@@ -135,7 +139,7 @@ Partial Public Class fGraphP
                     .Min = XMin(0)
                 End If
             End If
-            .AutoMax = (cRangeV.Checked = False Or IsDBNull(tValue2.Value)) And (cRangeV2.Checked = False Or IsDBNull(tValue21.Value)) And (cRangeV3.Checked = False Or IsDBNull(tValue31.Value))
+            .AutoMax = (cRangeV.Checked = False Or IsDBNull(tValue2.Value)) And (cRangeV2.Checked = False Or IsDBNull(tValue22.Value)) And (cRangeV3.Checked = False Or IsDBNull(tValue32.Value))
             If Not .AutoMax Then
                 If cRangeV.Checked = True AndAlso Not IsDBNull(tValue2.Value) Then
                     .Max = tValue2.Value
