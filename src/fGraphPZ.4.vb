@@ -14,7 +14,7 @@ Partial Public Class fGraphPZ
         Dim xls As Object = New Excel.Application
 
         Dim wb As Object = xls.Workbooks.Add
-        Dim ch As Object = wb.Charts.Add(, wb.Worksheets(2))
+        Dim ch As Object = wb.Charts.Add(, wb.Worksheets(1))
         With ch
             .Name = "Graph"
             .ChartType = Excel.XlChartType.xlAreaStacked
