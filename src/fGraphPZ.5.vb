@@ -26,7 +26,7 @@ Partial Public Class fGraphPZ
         Dim XLBook, XLSheet As Object
         XLApplication = New Excel.Application
         XLBook = XLApplication.Workbooks.Add
-        Sheet3 = XLBook.Charts.Add(, XLBook.Worksheets(2))
+        Sheet3 = XLBook.Charts.Add(, XLBook.Worksheets(1))
 
         Sheet3.Name = "Graph"
         Sheet3.ChartType = IIf(i2 = 1, Excel.XlChartType.xlPie, Excel.XlChartType.xlAreaStacked100)
