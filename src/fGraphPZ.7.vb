@@ -9,10 +9,10 @@ Partial Public Class fGraphPZ
         Graph2.ChartArea.AxisY.GridMajor.Visible = (IP = 0)
         ' Renders the chart so the plot area's location and size match the new chart type before
         ' the X label is centred on it.
-        Graph2.GetImage()
+        Graph2.ChartLabels.Item("X").Text = IIf(IP = 0, "Time Unit (" & lsTimeU.Text & ")", D)
+        Graph2.GetImage().Dispose()
         With Graph2.ChartLabels
             .Item("Y").Visible = (IP <> 1)
-            .Item("X").Text = IIf(IP = 0, "Time Unit (" & lsTimeU.Text & ")", D)
             .Item("X").AttachMethodData.X = Graph2.ChartArea.PlotArea.Location.X + (Graph2.ChartArea.PlotArea.Size.Width - .Item("X").Size.Width) / 2
         End With
         For I = 0 To Graph2.ChartGroups(0).ChartData.SeriesList.Count - 1
@@ -66,7 +66,7 @@ Partial Public Class fGraphPZ
             Graph.ChartLabels.Item("Y").AttachMethodData.Y = .Location.Y + (.Size.Height - Graph.ChartLabels.Item("Y").Size.Width) / 2
             Graph.ChartLabels.Item("X").AttachMethodData.X = .Location.X + (.Size.Width - Graph.ChartLabels.Item("X").Size.Width) / 2
         End With
-        Graph2.GetImage()
+        Graph2.GetImage().Dispose()
         With Graph2.ChartArea.PlotArea
             Graph2.ChartLabels.Item("Y").AttachMethodData.Y = .Location.Y + (.Size.Height - Graph2.ChartLabels.Item("Y").Size.Width) / 2
             Graph2.ChartLabels.Item("X").AttachMethodData.X = .Location.X + (.Size.Width - Graph2.ChartLabels.Item("X").Size.Width) / 2
