@@ -281,7 +281,7 @@ Public Class fGraphS
                     ' Index 0 is a filler, because SeriesCollection counts from 1.
                     .Interior.Color = (New Integer() {0, RGB(250, 150, 150), RGB(250, 250, 150), RGB(150, 150, 250)})(I)
                     .Border.LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
-                    .Border.Color = Graph.ForeColor
+                    .Border.Color = ColorTranslator.ToOle(Graph.ForeColor)
                     ' The relative addresses give a range such as B3:B40 on the Data sheet.
                     .Values = "=Data!" & ExcelSheet.Cells(3, I + 1).Address(False, False) & ":" & ExcelSheet.Cells(Nr, I + 1).Address(False, False)
                 End With
@@ -298,8 +298,8 @@ Public Class fGraphS
 L0:
         fMain.rProgress.Value = 0
         ' Saves to FileName before quitting Excel.
-        ExcelBook.Close(True, FileName)
-        ExcelApp.Quit()
+        If ExcelBook IsNot Nothing Then ExcelBook.Close(True, FileName)
+        If ExcelApp IsNot Nothing Then ExcelApp.Quit()
         ExcelGraph = Nothing
         ExcelSheet = Nothing
         ExcelBook = Nothing
@@ -400,12 +400,12 @@ L1:     MsgBox(Err.Description)
             Next
             ExcelGraph.SeriesCollection(1).XValues = "=Data!" & ExcelSheet.Cells(3, 1).Address(False, False) & ":" & ExcelSheet.Cells(Nr, 1).Address(False, False)
             ExcelGraph.SetElement(2)
-            ExcelGraph.ChartTitle.Text = Graph.Header.Text
+            ExcelGraph.ChartTitle.Text = Graph2.Header.Text
             ExcelGraph.SetElement(301)
             ExcelGraph.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlCategory).CategoryType = Microsoft.Office.Interop.Excel.XlCategoryType.xlTimeScale
             ExcelGraph.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlCategory).AxisTitle.Text = lsTimeU.Text
             ExcelGraph.SetElement(309)
-            ExcelGraph.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlValue).AxisTitle.Text = Graph.ChartLabels("Y").Text
+            ExcelGraph.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlValue).AxisTitle.Text = Graph2.ChartLabels("Y").Text
         End If
 L0:
         fMain.rProgress.Value = 0
@@ -441,7 +441,7 @@ L1:     MsgBox(Err.Description)
                     If TV.Nodes(I).Nodes(I2).Checked Then
                         ' Lists a project once however many of its stations are checked. Under
                         ' Option Compare Text this test ignores case.
-                        If InStr(Project, TV.Nodes(I).Text) = 0 Then Project = Project & ", " & TV.Nodes(I).Text
+                        If InStr(Project & ", ", ", " & TV.Nodes(I).Text & ", ") = 0 Then Project = Project & ", " & TV.Nodes(I).Text
                         Station = Station & ", " & TV.Nodes(I).Nodes(I2).Text
                         ID = ID & " OR Metalimnion.StationID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                     End If
@@ -579,7 +579,7 @@ L1:     MsgBox(Err.Description)
                 ' are 3, 2 and 7. When either layer depth is missing, the remainder goes to series
                 ' 3 instead of series 2, and with Depth2 = 0 that remainder is all of M.
                 .ChartData(CInt(IIf(SWidth1 > 0 And SWidth2 > 0, 2, 3))).PointData.Add(New PointF(I2, M - SWidth2))
-                Graph2.ChartGroups(0).ChartData(2).PointData.Add(New PointF(I2, DT.Rows(I).Item("DepthM")))
+                If Not IsDBNull(DT.Rows(I).Item("DepthM")) Then Graph2.ChartGroups(0).ChartData(2).PointData.Add(New PointF(I2, DT.Rows(I).Item("DepthM")))
             Next
         End With
         With Graph.ChartArea

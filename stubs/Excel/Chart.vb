@@ -247,7 +247,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Line As System.Drawing.Color?
         Public Property LineStyle As Object
 
-        ''' <summary>An Excel colour number (RGB()) or a System.Drawing.Color.</summary>
+        ''' <summary>An Excel colour number (RGB()).</summary>
         Public WriteOnly Property Color As Object
             Set(value As Object)
                 Line = Interior.ToColor(value)

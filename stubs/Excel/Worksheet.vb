@@ -450,9 +450,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        ''' <summary>An Excel colour number (RGB(): &amp;HBBGGRR) or a System.Drawing.Color.</summary>
+        ''' <summary>An Excel colour number (RGB(): &amp;HBBGGRR).</summary>
         Friend Shared Function ToColor(V As Object) As System.Drawing.Color
-            If TypeOf V Is System.Drawing.Color Then Return DirectCast(V, System.Drawing.Color)
             Dim N = CInt(V)
             Return System.Drawing.Color.FromArgb(N And &HFF, (N >> 8) And &HFF, (N >> 16) And &HFF)
         End Function
