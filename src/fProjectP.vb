@@ -45,13 +45,14 @@ Public Class fProjectP
         Next
 
         ConnectionOpen()
+        Try
         For I = 0 To DT.Rows.Count - 1
             If DT.Rows(I).RowState = DataRowState.Added Then
-                ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & DT.Rows(I)("ID") & ", """ & DT.Rows(I)("Name") & """, """ & _
-                    DT.Rows(I)("SurfaceName") & """, """ & DT.Rows(I)("Description") & """)"))
+                ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & DT.Rows(I)("ID") & ", """ & QuoteText(DT.Rows(I)("Name")) & """, """ & _
+                    QuoteText(DT.Rows(I)("SurfaceName")) & """, """ & QuoteText(DT.Rows(I)("Description")) & """)"))
             ElseIf DT.Rows(I).RowState = DataRowState.Modified Then
-                ExecuteQuery(QSQL("UPDATE Project SET Name = """ & DT.Rows(I)("Name") & """, SurfaceName = """ & _
-                    DT.Rows(I)("SurfaceName") & """, Description = """ & DT.Rows(I)("Description") & _
+                ExecuteQuery(QSQL("UPDATE Project SET Name = """ & QuoteText(DT.Rows(I)("Name")) & """, SurfaceName = """ & _
+                    QuoteText(DT.Rows(I)("SurfaceName")) & """, Description = """ & QuoteText(DT.Rows(I)("Description")) & _
                     """ WHERE ID = ") & DT.Rows(I)("ID", DataRowVersion.Original))
             ElseIf DT.Rows(I).RowState = DataRowState.Deleted Then
                 StationID = DT.Rows(I)("ID", DataRowVersion.Original)
@@ -74,7 +75,9 @@ Public Class fProjectP
                 ExecuteQuery("DELETE * FROM Project WHERE ID = " & StationID)
             End If
         Next
+        Finally
         ConnectionClose()
+        End Try
 
         DT.AcceptChanges()
         gData.Select()
@@ -141,4 +144,8 @@ Public Class fProjectP
         End If
         mFunction.GetData(DT, "SELECT * FROM Project ORDER BY Name", True)
     End Sub
+
+    Private Function QuoteText(ByVal Value As Object) As String
+        Return Replace(Convert.ToString(Value), """", """""")
+    End Function
 End Class

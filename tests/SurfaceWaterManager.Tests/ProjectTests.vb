@@ -13,10 +13,11 @@ Public Class ProjectTests
         DT.Rows.Add(2, "Lake B", "B", "")
         F.bSave.PerformClick()
         DT.Rows(0)("Name") = "Lake C"
+        DT.Rows(0)("Description") = "Gauge at 5"""
         DT.Rows(1).Delete()
         Watch()
         F.bSave.PerformClick()
-        Assert.Equal({"Lake C"}, Query("SELECT Name FROM Project").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray())
+        Assert.Equal({"Lake C Gauge at 5"""}, Query("SELECT Name, Description FROM Project").Rows.Cast(Of DataRow).Select(Function(R) R(0) & " " & R(1)).ToArray())
         F.bClose.PerformClick()
     End Sub
 End Class
