@@ -394,7 +394,7 @@ Public Class fProjectPr
                         Name = DTAUX.Rows(I2)("Name")
                         '
                         Sql = Sql & "," & QSign(Name) & (New Object() {" double, [" & Name & "<] yesno", _
-                        " float, [" & Name & "<] bit CONSTRAINT DF_" & .Item("Name") & "_" & Name & " DEFAULT 0", _
+                        " float, [" & Name & "<] bit CONSTRAINT [DF_" & .Item("Name") & "_" & Name & "] DEFAULT 0", _
                         " float, """ & Name & "<"" number(1) DEFAULT 0 NOT Null"})(mVariable.DBType)
                     Next I2
 
@@ -505,7 +505,7 @@ Public Class fProjectPr
                         If mVariable.DBType < SvrType.MSOracle Then
                             Call ExecuteQuery("ALTER TABLE" & Field & " ADD " & _
                             IIf(mVariable.DBType = SvrType.MSAccess, "COLUMN" & Field2 & " Double, [" & Name2 & "<] YesNo", _
-                            Field2 & " float, [" & Name2 & "<] bit CONSTRAINT DF_" & Name & "_" & Name2 & " DEFAULT 0"))
+                            Field2 & " float, [" & Name2 & "<] bit CONSTRAINT [DF_" & Name & "_" & Name2 & "] DEFAULT 0"))
                             '
                             Call ExecuteQuery("UPDATE" & Field & " SET" & Field2 & " =" & OldField & "," & QSign(Name2 & "<") & " =" & QSign(OldName & "<"))
                             '
