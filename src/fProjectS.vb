@@ -107,6 +107,7 @@ Public Class fProjectS
             If DT.Rows(I).RowState = DataRowState.Added Or DT.Rows(I).RowState = DataRowState.Modified Or DT.Rows(I).RowState = DataRowState.Deleted Then
                 If MsgBox("You have made modification to station list." & ControlChars.NewLine & "Do you want to save them?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Call Save()
+                    e.Cancel = DT.GetChanges() IsNot Nothing
                 End If
                 Exit Sub
             End If
@@ -154,7 +155,7 @@ Public Class fProjectS
             ValueState = DT.Rows(I).RowState
             If ValueState = DataRowState.Modified Or ValueState = DataRowState.Deleted Then OldID = DT.Rows(I).Item("ID", DataRowVersion.Original)
             If ValueState = DataRowState.Added Then
-                S = "INSERT INTO Station VALUES (" & DT.Rows(I).Item("ID") & ", " & IDD & ", """ & DT.Rows(I).Item("Name") & """, "
+                S = "INSERT INTO Station VALUES (" & DT.Rows(I).Item("ID") & ", " & IDD & ", """ & Replace(DT.Rows(I).Item("Name") & "", """", """""") & """, "
                 If IsDBNull(DT.Rows(I).Item("X")) Then
                     S = S & "Null, "
                 Else
@@ -165,7 +166,7 @@ Public Class fProjectS
                 Else
                     S = S & Replace(DT.Rows(I).Item("Y"), ",", ".")
                 End If
-                S = S & (", """ & DT.Rows(I).Item("Group") & """, ")
+                S = S & (", """ & Replace(DT.Rows(I).Item("Group") & "", """", """""") & """, ")
                 If IsDBNull(DT.Rows(I).Item("Distance")) Then
                     S = S & "Null"
                 Else
@@ -173,7 +174,7 @@ Public Class fProjectS
                 End If
                 ExecuteQuery(QSQL(S) & ", Null)")
             ElseIf ValueState = DataRowState.Modified Then
-                S = "UPDATE Station SET Name = """ & DT.Rows(I).Item("Name") & """" & ", X = "
+                S = "UPDATE Station SET Name = """ & Replace(DT.Rows(I).Item("Name") & "", """", """""") & """" & ", X = "
                 If IsDBNull(DT.Rows(I).Item("X")) Then
                     S = S & "Null, Y = "
                 Else
@@ -184,7 +185,7 @@ Public Class fProjectS
                 Else
                     S = S & Replace(DT.Rows(I).Item("Y"), ",", ".")
                 End If
-                S = S & (QSQL2(", [Group] = """) & DT.Rows(I).Item("Group") & """, Distance = ")
+                S = S & (QSQL2(", [Group] = """) & Replace(DT.Rows(I).Item("Group") & "", """", """""") & """, Distance = ")
                 If IsDBNull(DT.Rows(I).Item("Distance")) Then
                     S = S & "Null"
                 Else
