@@ -15,13 +15,13 @@ Partial Public Class fReportA
             .ChartData(0).LineStyle.Pattern = IIf(cViewL.Checked = True, C1.Win.C1Chart.LinePatternEnum.Solid, C1.Win.C1Chart.LinePatternEnum.None)
             .ChartData(0).FitType = lsLine.SelectedIndex
             .ChartData(0).FillStyle.Color1 = MiscColor(0 + 9)
-            .ChartData(0).SymbolStyle.Shape = IIf(cViewP.Checked = True, C1.Win.C1Chart.LinePatternEnum.Dot, C1.Win.C1Chart.SymbolShapeEnum.None)
+            .ChartData(0).SymbolStyle.Shape = IIf(cViewP.Checked = True, C1.Win.C1Chart.SymbolShapeEnum.Dot, C1.Win.C1Chart.SymbolShapeEnum.None)
             .ChartData(0).SymbolStyle.Color = MiscColor(0 + 9)
             .ChartData(0).PointData.Clear()
             .ChartData(1).LineStyle.Pattern = IIf(cViewL.Checked = True, C1.Win.C1Chart.LinePatternEnum.Solid, C1.Win.C1Chart.LinePatternEnum.None)
             .ChartData(1).FitType = lsLine.SelectedIndex
             .ChartData(1).FillStyle.Color1 = MiscColor(1 + 9)
-            .ChartData(1).SymbolStyle.Shape = IIf(cViewP.Checked = True, C1.Win.C1Chart.LinePatternEnum.Dot, C1.Win.C1Chart.SymbolShapeEnum.None)
+            .ChartData(1).SymbolStyle.Shape = IIf(cViewP.Checked = True, C1.Win.C1Chart.SymbolShapeEnum.Dot, C1.Win.C1Chart.SymbolShapeEnum.None)
             .ChartData(1).SymbolStyle.Color = MiscColor(1 + 9)
             .ChartData(1).PointData.Clear()
 
