@@ -153,7 +153,9 @@ Partial Public Class fReportA
                            & ", " & Replace(DTS.Rows(I).Item("Y") & "", ",", ".") & ")", New Font("Tahoma", 9), _
                            Brushes.DarkSlateGray, New PointF(50, I * 15 + 155), Center)
         Next
-        PDF.DrawImage(S1, New RectangleF(50, I * 15 + 200, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
+        Dim MapTop As Single = I * 15 + 200
+        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
+        PDF.DrawImage(S1, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
 
         PDF.NewPage()
         ' Every chart page holds two 500 x 325 boxes at y 75 and y 450, leaving a 50 point gap
@@ -204,27 +206,27 @@ Partial Public Class fReportA
         'Report Open
         wReport.Navigate(Report)
 
-        S1.Dispose()
-        G1.Dispose()
-        G2.Dispose()
-        G3.Dispose()
-        G4.Dispose()
-        G5.Dispose()
-        G6.Dispose()
-        G7.Dispose()
-        G8.Dispose()
-        G9.Dispose()
-        G10.Dispose()
-        G11.Dispose()
-        G12.Dispose()
-        G13.Dispose()
-        G14.Dispose()
-        G15.Dispose()
-        G16.Dispose()
-        G17.Dispose()
-        G18.Dispose()
-
 Finishing:
+        If S1 IsNot Nothing Then S1.Dispose()
+        If G1 IsNot Nothing Then G1.Dispose()
+        If G2 IsNot Nothing Then G2.Dispose()
+        If G3 IsNot Nothing Then G3.Dispose()
+        If G4 IsNot Nothing Then G4.Dispose()
+        If G5 IsNot Nothing Then G5.Dispose()
+        If G6 IsNot Nothing Then G6.Dispose()
+        If G7 IsNot Nothing Then G7.Dispose()
+        If G8 IsNot Nothing Then G8.Dispose()
+        If G9 IsNot Nothing Then G9.Dispose()
+        If G10 IsNot Nothing Then G10.Dispose()
+        If G11 IsNot Nothing Then G11.Dispose()
+        If G12 IsNot Nothing Then G12.Dispose()
+        If G13 IsNot Nothing Then G13.Dispose()
+        If G14 IsNot Nothing Then G14.Dispose()
+        If G15 IsNot Nothing Then G15.Dispose()
+        If G16 IsNot Nothing Then G16.Dispose()
+        If G17 IsNot Nothing Then G17.Dispose()
+        If G18 IsNot Nothing Then G18.Dispose()
+
         ' On cancel, the viewer reloads the report only if it was already showing it; otherwise it
         ' navigates to an empty address.
         If Cancel Then wReport.Navigate(IIf(wReport.Url.LocalPath = Report, Report, ""))

@@ -41,6 +41,14 @@ Namespace C1.C1Pdf
 
         Public Property PaperKind As PaperKind = PaperKind.A4
 
+        ''' <summary>The current page's bounds in points.</summary>
+        Public ReadOnly Property PageRectangle As RectangleF
+            Get
+                Page()
+                Return New RectangleF(0, 0, CSng(_page.Width.Point), CSng(_page.Height.Point))
+            End Get
+        End Property
+
         ''' <summary>Starts an empty document whose first page is made on the first drawing.</summary>
         Public Sub Clear()
             CloseGraphics()
