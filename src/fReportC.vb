@@ -31,7 +31,7 @@ Public Class fReportC
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         dSave.FileName = Parameter & " Comparison " & IIf(ReportM, "Monthly", "Yearly") & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" Or Not File.Exists(Report) Then Exit Sub
         ' File.Copy without overwrite fails on an existing target, so the old file goes first;
         ' dSave_FileOk has already asked the user.
         If File.Exists(dSave.FileName) Then File.Delete(dSave.FileName)
@@ -235,28 +235,29 @@ Public Class fReportC
         Next I
         Dim bFlag As Boolean = True
         SaveSatellite(sReport, Me.CreateGraphics())
+        Dim fTitle As New Font("Tahoma", 12, FontStyle.Bold), fHead As New Font("Tahoma", 16), fBold As New Font("Tahoma", 9, FontStyle.Bold), fText As New Font("Tahoma", 9)
         Dim ISatellite As Image = Image.FromFile(ADPath & "Satellite.JPG")
         PDF.Clear()
         ' 594 points is about the A4 page width, so titles are centred across the page.
-        PDF.DrawString("Surface Water Manager", New Font("Tahoma", 12, FontStyle.Bold), Brushes.DarkSlateGray, New RectangleF(0, 40, 594, 36), sFormat)
-        PDF.DrawString(Parameter & " Comparison " & IIf(ReportM, "Monthly", "Yearly") & " Report", New Font("Tahoma", 16), Brushes.DarkSlateGray, New RectangleF(0, 60, 594, 36), sFormat)
+        PDF.DrawString("Surface Water Manager", fTitle, Brushes.DarkSlateGray, New RectangleF(0, 40, 594, 36), sFormat)
+        PDF.DrawString(Parameter & " Comparison " & IIf(ReportM, "Monthly", "Yearly") & " Report", fHead, Brushes.DarkSlateGray, New RectangleF(0, 60, 594, 36), sFormat)
         sFormat.Alignment = StringAlignment.Near
-        PDF.DrawString("Project Name :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, 120), sFormat)
-        PDF.DrawString(Project, New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(125, 120), sFormat)
-        PDF.DrawString("Station List :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, 140), sFormat)
+        PDF.DrawString("Project Name :", fBold, Brushes.DarkSlateGray, New PointF(50, 120), sFormat)
+        PDF.DrawString(Project, fText, Brushes.DarkSlateGray, New PointF(125, 120), sFormat)
+        PDF.DrawString("Station List :", fBold, Brushes.DarkSlateGray, New PointF(50, 140), sFormat)
         For I = 0 To DTS.Rows.Count - 1
             ' Lines are 15 points apart from y 155. Decimal commas become points, and the
             ' empty-string concatenation turns a null coordinate into blank text.
-            PDF.DrawString(I + 1 & ". " & DTS.Rows(I)("Name") & " (" & Replace(DTS.Rows(I)("X") & "", ",", ".") & ", " & Replace(DTS.Rows(I)("Y") & "", ",", ".") & ")", New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(50, I * 15 + 155), sFormat)
+            PDF.DrawString(I + 1 & ". " & DTS.Rows(I)("Name") & " (" & Replace(DTS.Rows(I)("X") & "", ",", ".") & ", " & Replace(DTS.Rows(I)("Y") & "", ",", ".") & ")", fText, Brushes.DarkSlateGray, New PointF(50, I * 15 + 155), sFormat)
         Next I
         If cStratification.Checked Then
-            PDF.DrawString("Stratification :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, I * 15 + 160), sFormat)
+            PDF.DrawString("Stratification :", fBold, Brushes.DarkSlateGray, New PointF(50, I * 15 + 160), sFormat)
             ' This order must match the items in lsStratification.
-            PDF.DrawString(New String() {"Epilimnion", "Metalimnion", "Hypolimnion", "Isothermal"}(lsStratification.SelectedIndex), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(125, I * 15 + 160), sFormat)
+            PDF.DrawString(New String() {"Epilimnion", "Metalimnion", "Hypolimnion", "Isothermal"}(lsStratification.SelectedIndex), fText, Brushes.DarkSlateGray, New PointF(125, I * 15 + 160), sFormat)
         End If
         ' The date line moves down 20 points when a stratification line is present.
-        PDF.DrawString("Date Range :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
-        PDF.DrawString(ReportStartD & IIf(ReportStartD = ReportEndD, "", " to " & ReportEndD), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(117, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
+        PDF.DrawString("Date Range :", fBold, Brushes.DarkSlateGray, New PointF(50, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
+        PDF.DrawString(ReportStartD & IIf(ReportStartD = ReportEndD, "", " to " & ReportEndD), fText, Brushes.DarkSlateGray, New PointF(117, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
         PDF.DrawImage(ISatellite, New RectangleF(50, I * 15 + 210, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         ' Two charts per page. With IG = 4 pages start at 0, 2 and 4, and the last page holds one
         ' chart.
@@ -269,8 +270,9 @@ Public Class fReportC
         If File.Exists(Report) Then File.Delete(Report)
         PDF.Save(Report)
         wReport.Navigate(Report)
-        ISatellite.Dispose()
 Finish:
+        If ISatellite IsNot Nothing Then ISatellite.Dispose()
+        If fText IsNot Nothing Then fTitle.Dispose() : fHead.Dispose() : fBold.Dispose() : fText.Dispose()
         For I = 0 To IG
             If bFlag Then IMG(I).Dispose()
             File.Delete(ADPath & "Report" & IIf(ReportM, "MC", "YC") & I & ".JPG")
