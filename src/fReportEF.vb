@@ -26,7 +26,7 @@ Public Class fReportEF
     End Sub
     Private Sub bSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bSave.Click
         dSave.FileName = CStr(Tag & IIf(ReportM, " Monthly", " Yearly") & " Report") : If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not File.Exists(Report) Then Exit Sub
         ' File.Copy does not overwrite, so the target is removed first. The replace question was
         ' already asked in dSave_FileOk, because OverwritePrompt is off.
         If File.Exists(dSave.FileName) Then File.Delete(dSave.FileName)
