@@ -28,6 +28,7 @@ Public Class fReportR
     End Sub
 
     Private Sub bSave_Click(sender As System.Object, e As System.EventArgs) Handles bSave.Click
+        If Not File.Exists(Report) Then Exit Sub
         dSave.FileName = Parameter & " Range Plot " & IIf(ReportM, "Monthly", "Yearly") & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
         If dSave.FileName = "" Then Exit Sub
