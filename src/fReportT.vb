@@ -281,8 +281,8 @@ Public Class fReportT
         PDF.Save(Report)
 
         wReport.Navigate(Report)
-        If HasS Then Satellite.Dispose()
 L0:
+        If Not IsNothing(Satellite) Then Satellite.Dispose()
         For I = 0 To IG
             If Flag Then Image(I).Dispose()
             System.IO.File.Delete(ADPath & "Report" & IIf(ReportM, "MT", "YT") & I & ".JPG")
