@@ -9,9 +9,8 @@ Public Class fSet
 
     Private Sub bOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bOk.Click
         Dim vN As TreeNode = TV.SelectedNode
-        ' The loop moves gSet.Row, so the row cursor is saved here and restored afterwards. At
-        ' least one row must be selected.
-        Dim vRow As Long = gSet.SelectedRows(gSet.SelectedRows.Count - 1)
+        ' The loop moves gSet.Row, so the row cursor is saved here and restored afterwards.
+        Dim vRow As Long = gSet.Row
 
         ' Only "Project" accepts a top-level node; the other modes need a child node. Option
         ' Compare Text makes these comparisons case-insensitive.
