@@ -246,12 +246,14 @@ Public Class fStatisticA
 PrEnd:
         ' Cancel comes from Esc or from PrErr. In either case the workbook is closed without
         ' saving.
-        If Cancel Then
-            xlBook.Close(False)
-        Else
-            xlBook.Close(True, FileName)
+        If xlBook IsNot Nothing Then
+            If Cancel Then
+                xlBook.Close(False)
+            Else
+                xlBook.Close(True, FileName)
+            End If
         End If
-        xlApp.Quit()
+        If xlApp IsNot Nothing Then xlApp.Quit()
         If Not Cancel Then MsgBox("Exporting statistic finished.", MsgBoxStyle.Information)
         xlSheet = Nothing : xlBook = Nothing : xlApp = Nothing
         System.Threading.Thread.CurrentThread.CurrentCulture = LC
