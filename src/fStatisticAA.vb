@@ -198,7 +198,7 @@ Overdid:
                 For I2 = 0 To TV.Nodes(I).Nodes.Count - 1
                     If TV.Nodes(I).Nodes(I2).Checked Then
                         ' This adds a project once even when several of its stations are checked.
-                        If InStr(StrP, TV.Nodes(I).Text) = 0 Then
+                        If InStr(StrP & ", ", ", " & TV.Nodes(I).Text & ", ") = 0 Then
                             StrP = StrP & ", " & TV.Nodes(I).Text
                             ID2 = ID2 & " OR ProjectID = " & Mid(TV.Nodes(I).Name, 2)
                         End If
@@ -383,14 +383,12 @@ Overdid:
         If DTA.Rows.Count > 0 Then TimeF = Me.DT.Columns(1).ColumnName & IIf(DTA.Rows.Count > 1, "  to  " & Me.DT.Columns(Me.DT.Columns.Count - 1).ColumnName, "")
 
         DTI.Rows(0).Item("Value") = Project
-        ' A project-level result has no station row, so the later values shift up one row.
-        DTI.Rows(1).Item("Value") = IIf(IsQ, Station, TimeF)
-        DTI.Rows(2).Item("Value") = IIf(IsQ, TimeF, lsTimeU.Text)
+        ' Each value goes in the row whose label was set in Load.
+        DTI.Rows(1).Item("Value") = Station
+        DTI.Rows(2).Item("Value") = TimeF
 
-        If IsQ Then
-            DTI.Rows(3).Item("Value") = lsTimeU.Text
-            DTI.Rows(4).Item("Value") = IIf(cStratification.Checked, lsStratification.Text, "All")
-        End If
+        DTI.Rows(3).Item("Value") = lsTimeU.Text
+        DTI.Rows(4).Item("Value") = IIf(cStratification.Checked, lsStratification.Text, "All")
 
 Finish:
         Enable(True)
