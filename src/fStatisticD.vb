@@ -428,8 +428,8 @@ L1:
             End If
         End If
         'Konversi tanggal awal dan tanggal ahkir
-        F = D1 & ""
-        T = D2 & ""
+        F = IIf(D1 = Date.MinValue, "", D1 & "")
+        T = IIf(D2 = Date.MinValue, "", D2 & "")
         ' Equal dates show once. Two different dates show as "F  to  T", and if one side is empty
         ' the other is shown alone.
         F = IIf(F = T, F, IIf((F <> "") And (T <> ""), F & "  to  " & T, IIf(F = "", T, F)))
@@ -457,7 +457,7 @@ L1:
             DT.Rows(28)("Value") = Math.Round(DTC.Rows(Count - 1).Item(Parameter) - DTC.Rows(0).Item(Parameter), 4)
         End If
         'Ambil daftar data
-        GetData(DTC, QSQL2("SELECT Round(" & ParameterQ & ", 4) AS" & ParameterN & ", Count(Round(" & ParameterQ & ", 4)) AS [" & Parameter & "_]" & FromQ & ParameterNN & "GROUP BY" & ParameterQ & "ORDER BY Count(Round(" & ParameterQ & ", 4)) DESC"), True)
+        GetData(DTC, QSQL2("SELECT Round(" & ParameterQ & ", 4) AS" & ParameterN & ", Count(Round(" & ParameterQ & ", 4)) AS [" & Parameter & "_]" & FromQ & ParameterNN & "GROUP BY Round(" & ParameterQ & ", 4) ORDER BY Count(Round(" & ParameterQ & ", 4)) DESC"), True)
         'tentukan jika terdapat data yang mempunyai syarat
         If DTC.Rows.Count > 0 Then
             HasMinimum = (DTC.Rows(0).Item(Parameter & "_") > 1)
