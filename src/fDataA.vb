@@ -636,7 +636,7 @@ Public Class fDataA
             gData.Splits(0).DisplayColumns(I).HeadingStyle.HorizontalAlignment = AlignHorzEnum.Far
             gData.Splits(0).DisplayColumns(I).ColumnDivider.Color = Color.FromArgb(255, 155, 175, 205)
             gData.Splits(0).DisplayColumns(I).AllowSizing = gData.Splits(0).DisplayColumns(I).Visible
-            gData.Splits(0).DisplayColumns(I).Locked = I > DTC(IT).Rows.Count + 5
+            gData.Splits(0).DisplayColumns(I).Locked = I > DTC(IT).Rows.Count + 5 OrElse (I = 1 And HasS(IT))
         Next
 
         If HasS(IT) Then
