@@ -21,7 +21,7 @@ Partial Public Class fGraphP
                     .Min = XMin(0)
                 End If
             End If
-            .AutoMax = (Not cRangeV.Checked Or IsDBNull(tValue2.Value)) And (Not cRangeV2.Checked Or IsDBNull(tValue21.Value)) And (Not cRangeV3.Checked Or IsDBNull(tValue31.Value))
+            .AutoMax = (Not cRangeV.Checked Or IsDBNull(tValue2.Value)) And (Not cRangeV2.Checked Or IsDBNull(tValue22.Value)) And (Not cRangeV3.Checked Or IsDBNull(tValue32.Value))
             If Not .AutoMax Then
                 If cRangeV.Checked AndAlso Not IsDBNull(tValue2.Value) Then
                     .Max = tValue2.Value
