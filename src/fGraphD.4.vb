@@ -27,7 +27,7 @@ Partial Public Class fGraphD
       System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
       objAppExcel = New Excel.Application
       objBook = objAppExcel.Workbooks.Add
-      objChart = objBook.Charts.Add(, objBook.Worksheets(2))
+      objChart = objBook.Charts.Add(, objBook.Worksheets(1))
       objChart.Name = "Graph"
       objChart.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterLines
       ' Only worksheets are counted, so the chart sheet stays and sheet 1 remains for data.

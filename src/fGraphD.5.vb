@@ -20,7 +20,7 @@ Partial Public Class fGraphD
 
         oExcel = New Excel.Application
         oBook = oExcel.Workbooks.Add
-        oChart = oBook.Charts.Add(, oBook.Worksheets(2))
+        oChart = oBook.Charts.Add(, oBook.Worksheets(1))
         oChart.Name = "Graph"
         oChart.ChartType = Excel.XlChartType.xlXYScatterLines
         oChart.HasLegend = False

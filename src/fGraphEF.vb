@@ -96,7 +96,7 @@ Public Class fGraphEF
 
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         WB = APP.Workbooks.Add
-        CH = WB.Charts.Add(, WB.Worksheets(2))
+        CH = WB.Charts.Add(, WB.Worksheets(1))
         CH.Name = "Graph"
         CH.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterLines
         CH.HasLegend = False

@@ -27,7 +27,7 @@ Partial Public Class fGraphP
         'Creating excel file
         APP1 = New Excel.Application
         WSG = APP1.Workbooks.Add
-        CHT2 = WSG.Charts.Add(, WSG.Worksheets(2))
+        CHT2 = WSG.Charts.Add(, WSG.Worksheets(1))
         CHT2.Name = "Graph (" & lsParameter.Text & ")"
         CHT2.ChartType = Excel.XlChartType.xlXYScatterLines
         CHT2.HasLegend = False

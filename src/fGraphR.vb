@@ -94,7 +94,7 @@ Public Class fGraphR
 
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         WB = APP.Workbooks.Add
-        CH = WB.Charts.Add(, WB.Worksheets(2))
+        CH = WB.Charts.Add(, WB.Worksheets(1))
         CH.Name = "Graph"
         CH.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterLines
         For I = WB.Worksheets.Count To 2 Step -1

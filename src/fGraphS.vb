@@ -201,7 +201,7 @@ Public Class fGraphS
         Dim ExcelApp As Object = New Microsoft.Office.Interop.Excel.Application
         Dim ExcelGraph As Object
         ExcelBook = ExcelApp.Workbooks.Add
-        ExcelGraph = ExcelBook.Charts.Add(, ExcelBook.Worksheets(2))
+        ExcelGraph = ExcelBook.Charts.Add(, ExcelBook.Worksheets(1))
         With ExcelGraph
             .Name = "Graph"
             .ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlColumnStacked
@@ -327,7 +327,7 @@ L1:     MsgBox(Err.Description)
         Dim ExcelApp As Object = New Microsoft.Office.Interop.Excel.Application
         Dim ExcelGraph As Object
         ExcelBook = ExcelApp.Workbooks.Add
-        ExcelGraph = ExcelBook.Charts.Add(, ExcelBook.Worksheets(2))
+        ExcelGraph = ExcelBook.Charts.Add(, ExcelBook.Worksheets(1))
         With ExcelGraph
             .Name = "Graph"
             .ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlLine

@@ -132,7 +132,7 @@ Public Class fStatisticH
 
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         WB = APP.Workbooks.Add
-        CH = WB.Charts.Add(, WB.Worksheets(2))
+        CH = WB.Charts.Add(, WB.Worksheets(1))
         CH.Name = "Graph"
         CH.HasLegend = False
         For I = WB.Worksheets.Count To 2 Step -1
