@@ -44,7 +44,7 @@ Partial Public Class fGraphPZ
                         If TV.Nodes(I).Nodes(I2).Checked Then
                             ' Avoids listing a project again when several of its stations are
                             ' checked.
-                            If InStr(ProjectL, TV.Nodes(I).Text, CompareMethod.Text) = 0 Then ProjectL += ", " + TV.Nodes(I).Text
+                            If InStr(ProjectL & ", ", ", " & TV.Nodes(I).Text & ", ", CompareMethod.Text) = 0 Then ProjectL += ", " + TV.Nodes(I).Text
                             StationL += ", " + TV.Nodes(I).Nodes(I2).Text
                             ID &= " OR StationID = " + Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                         ElseIf Not cRangeD.Checked Then
@@ -52,7 +52,7 @@ Partial Public Class fGraphPZ
                             Dim Temp2 As String = ""
                             For I3 = 0 To TV.Nodes(I).Nodes(I2).Nodes.Count - 1
                                 If TV.Nodes(I).Nodes(I2).Nodes(I3).Checked Then
-                                    If InStr(ProjectL, TV.Nodes(I).Text, CompareMethod.Text) = 0 Then ProjectL += ", " + TV.Nodes(I).Text
+                                    If InStr(ProjectL & ", ", ", " & TV.Nodes(I).Text & ", ", CompareMethod.Text) = 0 Then ProjectL += ", " + TV.Nodes(I).Text
                                     If InStr(StationL, TV.Nodes(I).Nodes(I2).Text, CompareMethod.Text) = 0 Then StationL += ", " + TV.Nodes(I).Nodes(I2).Text
                                     ' D holds the single chosen date, or "-" once more than one
                                     ' date is checked.

@@ -383,7 +383,7 @@ ErrorHandler:
                 For I2 = 0 To TV.Nodes(I).Nodes.Count - 1
                     If TV.Nodes(I).Nodes(I2).Checked = True Then
                         ' The project name is added only once, on its first checked station.
-                        If InStr(Project, TV.Nodes(I).Text) = 0 Then Project &= ", " & TV.Nodes(I).Text
+                        If InStr(Project & ", ", ", " & TV.Nodes(I).Text & ", ") = 0 Then Project &= ", " & TV.Nodes(I).Text
                         IDS &= " OR ID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                     End If
                 Next

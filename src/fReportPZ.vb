@@ -192,7 +192,7 @@ Public Class fReportPZ
                     If TV.Nodes(I).Nodes(I2).Checked Then
                         ' Adds the project name only once when several of its stations are
                         ' checked.
-                        If InStr(PJ, TV.Nodes(I).Text, CompareMethod.Text) = 0 Then PJ &= ", " & TV.Nodes(I).Text
+                        If InStr(PJ & ", ", ", " & TV.Nodes(I).Text & ", ", CompareMethod.Text) = 0 Then PJ &= ", " & TV.Nodes(I).Text
                         ST &= ", " & TV.Nodes(I).Nodes(I2).Text
                         ID &= " OR StationID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                         IDS &= " OR Station.ID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)

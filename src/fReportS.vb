@@ -109,7 +109,7 @@ Public Class fReportS
             Else
                 For I2 = 0 To TV.Nodes(I).Nodes.Count - 1
                     If TV.Nodes(I).Nodes(I2).Checked = True Then
-                        If InStr(Pro, TV.Nodes(I).Text) = 0 Then _
+                        If InStr(Pro & ", ", ", " & TV.Nodes(I).Text & ", ") = 0 Then _
                         Pro = Pro & ", " & TV.Nodes(I).Text
                         Sta = Sta & ", " & TV.Nodes(I).Nodes(I2).Text
                         ID = ID & " OR Metalimnion.StationID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)

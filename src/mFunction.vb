@@ -190,7 +190,7 @@ Module mFunction
                     If TV.Nodes(I).Nodes(I2).Checked Then
                         ' This keeps a project from being added once for each of its checked
                         ' stations.
-                        If InStr(S, TV.Nodes(I).Text, vbTextCompare) = 0 Then S &= ", " & TV.Nodes(I).Text
+                        If InStr(S & ", ", ", " & TV.Nodes(I).Text & ", ", vbTextCompare) = 0 Then S &= ", " & TV.Nodes(I).Text
                         S2 &= ", " & TV.Nodes(I).Nodes(I2).Text
                         ID &= " OR StationID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                         IDS &= " OR Station.ID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
@@ -275,7 +275,7 @@ Module mFunction
                     If HasS Then
                         For I2 = 0 To TV.Nodes(I).Nodes.Count - 1
                             If TV.Nodes(I).Nodes(I2).Checked Then
-                                If InStr(S, TV.Nodes(I).Text, vbTextCompare) = 0 Then S &= ", " & TV.Nodes(I).Text
+                                If InStr(S & ", ", ", " & TV.Nodes(I).Text & ", ", vbTextCompare) = 0 Then S &= ", " & TV.Nodes(I).Text
                                 S2 &= ", " & TV.Nodes(I).Nodes(I2).Text
                                 ID &= " OR" & Table & ".StationID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
                                 IDS &= " OR Station.ID = " & Mid(TV.Nodes(I).Nodes(I2).Name, 2)
