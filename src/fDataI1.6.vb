@@ -197,20 +197,22 @@ Partial Public Class fDataI1
 
         xlApp = New Microsoft.Office.Interop.Excel.Application
 
-        xlWorkBook = xlApp.Workbooks().Open(tFile.Text)
-        ' Excel worksheet indexes start at 1. L is a Byte, so at most 255 sheets can be listed.
-        For L = 1 To xlWorkBook.Worksheets().Count()
-            lsTab.Items.Add(xlWorkBook.Worksheets(L).Name)
-        Next
+        Try
+            xlWorkBook = xlApp.Workbooks().Open(tFile.Text)
+            ' Excel worksheet indexes start at 1. L is a Byte, so at most 255 sheets can be listed.
+            For L = 1 To xlWorkBook.Worksheets().Count()
+                lsTab.Items.Add(xlWorkBook.Worksheets(L).Name)
+            Next
+        Finally
+            ' Close without saving, then quit, so no prompt appears and the Excel process is told to
+            ' end.
+            If xlWorkBook IsNot Nothing Then xlWorkBook.Close(False)
+            xlApp.Quit()
+            xlWorkBook = Nothing
+            xlApp = Nothing
 
-        ' Close without saving, then quit, so no prompt appears and the Excel process is told to
-        ' end.
-        xlWorkBook.Close(False)
-        xlApp.Quit()
-        xlWorkBook = Nothing
-        xlApp = Nothing
-
-        Thread.CurrentThread.CurrentCulture = LCC
+            Thread.CurrentThread.CurrentCulture = LCC
+        End Try
 
     End Sub
 End Class
