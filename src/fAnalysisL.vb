@@ -108,12 +108,14 @@ Public Class fAnalysisL
             My.Forms.fMain.rProgress.Value = ((I + 1) / DT.Rows.Count) * My.Forms.fMain.rProgress.Maximum
         Next
 PrEnd:
-        If Cancel Then
-            xlBook.Close(False)
-        Else
-            xlBook.Close(True, FileName)
+        If xlBook IsNot Nothing Then
+            If Cancel Then
+                xlBook.Close(False)
+            Else
+                xlBook.Close(True, FileName)
+            End If
         End If
-        xlApp.Quit()
+        If xlApp IsNot Nothing Then xlApp.Quit()
         If Not Cancel Then MsgBox("Exporting loading finished.", MsgBoxStyle.Information)
         xlSheet = Nothing : xlBook = Nothing : xlApp = Nothing
         System.Threading.Thread.CurrentThread.CurrentCulture = LC

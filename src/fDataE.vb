@@ -349,7 +349,8 @@ Public Class fDataE
 L0:     DTC.Dispose()
         ' Closing with True saves to the chosen path, so a cancelled or failed export still writes
         ' the rows done so far.
-        OWB.Close(True, Me.tFile.Text) : O.Quit()
+        If OWB IsNot Nothing Then OWB.Close(True, Me.tFile.Text)
+        If O IsNot Nothing Then O.Quit()
         '
         System.Threading.Thread.CurrentThread.CurrentCulture = CI
         '

@@ -173,8 +173,10 @@ Public Class fGraphC
         CH.Axes(Microsoft.Office.Interop.Excel.XlAxisType.xlValue).AxisTitle.Text = Graph.ChartLabels("Y").Text
 L0:
         fMain.rProgress.Value = 0
-        If Cancel Then WB.Close(False) Else WB.Close(True, FileName)
-        APP.Quit()
+        If WB IsNot Nothing Then
+            If Cancel Then WB.Close(False) Else WB.Close(True, FileName)
+        End If
+        If APP IsNot Nothing Then APP.Quit()
         Threading.Thread.CurrentThread.CurrentCulture = hd
         If Not Cancel Then MsgBox("Exporting graph finished.", MsgBoxStyle.Information)
         Exit Sub

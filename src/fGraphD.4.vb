@@ -138,8 +138,8 @@ Partial Public Class fGraphD
       objChart.Axes(XlAxisType.xlValue).AxisTitle.Text = Graph.ChartLabels("Y").Text
 Finished:
       fMain.rProgress.Value = 0
-      objBook.Close(True, FileName)
-      objAppExcel.Quit()
+      If objBook IsNot Nothing Then objBook.Close(True, FileName)
+      If objAppExcel IsNot Nothing Then objAppExcel.Quit()
       objChart = Nothing
       objSheetData = Nothing
       objBook = Nothing

@@ -95,8 +95,8 @@ Partial Public Class fGraphD
 
 ExitSub:
         fMain.rProgress.Value = 0
-        oBook.Close(True, FileName)
-        oExcel.Quit
+        If oBook IsNot Nothing Then oBook.Close(True, FileName)
+        If oExcel IsNot Nothing Then oExcel.Quit
         oChart = Nothing
         oSheet = Nothing
         oBook = Nothing

@@ -172,13 +172,15 @@ Partial Public Class fGraphP
 
 ExportEnded:
         fMain.rProgress.Value = 0
-        If Cancel Then
-            ' False discards the workbook; the else branch saves it to FileName.
-            WSG.Close(False)
-        Else
-            WSG.Close(True, FileName)
+        If WSG IsNot Nothing Then
+            If Cancel Then
+                ' False discards the workbook; the else branch saves it to FileName.
+                WSG.Close(False)
+            Else
+                WSG.Close(True, FileName)
+            End If
         End If
-        APP1.Quit()
+        If APP1 IsNot Nothing Then APP1.Quit()
 
         System.Threading.Thread.CurrentThread.CurrentCulture = hd
         If Not Cancel Then MsgBox("Exporting graph finished.", MsgBoxStyle.Information)

@@ -130,8 +130,8 @@ Partial Public Class fGraphPZ
 ' export keeps the rows written so far.
 Finish:
         fMain.rProgress.Value = 0
-        wb.Close(True, FileName)
-        xls.Quit()
+        If wb IsNot Nothing Then wb.Close(True, FileName)
+        If xls IsNot Nothing Then xls.Quit()
 
         ch = Nothing
         ws1 = Nothing

@@ -168,9 +168,9 @@ L0:
         fMain.rProgress.Value = 0
         ' The workbook is saved under FileName on every path, so after a cancel or an error it
         ' holds whatever rows were already written.
-        XLBook.Close(True, FileName)
+        If XLBook IsNot Nothing Then XLBook.Close(True, FileName)
 
-        XLApplication.Quit()
+        If XLApplication IsNot Nothing Then XLApplication.Quit()
         Sheet3 = Nothing
         XLSheet = Nothing
         XLBook = Nothing

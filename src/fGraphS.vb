@@ -409,8 +409,8 @@ L1:     MsgBox(Err.Description)
         End If
 L0:
         fMain.rProgress.Value = 0
-        ExcelBook.Close(True, FileName)
-        ExcelApp.Quit()
+        If ExcelBook IsNot Nothing Then ExcelBook.Close(True, FileName)
+        If ExcelApp IsNot Nothing Then ExcelApp.Quit()
         ExcelGraph = Nothing
         ExcelSheet = Nothing
         ExcelBook = Nothing

@@ -326,8 +326,8 @@ Public Class fProjectT
         book.Worksheets(1).Select()
 L0:
         DT2.Dispose()
-        book.Close(True, dFile.FileName)
-        app.Quit()
+        If book IsNot Nothing Then book.Close(True, dFile.FileName)
+        If app IsNot Nothing Then app.Quit()
         System.Threading.Thread.CurrentThread.CurrentCulture = Culture
         If Cancel = False Then MsgBox("Generating template finished.", vbInformation)
         Exit Sub

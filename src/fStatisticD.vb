@@ -319,15 +319,17 @@ Public Class fStatisticD
 ' This is reached both after the loop and after an error, since L1 sets Cancel. A cancelled or
 ' failed export closes the workbook without saving. Otherwise it is saved as FileName.
 L0:
-        If Cancel Then
-            'Tutup workbook
-            ExcelBook.Close(False)
-        Else
-            'Tutup workbook
-            ExcelBook.Close(True, FileName)
+        If ExcelBook IsNot Nothing Then
+            If Cancel Then
+                'Tutup workbook
+                ExcelBook.Close(False)
+            Else
+                'Tutup workbook
+                ExcelBook.Close(True, FileName)
+            End If
         End If
         'Tutup aplikasi ms excel
-        ExcelApp.Quit()
+        If ExcelApp IsNot Nothing Then ExcelApp.Quit()
         'Jika proses tidak cancel
         If Not Cancel Then
             'Beri pemberitahuan proses selesai
@@ -598,7 +600,7 @@ L1:
 ' This point is reached on completion, on cancel through ViewProgress, and after an error. Excel
 ' is closed, the culture restored and the controls re-enabled on each of these paths.
 L0:     'Tutup aplikasi excel
-        ExcelApp.Quit()
+        If ExcelApp IsNot Nothing Then ExcelApp.Quit()
         'Hapus objek
         ExcelApp = Nothing
         'Kembalikan separator untuk pemisah decimal value 
