@@ -13,7 +13,7 @@ Partial Public Class fReportA
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         dSave.FileName = "All Graphs Report"
         If dSave.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not IO.File.Exists(ADPath & "Report.PDF") Then Exit Sub
         ' File.Copy without an overwrite flag throws if the target exists, so the old file is
         ' removed first; dSave_FileOk has already asked the user to confirm replacing it.
         If IO.File.Exists(dSave.FileName) Then IO.File.Delete(dSave.FileName)

@@ -36,7 +36,7 @@ Public Class fReportAT
         ' Default name uses the last parameter processed by the report.
         dSave.FileName = Parameter & " Trend " & IIf(ReportM, "Monthly", "Yearly") & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not IO.File.Exists(Report) Then Exit Sub
         ' File.Copy throws if the target exists, so the old file is removed first; the overwrite
         ' question is asked in FileOk.
         If IO.File.Exists(dSave.FileName) = True Then IO.File.Delete(dSave.FileName)

@@ -48,7 +48,7 @@ Public Class fReportD
   Private Sub bSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bSave.Click
     dSave.FileName = Parameter + " Distance Plot " & IIf(ReportM, "Monthly", "Yearly") & " Report"
     If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-    If dSave.FileName = "" Then Exit Sub
+    If dSave.FileName = "" OrElse Not IO.File.Exists(Report) Then Exit Sub
     ' File.Copy throws if the target exists.
     If IO.File.Exists(dSave.FileName) Then IO.File.Delete(dSave.FileName)
     IO.File.Copy(Report, dSave.FileName)

@@ -25,7 +25,7 @@ Public Class fReportP
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         dSave.FileName = "Field Daily Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not IO.File.Exists(Report) Then Exit Sub
         If IO.File.Exists(dSave.FileName) Then IO.File.Delete(dSave.FileName)
         IO.File.Copy(Report, dSave.FileName)
     End Sub

@@ -41,7 +41,7 @@ Public Class fReportPZ
         ' ReportT must be 1 (daily), 2 (monthly) or 3 (yearly); other values fail the array index.
         dSave.FileName = Me.Tag & {" Daily Percentage", " Monthly", " Yearly"}(ReportT - 1) & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not File.Exists(Report) Then Exit Sub
         ' OverwritePrompt is off and dSave_FileOk asks instead. The file is deleted first because
         ' File.Copy does not overwrite.
         If File.Exists(dSave.FileName) Then File.Delete(dSave.FileName)

@@ -16,7 +16,7 @@ Public Class fReportS
     Private Sub bSave_Click(sender As System.Object, e As System.EventArgs) Handles bSave.Click
         dSave.FileName = "Stratification " & IIf(ReportM = True, "Monthly", "Yearly") & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not IO.File.Exists(Report) Then Exit Sub
         ' File.Copy without overwrite fails on an existing target, so the old file is removed
         ' first.
         If IO.File.Exists(dSave.FileName) = True Then _

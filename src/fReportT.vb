@@ -30,7 +30,7 @@ Public Class fReportT
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
         dSave.FileName = Parameter & " Trend " & IIf(ReportM, "Monthly", "Yearly") & " Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
-        If dSave.FileName = "" Then
+        If dSave.FileName = "" OrElse Not System.IO.File.Exists(Report) Then
         Else
             ' File.Copy fails on an existing target. The replace question is asked in dSave_FileOk
             ' because OverwritePrompt is off.

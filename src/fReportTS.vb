@@ -33,7 +33,7 @@ Public Class fReportTS
         dSave.FileName = Parameter & " Seasonal Trend Yearly Report"
         If dSave.ShowDialog() <> DialogResult.OK Then Exit Sub
 
-        If dSave.FileName = "" Then Exit Sub
+        If dSave.FileName = "" OrElse Not File.Exists(Report) Then Exit Sub
 
         ' File.Copy throws if the target exists, so a file the user agreed to replace is deleted
         ' first.
