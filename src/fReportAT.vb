@@ -348,9 +348,8 @@ Public Class fReportAT
 
         wReport.Navigate(Report)
 
-        imgReport.Dispose()
-
 CleanUp:
+        If Not IsNothing(imgReport) Then imgReport.Dispose()
         For I = 0 To IG
             If ImagesDispose Then Images(I).Dispose()
             IO.File.Delete(ADPath & "ReportAT" & I & ".JPG") 'Delete the report image from adpath

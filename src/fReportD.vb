@@ -413,12 +413,12 @@ Public Class fReportD
     PDF.Save(Report)
     wReport.Navigate(Report)
 
-    Satellite.Dispose()
     GoTo L0
 L1:
     MsgBox(Err.Description)
     GoTo L0
 L0:
+    If Not IsNothing(Satellite) Then Satellite.Dispose()
     For I = 0 To IG
       ' Image.FromFile keeps the file open until Dispose, so the images are disposed before their
       ' files are deleted.

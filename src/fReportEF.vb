@@ -167,8 +167,8 @@ Public Class fReportEF
             If I < IG Then PDF.DrawImage(Images(I + 1), New RectangleF(50, 450, 500, 325), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
             I += 2
         Loop : Application.DoEvents() : If File.Exists(Report) Then File.Delete(Report)
-        PDF.Save(Report) : wReport.Navigate(Report) : If HasS Then ImageSat.Dispose()
-Exit1: I = 0
+        PDF.Save(Report) : wReport.Navigate(Report)
+Exit1: I = 0 : If Not IsNothing(ImageSat) Then ImageSat.Dispose()
         Do While I <= IG
             ' Image.FromFile keeps the file locked until disposed, so each image is disposed
             ' before its JPG is deleted.

@@ -499,8 +499,8 @@ Public Class fReportP
         Next
         Flag = True
         SaveSatellite()
+        Dim I2 As Image = Image.FromFile(ADPath & "Satellite.JPG")
         With PDF
-            Dim I2 As Image = Image.FromFile(ADPath & "Satellite.JPG")
             .Clear()
             ' The 594-point-wide rectangle centers titles across the A4 page set on PDF.
             .DrawString("Surface Water Manager", New Font("Tahoma", 12, FontStyle.Bold), Brushes.DarkSlateGray, New RectangleF(0, 40, 594, 36), SF)
@@ -526,11 +526,11 @@ Public Class fReportP
             If IO.File.Exists(Report) Then IO.File.Delete(Report)
             .Save(Report)
             wReport.Navigate(Report)
-            I2.Dispose()
         End With
 
 ' Reached on success, cancel or error, and always re-enables the form.
 FINAL:
+        If Not IsNothing(I2) Then I2.Dispose()
         For Me.I = 0 To IG
             ' Image.FromFile keeps the file locked until it is disposed, so disposal must come
             ' before the delete.

@@ -458,10 +458,10 @@ Public Class fReportPZ
         If File.Exists(Report) Then File.Delete(Report)
         PDF.Save(Report)
         wReport.Navigate(Report)
-        SI.Dispose()
 ' Both the cancel path and the error path end here, so the temporary images are always deleted and
 ' the controls re-enabled.
 L0:
+        If Not IsNothing(SI) Then SI.Dispose()
         For I = 0 To IG
             If ReportT > 1 Then
                 If IDP Then SGI(I).Dispose()

@@ -306,11 +306,10 @@ Public Class fReportR
 
         wReport.Navigate(Report)
 
-        ' Image.FromFile keeps its file locked until disposed, so images must be released before
-        ' the JPG files are deleted at L1.
-        If HasS Then HTMLS.Dispose()
-
 L1:
+        ' Image.FromFile keeps its file locked until disposed, so images must be released before
+        ' the JPG files are deleted.
+        If Not IsNothing(HTMLS) Then HTMLS.Dispose()
         For I = 0 To IG
             If IsSave Then HTML(I).Dispose()
             File.Delete(ADPath & "Report" & IIf(ReportM, "MT", "YT") & I & ".JPG")

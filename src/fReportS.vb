@@ -262,9 +262,9 @@ Public Class fReportS
         If IO.File.Exists(Report) = True Then IO.File.Delete(Report)
         PDF.Save(Report)
         wReport.Navigate(Report)
-        Satellite.Dispose()
 
-CL:     For I = 0 To IG
+CL:     If Not IsNothing(Satellite) Then Satellite.Dispose()
+        For I = 0 To IG
             If FC = True Then IM(I).Dispose() : IMB(I).Dispose()
             IO.File.Delete(ADPath & "Report" & IIf(ReportM = True, "MS", "YS") & I & ".JPG")
             IO.File.Delete(ADPath & "Report" & IIf(ReportM = True, "MSB", "YSB") & I & ".JPG")

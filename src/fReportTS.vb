@@ -282,9 +282,9 @@ Public Class fReportTS
         If File.Exists(Report) = True Then File.Delete(Report)
         PDF.Save(Report)
         wReport.Navigate(Report)
-        If HasS = True Then ReportP.Dispose()
 
 CancelReport:
+        If Not IsNothing(ReportP) Then ReportP.Dispose()
         For I = 0 To IG
             ' ReportS is Nothing if the run stops before ReDim. IG = -1 skips the loop when no
             ' graph was saved.
