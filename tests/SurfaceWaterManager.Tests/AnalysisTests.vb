@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Analysis > Loading, Mass Balance, Trophic State Index (J34-J36): the computed values.</summary>
+''' <summary>Analysis > Loading, Mass Balance, Trophic State Index: the computed values.</summary>
 Public Class AnalysisTests
 
     ''' <summary>A new database with project "Lake", stations Inlet (1) and Outlet (2), flow in m³/s and

@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The database wizard up to its last step (J02), the MS SQL dialog (J03, J06) and the Oracle dialog on the
-''' Oracle stand-in (J04, J07), with a graph and a report on Oracle's dates and years.
+''' The database wizard up to its last step, the MS SQL dialog and the Oracle dialog on the
+''' Oracle stand-in, with a graph and a report on Oracle's dates and years.
 ''' </summary>
 Public Class DatabaseFormTests
     Private Shared ReadOnly Categories As String() = {"Stratification", "Field", "Elevation", "Flow", "Zooplankton Concentration",

@@ -1,4 +1,4 @@
-''' <summary>The MS Access database (J01, J05).</summary>
+''' <summary>The MS Access database.</summary>
 Public Class DatabaseTests
 
     <Fact>

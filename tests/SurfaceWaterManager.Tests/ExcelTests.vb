@@ -1,8 +1,8 @@
 Imports OfficeOpenXml
 Imports SurfaceWaterManager.My
 
-''' <summary>The Excel jobs: template (J11), import to screen (J16), direct import (J17), export (J18),
-''' descriptive statistics (J30) and a graph's export, each through its form's own buttons.</summary>
+''' <summary>The Excel jobs: template, import to screen, direct import, export,
+''' descriptive statistics and a graph's export, each through its form's own buttons.</summary>
 Public Class ExcelTests
     Implements IDisposable
 
@@ -134,7 +134,7 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Import To Screen (J16) of a Vertical Import row of a category without depths (Flow), then Save.</summary>
+    ''' <summary>Import To Screen of a Vertical Import row of a category without depths (Flow), then Save.</summary>
     <Fact>
     Public Sub ImportToScreenSavesAVerticalRowWithoutDepths()
         NewDatabase("ImportVertical")
@@ -180,7 +180,7 @@ Public Class ExcelTests
         Assert.Equal({"St1 20.5 False", "St1 0.1 True", "St3 19 False"}, FieldRows())
     End Sub
 
-    ''' <summary>Import Directly (J17) of the generated template's Station sheet: the coordinates typed in it are saved.</summary>
+    ''' <summary>Import Directly of the generated template's Station sheet: the coordinates typed in it are saved.</summary>
     <Fact>
     Public Sub DirectImportSavesTheStationsCoordinates()
         NewDatabase("ImportStation")
@@ -299,7 +299,7 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Statistic > Descriptive (J30) > Export: the parameter's unit under its name.</summary>
+    ''' <summary>Statistic > Descriptive > Export: the parameter's unit under its name.</summary>
     <Fact>
     Public Sub DescriptiveStatisticsExportWritesTheUnit()
         FiveValues("DescriptiveExport")
@@ -318,7 +318,7 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Statistic > Average (J31) > Export of a station category: each row names its project.</summary>
+    ''' <summary>Statistic > Average > Export of a station category: each row names its project.</summary>
     <Fact>
     Public Sub AverageExportOfAStationCategoryNamesTheProject()
         FiveValues("AverageExport")
@@ -338,7 +338,7 @@ Public Class ExcelTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Graph > Profile (J19) > Export with a second parameter: each parameter's unit under its name.</summary>
+    ''' <summary>Graph > Profile > Export with a second parameter: each parameter's unit under its name.</summary>
     <Fact>
     Public Sub ProfileExportWritesTheUnitOfTheSecondParameter()
         FiveValues("ProfileExport")

@@ -1,8 +1,8 @@
 Imports SurfaceWaterManager.My
 
 ''' <summary>
-''' Graph > Profile (J19), Graph > Elevation and Flow (J20), Graph > Trend (J21) and Graph > Seasonal
-''' Trend (J22), each through its form's own controls.
+''' Graph > Profile, Graph > Elevation and Flow, Graph > Trend and Graph > Seasonal
+''' Trend, each through its form's own controls.
 ''' </summary>
 Public Class GraphTests1
     Implements IDisposable

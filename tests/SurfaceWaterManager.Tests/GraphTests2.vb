@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports SurfaceWaterManager.My
 
-''' <summary>Graph > Range Plot (J24), Graph > Comparison (J25) and Statistic > Histogram (J33).</summary>
+''' <summary>Graph > Range Plot, Graph > Comparison and Statistic > Histogram.</summary>
 Public Class GraphTests2
 
     ''' <summary>Lake A with stations S1..S3 (S2 coloured red) and Temperature in two years.</summary>

@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports SurfaceWaterManager.My
 
 ''' <summary>
-''' Graph > Distance Plot (J23), Stratification (J26), Zooplankton Concentration (J27), Color Profile
-''' (J28), Calculate Stratification (J29), and Save As Image, each through its form's own controls.
+''' Graph > Distance Plot, Stratification, Zooplankton Concentration, Color Profile,
+''' Calculate Stratification, and Save As Image, each through its form's own controls.
 ''' </summary>
 Public Class GraphTests3
     Implements IDisposable

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports C1.Win.C1TrueDBGrid
 Imports SurfaceWaterManager.My
 
-''' <summary>The grid jobs (issue 5) driven through the forms' own grids: cells typed and ended as a user does.</summary>
+''' <summary>The grid jobs driven through the forms' own grids: cells typed and ended as a user does.</summary>
 Public Class GridTests
 
     ''' <summary>The DataGridView the grid shows its rows in.</summary>
@@ -90,7 +90,7 @@ Public Class GridTests
         Return F
     End Function
 
-    ''' <summary>Project > Projects (J08): a name already in use is refused as it is typed.</summary>
+    ''' <summary>Project > Projects: a name already in use is refused as it is typed.</summary>
     <Fact>
     Public Sub ProjectsDuplicateNameIsRefused()
         Dim Main As fMain = NewDatabase("ProjectsDup")
@@ -109,7 +109,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Project > Stations (J09): a station typed in goes to the project picked on the left.</summary>
+    ''' <summary>Project > Stations: a station typed in goes to the project picked on the left.</summary>
     <Fact>
     Public Sub StationIsAddedToTheProjectPicked()
         Dim Main As fMain = NewDatabase("Stations")
@@ -129,7 +129,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Project > Parameters (J10): a parameter with a unit from the list, and its column in the category's table.</summary>
+    ''' <summary>Project > Parameters: a parameter with a unit from the list, and its column in the category's table.</summary>
     <Fact>
     Public Sub ParameterWithAUnitFromTheListAddsItsColumn()
         Dim Main As fMain = NewDatabase("Parameters")
@@ -149,7 +149,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Data > Field (J14): rows added with a station from the list, a "&lt;" value saved as below-limit, a heading click sorts.</summary>
+    ''' <summary>Data > Field: rows added with a station from the list, a "&lt;" value saved as below-limit, a heading click sorts.</summary>
     <Fact>
     Public Sub DataRowsWithABelowLimitValueAreSavedAndSorted()
         Dim F As fData = OpenField("Data")
@@ -172,7 +172,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Data > Field (J14): Set Station gives the selected rows the station picked in fSet.</summary>
+    ''' <summary>Data > Field: Set Station gives the selected rows the station picked in fSet.</summary>
     <Fact>
     Public Sub SetStationChangesTheSelectedRows()
         Dim F = OpenField("SetStation", 3)
@@ -191,7 +191,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Data > Stratification (J15): Set Station asks for a station and gives it to the selected rows.</summary>
+    ''' <summary>Data > Stratification: Set Station asks for a station and gives it to the selected rows.</summary>
     <Fact>
     Public Sub StratificationSetStationChangesTheSelectedRows()
         Dim Main As fMain = NewDatabase("StratificationSet")
@@ -225,7 +225,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Data > Stratification (J15): a row deleted and saved, then another row's depth saved.</summary>
+    ''' <summary>Data > Stratification: a row deleted and saved, then another row's depth saved.</summary>
     <Fact>
     Public Sub StratificationSavesAgainAfterADelete()
         Dim Main As fMain = NewDatabase("StratificationTwice")
@@ -249,7 +249,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Project > Template (J11): a parameter's column letter already in use is refused.</summary>
+    ''' <summary>Project > Template: a parameter's column letter already in use is refused.</summary>
     <Fact>
     Public Sub TemplateRefusesALetterInUse()
         Dim Main As fMain = NewDatabase("Letters")
@@ -263,7 +263,7 @@ Public Class GridTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Data > Stratification (J15): a row's station from the list and a depth with a decimal comma are saved.</summary>
+    ''' <summary>Data > Stratification: a row's station from the list and a depth with a decimal comma are saved.</summary>
     <Fact>
     Public Sub StratificationRowTakesTheStationPickedAndADepth()
         Dim Main As fMain = NewDatabase("Stratification")

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-''' <summary>Help > About (J49), Help > Help and EULA (J48, J50), Activation > Purchase and Home Page (J53, J55) and Google Earth >
-''' View Map / View Satellite (J12).</summary>
+''' <summary>Help > About, Help > Help and EULA, Activation > Purchase and Home Page and Google Earth >
+''' View Map / View Satellite.</summary>
 Public Class HelpTests
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Data (All Categories) (J13).</summary>
+''' <summary>Data (All Categories).</summary>
 Public Class InputTests
 
     <Fact>

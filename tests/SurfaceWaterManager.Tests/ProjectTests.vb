@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Project > Projects (J08): the grid's rows saved to the Project table.</summary>
+''' <summary>Project > Projects: the grid's rows saved to the Project table.</summary>
 Public Class ProjectTests
 
     <Fact>

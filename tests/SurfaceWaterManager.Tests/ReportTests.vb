@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>The PDF reports: Report > Yearly > Trend (J40), Report > All Graphs (J46) and the others, viewed and saved
+''' <summary>The PDF reports: Report > Yearly > Trend, Report > All Graphs and the others, viewed and saved
 ''' through their forms' own buttons; the written PDF read back with poppler's pdfinfo and pdftotext, or the charts' points.</summary>
 Public Class ReportTests
     Implements IDisposable
@@ -130,7 +130,7 @@ Public Class ReportTests
         F.bClose.PerformClick()
     End Sub
 
-    ''' <summary>Report > Daily > Profile (J37).</summary>
+    ''' <summary>Report > Daily > Profile.</summary>
     <Fact>
     Public Sub DailyProfileReportDrawsAProfilePerDate()
         Dim Main As fMain = Lake("DailyProfile")

@@ -1,7 +1,7 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Report > Monthly / Yearly > Elevation (J39), Distance Plot (J42), Range Plot (J43) and Comparison (J44), Report > All
-''' Graphs (J46) and All Parameters Trend (J47): the PDF read back as ReportTests does, and the points, labels and colours of the
+''' <summary>Report > Monthly / Yearly > Elevation, Distance Plot, Range Plot and Comparison, Report > All
+''' Graphs and All Parameters Trend: the PDF read back as ReportTests does, and the points, labels and colours of the
 ''' last chart.</summary>
 Public Class ReportTests2
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports SurfaceWaterManager.My
 
-''' <summary>Statistic > All Parameters Average (J32).</summary>
+''' <summary>Statistic > All Parameters Average.</summary>
 Public Class StatisticTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-''' <summary>Help > Activation > Update (J54): fActivationU with the updater's folder standing in for its server.</summary>
+''' <summary>Help > Activation > Update: fActivationU with the updater's folder standing in for its server.</summary>
 Public Class UpdateTests
 
     ''' <summary>A folder offering Version with a file of Size bytes, named by UPDATE_FOLDER.</summary>
