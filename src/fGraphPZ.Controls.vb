@@ -5,7 +5,7 @@ Imports C1.Win.C1Chart
 Partial Public Class fGraphPZ
     Inherits System.Windows.Forms.Form
 
-    Private Sub fGraphicPZ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fGraphPZ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Table = " [" & Me.Tag & "]"
         ' Option Compare Text makes this Like test case-insensitive; any Tag not ending in
         ' "Concentration" is treated as Biomass.

@@ -27,7 +27,7 @@ Public Class fProjectP
     End Sub
 
     Private Sub bSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSave.Click
-        Dim StationID As Byte
+        Dim ProjectID As Byte
         Dim Query As String
         Dim DTStation As New DataTable
         Dim DTCol As New DataTable
@@ -55,8 +55,8 @@ Public Class fProjectP
                     QuoteText(DT.Rows(I)("SurfaceName")) & """, Description = """ & QuoteText(DT.Rows(I)("Description")) & _
                     """ WHERE ID = ") & DT.Rows(I)("ID", DataRowVersion.Original))
             ElseIf DT.Rows(I).RowState = DataRowState.Deleted Then
-                StationID = DT.Rows(I)("ID", DataRowVersion.Original)
-                mFunction.GetData(DTStation, "SELECT ID FROM Station WHERE ProjectID = " & StationID, True)
+                ProjectID = DT.Rows(I)("ID", DataRowVersion.Original)
+                mFunction.GetData(DTStation, "SELECT ID FROM Station WHERE ProjectID = " & ProjectID, True)
                 Query = ""
                 For I2 = 0 To DTStation.Rows.Count - 1
                     Query = Query & " OR StationID = " & DTStation.Rows(I2)("ID")
@@ -66,13 +66,13 @@ Public Class fProjectP
                         ExecuteQuery("DELETE * FROM " & QSign(DTCol.Rows(I2)("Name")) & " WHERE " & Mid(Query, 5))
                     Next
                     ExecuteQuery("DELETE * FROM Metalimnion WHERE " & Mid(Query, 5))
-                    ExecuteQuery("DELETE * FROM Station WHERE ProjectID = " & StationID)
+                    ExecuteQuery("DELETE * FROM Station WHERE ProjectID = " & ProjectID)
                 End If
                 For I2 = 0 To DTCol_S.Rows.Count - 1
-                    ExecuteQuery("DELETE * FROM " & QSign(DTCol_S.Rows(I2)("Name")) & " WHERE ProjectID = " & StationID)
+                    ExecuteQuery("DELETE * FROM " & QSign(DTCol_S.Rows(I2)("Name")) & " WHERE ProjectID = " & ProjectID)
                 Next
-                ExecuteQuery("DELETE * FROM Metalimnion WHERE ProjectID = " & StationID)
-                ExecuteQuery("DELETE * FROM Project WHERE ID = " & StationID)
+                ExecuteQuery("DELETE * FROM Metalimnion WHERE ProjectID = " & ProjectID)
+                ExecuteQuery("DELETE * FROM Project WHERE ID = " & ProjectID)
             End If
         Next
         Finally

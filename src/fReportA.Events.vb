@@ -35,7 +35,7 @@ Partial Public Class fReportA
         End If
     End Sub
 
-    Private Sub fReport_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub fReportA_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Every later cleanup step still runs if one delete or Dispose fails.
         On Error Resume Next
         System.Windows.Forms.Application.DoEvents()
@@ -55,7 +55,7 @@ Partial Public Class fReportA
         Me.Dispose()
     End Sub
 
-    Private Sub fReport_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub fReportA_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If e.KeyChar = Chr(Keys.Escape) Then Cancel = True
     End Sub
 
