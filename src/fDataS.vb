@@ -92,7 +92,7 @@ Public Class fDataS
         GetData()
     End Sub
 
-    Private Sub fData_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub fDataS_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         DTS.Dispose()
         DTP.Dispose()
         DT.Dispose()

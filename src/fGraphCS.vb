@@ -156,7 +156,7 @@ Err_:
             Exit Sub
         End If
     End Sub
-    Private Sub fGraphS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub fGraphCS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim Node1, Node2 As TreeNode
         GetData(DT, "SELECT Project.ID, Project.Name, Station.ID AS StationID, Station.Name AS StationN, [Date] " & _
                     "FROM (Project LEFT JOIN Station ON Project.ID = Station.ProjectID) LEFT JOIN [Field] ON Station.ID = [Field].StationID " & _

@@ -66,7 +66,7 @@ Public Class fReportAT
         End If
     End Sub
 
-    Private Sub fReportT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub fReportAT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Lets each cleanup step run even if an earlier one fails.
         On Error Resume Next
         My.Application.DoEvents()
@@ -79,7 +79,7 @@ Public Class fReportAT
         Me.Dispose()
     End Sub
 
-    Private Sub fReportT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub fReportAT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If e.KeyChar = ChrW(27) Then Cancel = True
     End Sub
 
