@@ -153,9 +153,7 @@ Partial Public Class fReportA
                            & ", " & Replace(DTS.Rows(I).Item("Y") & "", ",", ".") & ")", New Font("Tahoma", 9), _
                            Brushes.DarkSlateGray, New PointF(50, I * 15 + 155), Center)
         Next
-        Dim MapTop As Single = I * 15 + 200
-        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-        PDF.DrawImage(S1, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
+        PDF.DrawImage(S1, New RectangleF(50, MapTop(PDF, I * 15 + 200), 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
 
         PDF.NewPage()
         ' Every chart page holds two 500 x 325 boxes at y 75 and y 450, leaving a 50 point gap

@@ -333,9 +333,7 @@ Public Class fReportAT
             PDF.DrawString({"Epilimnion", "Metalimnion", "Hypolimnion", "Isothermal"}(lsStratification.SelectedIndex), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(125, I * 15 + 160), F)
         End If
 
-        Dim MapTop As Single = I * 15 + 210
-        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-        PDF.DrawImage(imgReport, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+        PDF.DrawImage(imgReport, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         'Parameter
         For I = 0 To IG Step 2
             PDF.NewPage()

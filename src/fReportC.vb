@@ -258,9 +258,7 @@ Public Class fReportC
         ' The date line moves down 20 points when a stratification line is present.
         PDF.DrawString("Date Range :", fBold, Brushes.DarkSlateGray, New PointF(50, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
         PDF.DrawString(ReportStartD & IIf(ReportStartD = ReportEndD, "", " to " & ReportEndD), fText, Brushes.DarkSlateGray, New PointF(117, I * 15 + IIf(cStratification.Checked, 180, 160)), sFormat)
-        Dim MapTop As Single = I * 15 + 210
-        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-        PDF.DrawImage(ISatellite, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+        PDF.DrawImage(ISatellite, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         ' Two charts per page. With IG = 4 pages start at 0, 2 and 4, and the last page holds one
         ' chart.
         For I = 0 To IG Step 2

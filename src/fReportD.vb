@@ -399,9 +399,7 @@ Public Class fReportD
 
     PDF.DrawString("Date Range :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, I * 15 + IIf(cStratification.Checked, 180, 160)), StringFormat)
     PDF.DrawString(DateF1D & IIf(DateF1D = DateF2D, "", " to " & DateF2D), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(117, I * 15 + IIf(cStratification.Checked, 180, 160)), StringFormat)
-    Dim MapTop As Single = I * 15 + 210
-    If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-    PDF.DrawImage(Satellite, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
+    PDF.DrawImage(Satellite, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
 
     For I = 0 To IG
       PDF.NewPage()

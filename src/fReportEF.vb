@@ -154,9 +154,7 @@ Public Class fReportEF
         End If
         PDF.DrawString("Date Range :", New Font("Tahoma", 9.0!, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, CType(IIf(HasS, I * 15 + 160, 140), Single)), FF) : PDF.DrawString(CStr(DateF & IIf(DateF = DateT, "", " to " & DateT)), New Font("Tahoma", 9.0!), Brushes.DarkSlateGray, New PointF(117, CType(IIf(HasS, I * 15 + 160, 140), Single)), FF)
         If HasS Then
-            Dim MapTop As Single = I * 15 + 200
-            If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-            PDF.DrawImage(ImageSat, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
+            PDF.DrawImage(ImageSat, New RectangleF(50, MapTop(PDF, I * 15 + 200), 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
         Else
             ' Without stations, page 1 holds the first two charts, so the later loop starts at
             ' chart 2. With stations, the map takes page 1 and the loop starts at 0.

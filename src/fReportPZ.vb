@@ -437,9 +437,7 @@ Public Class fReportPZ
         Next
         PDF.DrawString("Date Range :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, I * 15 + 160), SF)
         PDF.DrawString(MinDate & IIf(MinDate = MaxDate, "", " to " & MaxDate), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(117, I * 15 + 160), SF)
-        Dim MapTop As Single = I * 15 + 200
-        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-        PDF.DrawImage(SI, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+        PDF.DrawImage(SI, New RectangleF(50, MapTop(PDF, I * 15 + 200), 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         If ReportT = 1 Then
             ' Daily reports put two percentage charts on each page. An odd last chart stands
             ' alone.

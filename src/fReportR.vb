@@ -284,9 +284,7 @@ Public Class fReportR
         If HasS Then
             ' With a map, the map fills the first page and every chart goes on the following
             ' pages.
-            Dim MapTop As Single = I * 15 + 210
-            If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-            PDF.DrawImage(HTMLS, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+            PDF.DrawImage(HTMLS, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         Else
             PDF.DrawImage(HTML(0), New RectangleF(50, 200, 500, 325), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
             ' The second chart is drawn only when there are at least two.

@@ -250,9 +250,7 @@ Public Class fReportS
         PDF.DrawString("Date Range :", New Font("Tahoma", 9, FontStyle.Bold), Brushes.DarkSlateGray, New PointF(50, I * 15 + 160), DF)
         PDF.DrawString(dMin & IIf(dMin = dMax, "", " to " & dMax), New Font("Tahoma", 9), Brushes.DarkSlateGray, New PointF(117, I * 15 + 160), DF)
 
-        Dim MapTop As Single = I * 15 + 210
-        If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-        PDF.DrawImage(Satellite, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+        PDF.DrawImage(Satellite, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
 
         For I = 0 To IG
             ' Each period gets its own page, with the stacked chart above the bottom-line chart.

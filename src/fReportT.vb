@@ -261,9 +261,7 @@ Public Class fReportT
         PDF.DrawString(MinDate & IIf(MinDate = MaxDate, "", " to " & MaxDate), New Drawing.Font("Tahoma", 9), Drawing.Brushes.DarkSlateGray, New Drawing.PointF(117, IIf(HasS, I * 15 + IIf(cStratification.Checked, 180, 160), 140)), SF)
 
         If HasS Then
-            Dim MapTop As Single = I * 15 + 210
-            If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-            PDF.DrawImage(Satellite, New Drawing.RectangleF(50, MapTop, 500, 500), Drawing.ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+            PDF.DrawImage(Satellite, New Drawing.RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), Drawing.ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
         Else
             PDF.DrawImage(Image(0), New Drawing.RectangleF(50, 200, 500, 325), Drawing.ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
             If IG > 0 Then PDF.DrawImage(Image(1), New Drawing.RectangleF(50, 535, 500, 325), Drawing.ContentAlignment.TopCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)

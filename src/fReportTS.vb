@@ -261,9 +261,7 @@ Public Class fReportTS
 
         'Write Graph
         If HasS = True Then
-            Dim MapTop As Single = I * 15 + 210
-            If MapTop + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : MapTop = 75
-            PDF.DrawImage(ReportP, New RectangleF(50, MapTop, 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
+            PDF.DrawImage(ReportP, New RectangleF(50, MapTop(PDF, I * 15 + 210), 500, 500), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
         Else
             PDF.DrawImage(ReportS(0), New RectangleF(50, 200, 500, 325), ContentAlignment.TopCenter, ImageSizeModeEnum.Scale)
             If IG > 0 Then

@@ -208,6 +208,13 @@ Module mProcedure
         B1.Dispose()
     End Sub
 
+    ''' <summary>Where a report's 500-point map box starts: at Top, or at 75 on a new page when the box would run past
+    ''' the bottom of the page.</summary>
+    Public Function MapTop(PDF As C1.C1Pdf.C1PdfDocument, Top As Single) As Single
+        If Top + 500 > PDF.PageRectangle.Bottom Then PDF.NewPage() : Return 75
+        Return Top
+    End Function
+
     Public Sub SetGraph(Width As Integer, Height As Integer, sGraph As RectangleShape, Graph As C1Chart, _
         sTV As RectangleShape, TV As TreeView, pFilter As Panel, bView As C1Button, bExport As C1Button, bSaveGraph As C1Button, bChangeColor As C1Button, bSaveColor As C1Button, bClose As C1Button)
         With sGraph
