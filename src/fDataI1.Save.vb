@@ -47,7 +47,7 @@ Partial Public Class fDataI1
 
                         If DT(I).Rows(IR)("Import Error") = "" Then
 
-                            ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & IDP & ", """ & Replace(DT(I).Rows(IR)("Project Name") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ", " & Chr(34) & Replace(DT(I).Rows(IR)("Surface Water Name") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ", """ & Replace(DT(I).Rows(IR)("Project Description") & "", Chr(34), Chr(34) & Chr(34)) & Chr(34) & ")"))
+                            ExecuteQuery(QSQL("INSERT INTO Project VALUES (" & IDP & ", """ & QuoteText(DT(I).Rows(IR)("Project Name")) & Chr(34) & ", " & Chr(34) & QuoteText(DT(I).Rows(IR)("Surface Water Name")) & Chr(34) & ", """ & QuoteText(DT(I).Rows(IR)("Project Description")) & Chr(34) & ")"))
 
                             IDP = IIf(IDP = 1 And IDP < IDPMax, IDPMax + 1, IIf(IDP > 1 And IDP < IDPMin, IDP - 1, IDP + 1))
 

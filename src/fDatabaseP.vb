@@ -75,7 +75,7 @@ Public Class fDatabaseP
         ConnectionOpen()
         ExecuteQuery("DELETE * FROM Project")
         For I = 0 To DT.Rows.Count - 1
-            If DT.Rows(I).RowState <> DataRowState.Deleted Then ExecuteQuery("INSERT INTO Project VALUES (" & I + 1 & QSQL(", """ & Replace(DT.Rows(I).Item("Name") & "", """", """""") & """, """ & Replace(DT.Rows(I).Item("SurfaceName") & "", """", """""") & """, """ & Replace(DT.Rows(I).Item("Description") & "", """", """""") & """)"))
+            If DT.Rows(I).RowState <> DataRowState.Deleted Then ExecuteQuery("INSERT INTO Project VALUES (" & I + 1 & QSQL(", """ & QuoteText(DT.Rows(I).Item("Name")) & """, """ & QuoteText(DT.Rows(I).Item("SurfaceName")) & """, """ & QuoteText(DT.Rows(I).Item("Description")) & """)"))
         Next
         ConnectionClose()
     End Sub

@@ -118,7 +118,7 @@ Public Class fDatabaseS
         For I = 0 To DT.Rows.Count - 1
             If DT.Rows(I).RowState = DataRowState.Added Then
                 With DT.Rows(I)
-                    QS = "INSERT INTO Station VALUES (" & .Item("ID") & ", " & IDD & ", """ & Replace(.Item("Name") & "", """", """""") & """, "
+                    QS = "INSERT INTO Station VALUES (" & .Item("ID") & ", " & IDD & ", """ & QuoteText(.Item("Name")) & """, "
 
                     If IsDBNull(.Item("X")) Then
                         QS &= "Null, "
@@ -132,7 +132,7 @@ Public Class fDatabaseS
                         QS &= Replace(.Item("Y"), ",", ".")
                     End If
 
-                    QS &= ", """ & Replace(.Item("Group") & "", """", """""") & """, "
+                    QS &= ", """ & QuoteText(.Item("Group")) & """, "
 
                     If IsDBNull(.Item("Distance")) Then
                         QS &= "Null"
@@ -144,7 +144,7 @@ Public Class fDatabaseS
                 ExecuteQuery(QSQL(QS) & ", Null)")
             ElseIf DT.Rows(I).RowState = DataRowState.Modified Then
                 With DT.Rows(I)
-                    QS = "UPDATE Station SET Name = """ & Replace(.Item("Name") & "", """", """""") & """" & ", X = "
+                    QS = "UPDATE Station SET Name = """ & QuoteText(.Item("Name")) & """" & ", X = "
 
                     If IsDBNull(.Item("X")) Then
                         QS &= "Null, Y = "
@@ -158,7 +158,7 @@ Public Class fDatabaseS
                         QS &= Replace(.Item("Y"), ",", ".")
                     End If
 
-                    QS &= QSQL2(", [Group] = """) & Replace(.Item("Group") & "", """", """""") & """, Distance = "
+                    QS &= QSQL2(", [Group] = """) & QuoteText(.Item("Group")) & """, Distance = "
 
                     If IsDBNull(.Item("Distance")) Then
                         QS &= "Null"

@@ -144,8 +144,4 @@ Public Class fProjectP
         End If
         mFunction.GetData(DT, "SELECT * FROM Project ORDER BY Name", True)
     End Sub
-
-    Private Function QuoteText(ByVal Value As Object) As String
-        Return Replace(Convert.ToString(Value), """", """""")
-    End Function
 End Class

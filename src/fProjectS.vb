@@ -155,7 +155,7 @@ Public Class fProjectS
             ValueState = DT.Rows(I).RowState
             If ValueState = DataRowState.Modified Or ValueState = DataRowState.Deleted Then OldID = DT.Rows(I).Item("ID", DataRowVersion.Original)
             If ValueState = DataRowState.Added Then
-                S = "INSERT INTO Station VALUES (" & DT.Rows(I).Item("ID") & ", " & IDD & ", """ & Replace(DT.Rows(I).Item("Name") & "", """", """""") & """, "
+                S = "INSERT INTO Station VALUES (" & DT.Rows(I).Item("ID") & ", " & IDD & ", """ & QuoteText(DT.Rows(I).Item("Name")) & """, "
                 If IsDBNull(DT.Rows(I).Item("X")) Then
                     S = S & "Null, "
                 Else
@@ -166,7 +166,7 @@ Public Class fProjectS
                 Else
                     S = S & Replace(DT.Rows(I).Item("Y"), ",", ".")
                 End If
-                S = S & (", """ & Replace(DT.Rows(I).Item("Group") & "", """", """""") & """, ")
+                S = S & (", """ & QuoteText(DT.Rows(I).Item("Group")) & """, ")
                 If IsDBNull(DT.Rows(I).Item("Distance")) Then
                     S = S & "Null"
                 Else
@@ -174,7 +174,7 @@ Public Class fProjectS
                 End If
                 ExecuteQuery(QSQL(S) & ", Null)")
             ElseIf ValueState = DataRowState.Modified Then
-                S = "UPDATE Station SET Name = """ & Replace(DT.Rows(I).Item("Name") & "", """", """""") & """" & ", X = "
+                S = "UPDATE Station SET Name = """ & QuoteText(DT.Rows(I).Item("Name")) & """" & ", X = "
                 If IsDBNull(DT.Rows(I).Item("X")) Then
                     S = S & "Null, Y = "
                 Else
@@ -185,7 +185,7 @@ Public Class fProjectS
                 Else
                     S = S & Replace(DT.Rows(I).Item("Y"), ",", ".")
                 End If
-                S = S & (QSQL2(", [Group] = """) & Replace(DT.Rows(I).Item("Group") & "", """", """""") & """, Distance = ")
+                S = S & (QSQL2(", [Group] = """) & QuoteText(DT.Rows(I).Item("Group")) & """, Distance = ")
                 If IsDBNull(DT.Rows(I).Item("Distance")) Then
                     S = S & "Null"
                 Else

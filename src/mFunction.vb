@@ -411,6 +411,11 @@ Module mFunction
 
         Return S
     End Function
+
+    ''' <summary>Text for a double-quoted SQL string, its quotes doubled.</summary>
+    Public Function QuoteText(ByVal Value As Object) As String
+        Return Replace(Convert.ToString(Value), """", """""")
+    End Function
     Public Function QSQL2(ByVal CT As String) As String
         'Oracle Modifications
         Dim S As String
