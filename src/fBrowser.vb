@@ -10,7 +10,7 @@ Public Class fBrowser
         Me.Close()
     End Sub
 
-    Private Sub fBrowser_InputLanguageChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.InputLanguageChangingEventArgs) Handles Me.InputLanguageChanging
+    Private Sub fBrowser_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()
     End Sub
 

@@ -42,6 +42,9 @@ Public Class HelpTests
         Dim B = Main.MdiChildren.OfType(Of fBrowser).ToArray()
         Assert.Equal({"Purchase http://www.product-site.example/purchase/purchase.htm", "Home Page http://www.product-site.example"},
                      B.Select(Function(F) F.Text & " " & F.URL).ToArray())
+        ' Switching the keyboard language leaves the window open.
+        GetType(Form).GetMethod("OnInputLanguageChanging", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(B(0), {New InputLanguageChangingEventArgs(Globalization.CultureInfo.CurrentCulture, False)})
+        Assert.False(B(0).IsDisposed)
         For Each F In B : F.bClose.PerformClick() : Next
     End Sub
 
