@@ -570,7 +570,13 @@ Public Class fDataA
                 If Cancel Then Exit For
                 fMain.rProgress.Value = ((VC2 + 1) / VC) * fMain.rProgress.Maximum
             Next
-            DT(I).AcceptChanges()
+            ' After Esc only the rows written so far are marked saved, from the last one back, as
+            ' accepting a deleted row removes it.
+            If Cancel Then
+                For VC2 = VC2 To 0 Step -1 : DT(I).Rows(VC2).AcceptChanges() : Next
+            Else
+                DT(I).AcceptChanges()
+            End If
             If Cancel Then Exit For
         Next
 
