@@ -574,10 +574,9 @@ Public Class fDataA
             ' accepting a deleted row removes it.
             If Cancel Then
                 For VC2 = VC2 To 0 Step -1 : DT(I).Rows(VC2).AcceptChanges() : Next
-            Else
-                DT(I).AcceptChanges()
+                Exit For
             End If
-            If Cancel Then Exit For
+            DT(I).AcceptChanges()
         Next
 
         ConnectionClose()
